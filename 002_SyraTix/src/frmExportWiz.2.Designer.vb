@@ -1,0 +1,60 @@
+Partial Class frmExportWiz
+    Inherits TPForm
+
+    Friend WithEvents btnBack As System.Windows.Forms.Button
+    Friend WithEvents btnNext As System.Windows.Forms.Button
+    Friend WithEvents pnlMain As System.Windows.Forms.Panel
+    Friend WithEvents cboSchemes As System.Windows.Forms.ComboBox
+    Friend WithEvents btnCancel As System.Windows.Forms.Button
+    Friend WithEvents pnlTabs As System.Windows.Forms.Panel
+    Friend WithEvents lblTabs As System.Windows.Forms.Label
+    Friend WithEvents TabControl1 As System.Windows.Forms.TabControl
+    Friend WithEvents tabQues As System.Windows.Forms.TabPage
+    Friend WithEvents splitQnA As System.Windows.Forms.SplitContainer
+    Friend WithEvents lvQues As System.Windows.Forms.ListView
+    Friend WithEvents ColumnHeader1 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents cboAnswers As System.Windows.Forms.ComboBox
+    Friend WithEvents lvAnswers As System.Windows.Forms.ListView
+    Friend WithEvents ColumnHeader2 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader6 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents tabPart As System.Windows.Forms.TabPage
+    Friend WithEvents SplitContainer1 As System.Windows.Forms.SplitContainer
+    Friend WithEvents lvFields As System.Windows.Forms.ListView
+    Friend WithEvents ColumnHeader3 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents dgvInfo As System.Windows.Forms.DataGridView
+    Friend WithEvents tabResps As System.Windows.Forms.TabPage
+    Friend WithEvents Panel2 As System.Windows.Forms.Panel
+    Friend WithEvents cboShowRes As System.Windows.Forms.ComboBox
+    Friend WithEvents lvResps As System.Windows.Forms.ListView
+    Friend WithEvents tabScoring As System.Windows.Forms.TabPage
+    Friend WithEvents SplitContainer3 As System.Windows.Forms.SplitContainer
+    Friend WithEvents SplitContainer4 As System.Windows.Forms.SplitContainer
+    Friend WithEvents numTotPoints As System.Windows.Forms.NumericUpDown
+    Friend WithEvents cboCalc As System.Windows.Forms.ComboBox
+    Friend WithEvents lblD As System.Windows.Forms.Label
+    Friend WithEvents lblC As System.Windows.Forms.Label
+    Friend WithEvents lblB As System.Windows.Forms.Label
+    Friend WithEvents lblA As System.Windows.Forms.Label
+    Friend WithEvents lblScale As System.Windows.Forms.Label
+    Friend WithEvents cboDLow As System.Windows.Forms.ComboBox
+    Friend WithEvents cboCLow As System.Windows.Forms.ComboBox
+    Friend WithEvents cboMax As System.Windows.Forms.ComboBox
+    Friend WithEvents cboALow As System.Windows.Forms.ComboBox
+    Friend WithEvents cboBLow As System.Windows.Forms.ComboBox
+    Friend WithEvents lblBonus As System.Windows.Forms.Label
+    Friend WithEvents lvBonus As System.Windows.Forms.ListView
+    Friend WithEvents ColumnHeader11 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents lblExample As System.Windows.Forms.Label
+    Friend WithEvents grpJoin As System.Windows.Forms.GroupBox
+    Friend WithEvents txtJoin As System.Windows.Forms.TextBox
+    Friend WithEvents optJUserDef As System.Windows.Forms.RadioButton
+    Friend WithEvents optJSpace As System.Windows.Forms.RadioButton
+    Friend WithEvents optJTab As System.Windows.Forms.RadioButton
+    Friend WithEvents optJSemi As System.Windows.Forms.RadioButton
+    Friend WithEvents optJComma As System.Windows.Forms.RadioButton
+    Friend WithEvents lvExportFields As System.Windows.Forms.ListView
+    Friend WithEvents ColumnHeader12 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents grpTextQual As System.Windows.Forms.GroupBox
+
+End Class

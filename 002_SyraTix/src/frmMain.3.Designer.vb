@@ -1,0 +1,56 @@
+Partial Class frmMain
+    Inherits SyraTix.PillBoxForm
+
+    Friend WithEvents btnPrevious As SyraTix.TPButton
+    Friend WithEvents btnNext As SyraTix.TPButton
+    Friend WithEvents lblQuestion As System.Windows.Forms.Label
+    Friend WithEvents pnlQuestionInfo As System.Windows.Forms.Panel
+    Friend WithEvents pnlPollInfo As System.Windows.Forms.Panel
+    Friend WithEvents mnuQuestionList As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents Question1ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Question2ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ContextMenuStrip1 As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents tmrMarquee As System.Windows.Forms.Timer
+    Friend WithEvents pnlBlockLeft As System.Windows.Forms.Panel
+    Friend WithEvents pnlBlockRight As System.Windows.Forms.Panel
+    Friend WithEvents lblResponsesCaption As SyraTix.TPLabel
+    Friend WithEvents lblFeedback As SyraTix.TPLabel
+    Friend WithEvents lblFeedbackCaption As SyraTix.TPLabel
+    Friend WithEvents lblResponses As SyraTix.TPLabel
+    Friend WithEvents ToolStripSeparator7 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents lblSlidesLarge As System.Windows.Forms.Label
+    Friend WithEvents btnPresentation As SyraTix.TPButton
+    Friend WithEvents lblSlidesSmall As System.Windows.Forms.Label
+    Friend WithEvents btnClose As SyraTix.TPButton
+    Friend WithEvents btnMinimize As SyraTix.TPButton
+    Friend WithEvents btnFormIcon As SyraTix.TPButton
+    Friend WithEvents mnuHelp As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuViewPresentation As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuDelPList As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuAnonymousQuestion As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuTTalk As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuPListDisplay As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuRegistrationTool As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator9 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuStartPollingContainer As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents mnuItemCustomQuestion As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator8 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuFIB As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuNumericResponse As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnu10Answers As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu9Answers As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu8Answers As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu7Answers As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu6Answers As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu5Answers As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu4Answers As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu3Answers As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu2Answers As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents lblSeparator As SyraTix.TPLabel
+    Friend WithEvents ToolStripSeparator10 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator11 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator12 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuCountdownTimer As System.Windows.Forms.ToolStripMenuItem
+End Class
