@@ -9,22 +9,6 @@ Public Class LangInstTests
         Return folder
     End Function
 
-    Private Shared Sub RunLangInst(ParamArray args() As String)
-        Dim exe As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "LangInst.exe")
-        Dim psi As New Diagnostics.ProcessStartInfo("mono", """" & exe & """ " & String.Join(" ", args.Select(Function(a) """" & a & """")))
-        psi.UseShellExecute = False
-        psi.EnvironmentVariables("MONO_IOMAP") = "all"
-        ' Mono now and then fails to open the X display at start (exit code non-zero, nothing
-        ' done); such a start is tried again. LangInst itself always closes with code 0.
-        For attempt As Integer = 1 To 5
-            Using p As Diagnostics.Process = Diagnostics.Process.Start(psi)
-                Assert.True(p.WaitForExit(60000), "LangInst did not close")
-                If p.ExitCode = 0 Then Return
-            End Using
-        Next
-        Assert.Fail("LangInst did not start")
-    End Sub
-
     Private Shared Function ReadSettings(folder As String) As XmlElement
         Dim doc As New XmlDocument()
         doc.Load(Path.Combine(folder, "settings.xml"))
@@ -60,3 +44,26 @@ Public Class LangInstTests
     End Sub
 
 End Class
+
+''' <summary>
+''' Runs the built LangInst.exe under Mono, as its installer does.
+''' </summary>
+Friend Module LangInstRunner
+
+    Friend Sub RunLangInst(ParamArray args() As String)
+        Dim exe As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "LangInst.exe")
+        Dim psi As New Diagnostics.ProcessStartInfo("mono", """" & exe & """ " & String.Join(" ", args.Select(Function(a) """" & a & """")))
+        psi.UseShellExecute = False
+        psi.EnvironmentVariables("MONO_IOMAP") = "all"
+        ' Mono now and then fails to open the X display at start (exit code non-zero, nothing
+        ' done); such a start is tried again. LangInst itself always closes with code 0.
+        For attempt As Integer = 1 To 5
+            Using p As Diagnostics.Process = Diagnostics.Process.Start(psi)
+                Assert.True(p.WaitForExit(60000), "LangInst did not close")
+                If p.ExitCode = 0 Then Return
+            End Using
+        Next
+        Assert.Fail("LangInst did not start")
+    End Sub
+
+End Module

@@ -90,7 +90,7 @@ Public Class TPGeneralSettings
         End Set
     End Property
 
-    Public Property ChartColors(ByVal index As Integer) As Color
+    Default Public Property Item(ByVal index As Integer) As Color
         Get
             Return _ChartColors(index)
         End Get

@@ -119,7 +119,7 @@ Public Class TPResponseDeviceSettings
     ''' IndexOutOfRangeException in both get and set.
     ''' </summary>
     Private _ResponseCardChannels(9) As String
-    Default Public Property ResponseCardChannels(ByVal index As Integer) As String
+    Default Public Property Item(ByVal index As Integer) As String
         Get
             Return Me._ResponseCardChannels(index)
         End Get
