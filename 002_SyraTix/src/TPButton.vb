@@ -739,10 +739,12 @@ Public Class TPButton
     Private b_MouseOver As Object = False
     Private Sub TPButton_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.MouseEnter
         b_MouseOver = True
+        buttonAlphaAnimation.Start()
     End Sub
 
     Private Sub TPButton_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.MouseLeave
         b_MouseOver = False
+        buttonAlphaAnimation.Stop()
     End Sub
 
     ''' <summary>

@@ -2,7 +2,7 @@
 ''' Properties window editor for a TPButton's RoundCorners, shown as a drop-down list with one
 ''' checkbox per corner.
 ''' </summary>
-Public Class TPButtonRoundCornersEditor
+Public Class RoundCornersEditor
     Inherits System.Drawing.Design.UITypeEditor
     Public Overrides Function GetEditStyle(ByVal context As _
       System.ComponentModel.ITypeDescriptorContext) _

@@ -733,7 +733,7 @@ Partial Public Class frmMain
             Me.Capture = False
             ' Send the mouse messages to the formbase even if the mouse is hold over a control.
             Me.WndProc(System.Windows.Forms.Message.Create(Me.Handle, WM_NCLBUTTONDOWN, _
-                                                          HTCAPTION, IntPtr.Zero))
+                                                          HT_CAPTION, IntPtr.Zero))
         End If
 
         If TitleBar.IsVisible(e.X, e.Y) Then
