@@ -18,6 +18,10 @@ Public Module ControlModule
     ''' The results chart window, while one is open.
     ''' </summary>
     Public oResultsForm As Form
+    ''' <summary>
+    ''' The session being polled.
+    ''' </summary>
+    Public m_oSession As TPSessionLibrary.TPSession
 
     Public ReadOnly Property m_oSettings() As TPSettings.TPApplicationSettings
         Get

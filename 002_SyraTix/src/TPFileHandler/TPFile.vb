@@ -27,6 +27,8 @@ Public MustInherit Class TPFile
         QTIZipFile
         Standards
         XMLFile
+        AllFiles
+        Unknown
     End Enum
     Public Enum SaveError
         PathOK

@@ -131,12 +131,18 @@ Namespace TPSessionLibrary
             End Get
         End Property
 
-        Default Public Overrides ReadOnly Property Answers(ByVal Index As Integer) As TPAnswer
+        Public Overrides ReadOnly Property Answers(ByVal Index As Integer) As TPAnswer
             Get
                 ' Out-of-range indexes give Nothing instead of throwing; MoveAnswer relies on
                 ' this.
                 If Index < 0 OrElse Index >= oAnswers.Count Then Return Nothing
                 Return oAnswers(Index)
+            End Get
+        End Property
+
+        Default Public ReadOnly Property Item(ByVal Index As Integer) As TPAnswer
+            Get
+                Return Answers(Index)
             End Get
         End Property
 

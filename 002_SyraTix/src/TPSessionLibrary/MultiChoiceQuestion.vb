@@ -168,7 +168,7 @@ Public Class MultiChoiceQuestion
         End Get
     End Property
 
-    Default Public Overrides ReadOnly Property Answers(ByVal Index As Integer) As TPAnswer
+    Public Overrides ReadOnly Property Answers(ByVal Index As Integer) As TPAnswer
         Get
             ' Out-of-range indexes give Nothing instead of throwing.
             If Index < 0 OrElse Index >= oAnswers.Count Then Return Nothing

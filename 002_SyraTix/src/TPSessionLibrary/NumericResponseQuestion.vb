@@ -67,7 +67,7 @@ Public Class NumericResponseQuestion
     ''' <summary>
     ''' Return eQuestionType.Numeric
     ''' </summary>
-    Public Overrides ReadOnly Property TPQuestionType() As SyraTix.Base.eQuestionType
+    Public Overrides ReadOnly Property TPQuestionType() As eQuestionType
         Get
             Return eQuestionType.Numeric
         End Get
@@ -300,7 +300,7 @@ Public Class NumericResponseQuestion
         If IsNumeric(Response.Response) Then
             ' A NoValue keyword type overrides the answer check: even an exact match gets state
             ' NoValue and 0 points.
-            If ScoringInfo.KeywordValueType = SyraTix.Base.eValueType.NoValue Then
+            If ScoringInfo.KeywordValueType = eValueType.NoValue Then
                 Response.State = ScoringInfo.KeywordValueType
                 Response.Points = 0
                 Return Response.Points
@@ -333,7 +333,7 @@ Public Class NumericResponseQuestion
                         Return Response.Points
                 End Select
         Else
-            If ScoringInfo.KeywordValueType = SyraTix.Base.eValueType.NoValue Then
+            If ScoringInfo.KeywordValueType = eValueType.NoValue Then
                 Response.State = ScoringInfo.KeywordValueType
                 Response.Points = 0
                 Return Response.Points

@@ -55,7 +55,7 @@ Namespace TPSessionLibrary
         Public Overrides ReadOnly Property IsGraded() As Boolean
             Get
                 ' Every value type except NoValue counts as graded.
-                Return ScoringInfo.KeywordValueType <> SyraTix.eValueType.NoValue
+                Return ScoringInfo.KeywordValueType <> eValueType.NoValue
             End Get
         End Property
 
@@ -170,7 +170,7 @@ Namespace TPSessionLibrary
 
 #Region "    Question Type    "
 
-        Public Overrides ReadOnly Property TPQuestionType() As SyraTix.eQuestionType
+        Public Overrides ReadOnly Property TPQuestionType() As eQuestionType
             Get
                 Return eQuestionType.FillBlank
             End Get
@@ -213,7 +213,7 @@ Namespace TPSessionLibrary
             Asked = True
             ' Leading zeros are stripped so the same device matches whether or not its ID is
             ' padded.
-            DeviceID = SyraTix.Common.LTrimZeros(DeviceID)
+            DeviceID = Common.LTrimZeros(DeviceID)
             Dim oNewResponse As TPResponse
             ' A device keeps one response per question, and a new one overwrites the old. The
             ' participant holds this same object, so its copy changes too.
@@ -236,7 +236,7 @@ Namespace TPSessionLibrary
                 End If
                 ''create a response object
                 oNewResponse = New TPResponse
-                oNewResponse.Participant = Parent.ParticipantList.oParticipants(DeviceID)
+                oNewResponse.Participant = Parent.ParticipantList.Participants(DeviceID)
                 'Hooks it up to the question
                 oNewResponse.Question = Me
                 oNewResponse.Response = Response
@@ -353,8 +353,8 @@ Namespace TPSessionLibrary
         '''</summary>
         Protected Sub FixResults(ByVal oResults As TPResults)
             Dim iItemsLeft As Integer
-            Dim iNumberOfResults As Integer = TPAllSettings.TPAppSettings.GeneralSettings.NumberOfResults
-            iItemsLeft = CInt(TPAllSettings.TPAppSettings.GeneralSettings.IncludeOtherResults)
+            Dim iNumberOfResults As Integer = TPSettings.TPAllSettings.TPAppSettings.GeneralSettings.NumberOfResults
+            iItemsLeft = CInt(TPSettings.TPAllSettings.TPAppSettings.GeneralSettings.IncludeOtherResults)
             Dim sortedlist As New SortedList(Of String, TPResult)
             'Sort the results by count, then name in a sorted list
             Dim oResult As TPResult

@@ -395,9 +395,15 @@ Namespace TPSessionLibrary
         ''' <param name="Key">Key of the question to be searched</param>
         ''' <value></value>
         ''' <remarks></remarks>
-        Default ReadOnly Property Responses(ByVal Key As Integer) As TPResponse
+        ReadOnly Property Responses(ByVal Key As Integer) As TPResponse
             Get
                 If oResponses.ContainsKey(Key) Then Return oResponses(Key) Else Return Nothing
+            End Get
+        End Property
+
+        Default ReadOnly Property Item(ByVal Key As Integer) As TPResponse
+            Get
+                Return Responses(Key)
             End Get
         End Property
 
@@ -407,6 +413,15 @@ Namespace TPSessionLibrary
         ''' <value></value>
         ''' <remarks></remarks>
         ReadOnly Property ResponseCount() As Integer
+            Get
+                Return Me.oResponses.Count
+            End Get
+        End Property
+
+        ''' <summary>
+        ''' Number of questions the participant has answered
+        ''' </summary>
+        ReadOnly Property AnswerCount() As Integer
             Get
                 Return Me.oResponses.Count
             End Get

@@ -413,7 +413,7 @@ Namespace TPSessionLibrary
         ''' <value>TPResponse</value>
         ''' <returns>TPResponse if valid, null if not</returns>
         ''' <remarks></remarks>
-        Default Public ReadOnly Property Responses(ByVal Index As Integer) As TPResponse
+        Public ReadOnly Property Responses(ByVal Index As Integer) As TPResponse
             Get
                 ' Out-of-range indexes, including negative ones, give Nothing rather than an
                 ' exception.
@@ -431,7 +431,7 @@ Namespace TPSessionLibrary
         ''' <value>TPResponse</value>
         ''' <returns>TPResponse if valid, null if not</returns>
         ''' <remarks></remarks>
-        Default Public ReadOnly Property Responses(ByVal DeviceID As String) As TPResponse
+        Public ReadOnly Property Responses(ByVal DeviceID As String) As TPResponse
             Get
                 ' Only exact key matches are found. Anonymous questions are keyed by number, not
                 ' by device ID.

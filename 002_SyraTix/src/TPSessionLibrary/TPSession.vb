@@ -983,6 +983,7 @@ Public Class TPSession
         Next
         ' Runs only after every question has been loaded.
         ParticipantList.Fix2006()
+        Return True
     End Function
 
     ''' <summary>
@@ -1119,7 +1120,7 @@ Public Class TPSession
                 ParticipantList.oUnassignedAnonymous.Add(H)
             Next
         End If
-
+        Return True
     End Function
 #End Region
 
@@ -1141,6 +1142,11 @@ Public Class TPSession
             Else
                 Return Nothing
             End If
+        End Get
+    End Property
+    Default Public ReadOnly Property Item(ByVal Index As Integer) As TPQuestion
+        Get
+            Return Questions(Index)
         End Get
     End Property
     Public ReadOnly Property QuestionCount() As Integer
