@@ -48,6 +48,7 @@ Namespace Global.Chilkat
         End Function
 
         Public Function WriteZipAndClose() As Boolean
+            File.Delete(sZipPath)
             Using oArchive As ZipArchive = ZipFile.Open(sZipPath, ZipArchiveMode.Create)
                 For Each oEntry As ZipEntry In oEntries
                     oArchive.CreateEntryFromFile(oEntry.sSourceFile, oEntry.FileName)
