@@ -1,7 +1,7 @@
 Public Class StandardsSelection
     Inherits TPForm
 
-    Public m_sStandardsURL As String = "http://standards.example/standardsdownload.asmx"
+    Public m_sStandardsURL As String = My.Settings.SyraTix_WSStandards_StandardsDownload
 
     Public Sub New()
 
