@@ -17,11 +17,33 @@ Public Module ControlModule
     ''' <summary>
     ''' The results chart window, while one is open.
     ''' </summary>
-    Public oResultsForm As Form
+    Public oResultsForm As frmCharts
+    Public m_ofrmPresentation As frmPresentation
+    ''' <summary>
+    ''' The question editor while it is open.
+    ''' </summary>
+    Public m_ofrmQuestionEditor As Form
+    ''' <summary>
+    ''' Set once the countdown timer has been shown for the question being polled.
+    ''' </summary>
+    Public m_bCountdownPreviouslyViewed As Boolean
     ''' <summary>
     ''' The session being polled.
     ''' </summary>
     Public m_oSession As TPSessionLibrary.TPSession
+    ''' <summary>
+    ''' The open question list, or Nothing.
+    ''' </summary>
+    Public m_oTest As TPSessionLibrary.TPSession
+
+    ''' <summary>
+    ''' The showbar: the default instance of frmMain.
+    ''' </summary>
+    Public ReadOnly Property m_ofrmMain() As frmMain
+        Get
+            Return frmMain
+        End Get
+    End Property
 
     Public ReadOnly Property m_oSettings() As TPSettings.TPApplicationSettings
         Get

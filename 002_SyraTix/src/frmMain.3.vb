@@ -105,7 +105,7 @@ Partial Public Class frmMain
         ContinueSession()
     End Sub
 
-    Private Sub frmMain_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs)
+    Private Sub frmMain_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' Polling is ended before the unsaved-data check, so that check sees a finished question.
         If ResponseDevices.IsPolling Then EndPolling(True)
 
@@ -212,7 +212,7 @@ Partial Public Class frmMain
 
         'Don't try to display form if we're viewing a previous question or previous folder.
         If m_oSession.CurrentQuestion Is Nothing Then
-            If oResultsForm Is Nothing OrElse oResultsForm.IsDisposed Then oResultsForm = New frmResults
+            If oResultsForm Is Nothing OrElse oResultsForm.IsDisposed Then oResultsForm = New frmCharts
             oResultsForm.Visible = b_ShowCharts
             Exit Sub
         End If
@@ -252,7 +252,7 @@ Partial Public Class frmMain
             DisplayWarning(Globalization.TPLanguage.DISPLAYTEXT("NetworkNotAvailable"), MsgBoxStyle.OkOnly, "DraleZa AnyWhere")
         Else
             mnuMain.Enabled = False 'Disable menu to prevent duplicate windows
-            ResponseDevices.ShowResponseWare()
+            'ResponseDevices.ShowResponseWare()
             mnuMain.Enabled = True
         End If
     End Sub
@@ -467,7 +467,7 @@ Partial Public Class frmMain
         End If
     End Sub
 
-    Private Sub frmMain_Resize(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub frmMain_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         'Parent form has been resized (cascade re-positioning)
         btnPoll.Refresh()
 
@@ -687,12 +687,12 @@ Partial Public Class frmMain
     End Sub
 
 
-    Private Sub frmMain_RegionChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub frmMain_RegionChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.RegionChanged
 
 
     End Sub
 
-    Private Sub frmMain_ResizeEnd(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub frmMain_ResizeEnd(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.ResizeEnd
         Me.Focus()
     End Sub
 
@@ -712,17 +712,17 @@ Partial Public Class frmMain
         Me.WindowState = FormWindowState.Minimized
     End Sub
 
-    Private Sub frmMain_MouseEnter(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub frmMain_MouseEnter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.MouseEnter
 
 
     End Sub
 
-    Private Sub frmMain_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub frmMain_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.MouseLeave
 
 
     End Sub
 
-    Private Sub MainForm_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub MainForm_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseDown
 
         ' Check if the mouse click is within the title bar area.
         FormDrag = e.Button = Windows.Forms.MouseButtons.Left AndAlso _
@@ -768,7 +768,7 @@ Partial Public Class frmMain
         Me.OnMouseUp(e)
     End Sub
 
-    Private Sub MainForm_MouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub MainForm_MouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseUp
         FormDrag = False
         Me.Invalidate()
     End Sub
@@ -812,7 +812,7 @@ Partial Public Class frmMain
 
 
 
-    Private Sub frmMain_Deactivate(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub frmMain_Deactivate(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Deactivate
         'pop to front if registration dialog is active. 
         If TopMost <> Me.CanFocus Then
             TopMost = Me.CanFocus

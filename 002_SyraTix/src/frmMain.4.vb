@@ -73,7 +73,7 @@ Partial Public Class frmMain
 
 #Region " Form Events "
 
-    Private Sub frmMain_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub frmMain_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         ' Key handling is delegated entirely to m_oKeyStrokes.
         m_oKeyStrokes.HandleKeyDown(e)
     End Sub
@@ -564,7 +564,7 @@ Partial Public Class frmMain
                 Else
 
                     If (oResultsForm Is Nothing OrElse oResultsForm.IsDisposed) Then
-                        oResultsForm = New frmResults(m_oSession.CurrentQuestion)
+                        oResultsForm = New frmCharts(m_oSession.CurrentQuestion)
                     End If
                     oResultsForm.UpdateData(m_oSession.CurrentQuestion)
                     oResultsForm.Show()

@@ -10,7 +10,7 @@ Public Class TPSession
     Friend oQuestions As New List(Of TPQuestion)
     Private iNewQuestionCount As Integer = 0
 
-    Public ParticipantList As New TPParticipantList
+    Public Property ParticipantList As New TPParticipantList
     Friend Key As Long = 0
     ''' <summary>
     ''' Reset at each Load and raised once for each question not kept. LoadQuestionList leaves it

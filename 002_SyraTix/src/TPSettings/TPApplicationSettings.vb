@@ -73,7 +73,7 @@ Public Class TPApplicationSettings
     Public m_sChartInfo As New ChartInfo
 
     Public Language As LanguageType
-    Public FileLocation As String
+    Public Property FileLocation As String
     Public CSVFormat As CSVSaveFormat
     Public CountdownTime As Integer
     Public ShowBalloonTip As Boolean

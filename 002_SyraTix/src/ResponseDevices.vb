@@ -1,0 +1,197 @@
+Imports SyraTix.TPSessionLibrary
+Imports SyraTix.TPResponseSources
+
+''' <summary>
+''' Polling. While a poll is open each keypad press goes to its target: the current question of the
+''' session, or a TPPollingObject. A press whose keys start with "?" is feedback, the text after the
+''' "?" its message; feedback is taken whether or not a poll is open.
+''' </summary>
+Public Module ResponseDevices
+
+    Private WithEvents oSource As TPResponseSource
+    Private oPollingObject As TPPollingObject
+    Private bPolling As Boolean = False
+    Private bFreshData As Boolean = False
+
+    ''' <summary>
+    ''' The receivers are looked for on first use, on the thread that uses them first: the user
+    ''' interface's.
+    ''' </summary>
+    Private ReadOnly Property Source() As TPResponseSource
+        Get
+            If oSource Is Nothing Then oSource = New TPResponseSource
+            Return oSource
+        End Get
+    End Property
+
+    Public ReadOnly Property ChannelManager() As TPChannelManager
+        Get
+            Return Source.ChannelManager
+        End Get
+    End Property
+
+    Public ReadOnly Property IsPolling() As Boolean
+        Get
+            Return bPolling
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' True once the question polled last has taken a response.
+    ''' </summary>
+    Public ReadOnly Property HasFreshData() As Boolean
+        Get
+            Return bFreshData
+        End Get
+    End Property
+
+    Public ReadOnly Property HasNetworkConnection() As Boolean
+        Get
+            Return Net.NetworkInformation.NetworkInterface.GetIsNetworkAvailable()
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Only IR receivers are present.
+    ''' </summary>
+    Public ReadOnly Property UsingIR() As Boolean
+        Get
+            Return ChannelManager.RFReceivers.Count = 0 AndAlso ChannelManager.IRReceivers.Count > 0
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' No receiver is present.
+    ''' </summary>
+    Public ReadOnly Property Simulated() As Boolean
+        Get
+            Return ChannelManager.RFReceivers.Count = 0 AndAlso ChannelManager.IRReceivers.Count = 0
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' The channels of the RF receivers, such as "41, 46", or Nothing when there is none.
+    ''' </summary>
+    Public ReadOnly Property Channels() As String
+        Get
+            If ChannelManager.RFReceivers.Count = 0 Then Return Nothing
+            Return String.Join(", ", ChannelManager.RFReceivers.Select(Function(o) CStr(o.Channel)))
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' The session ID that web devices join with, or Nothing while none is connected.
+    ''' </summary>
+    Public ReadOnly Property Session() As String
+        Get
+            Return Nothing
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' What the connection window shows: the session and the channels.
+    ''' </summary>
+    Public ReadOnly Property LoginInfo() As String
+        Get
+            Return Trim(Session & " " & Channels)
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Opens a poll whose presses go to oTarget, or to the session's current question when oTarget
+    ''' is Nothing.
+    ''' </summary>
+    Public Sub StartPolling(ByVal oTarget As TPPollingObject)
+        If Source Is Nothing Then Return
+        oPollingObject = oTarget
+        bFreshData = False
+        bPolling = True
+    End Sub
+
+    Public Sub EndPolling()
+        bPolling = False
+        oPollingObject = Nothing
+    End Sub
+
+    ''' <summary>
+    ''' Polls the question of the question list that the showbar shows.
+    ''' </summary>
+    Public Sub PollQuestion()
+        If m_oTest Is Nothing OrElse TPQuestionInfo.QuestionInfo.Index = 0 Then Return
+        TPQuestionInfo.QuestionInfo.CurrentPolledQuestion = TPQuestionInfo.QuestionInfo.Index - 1
+        m_oSession.CopyQuestion(m_oTest(TPQuestionInfo.QuestionInfo.Index - 1))
+        StartPolling(Nothing)
+    End Sub
+
+    ''' <summary>
+    ''' Adds a multiple choice question with iAnswers answers, named by their keys, and polls it.
+    ''' </summary>
+    Public Sub PollMultiChoiceQuestion(ByVal iAnswers As Integer)
+        Dim saAnswers(iAnswers - 1) As String
+        For i As Integer = 0 To iAnswers - 1
+            saAnswers(i) = TPQuestion.kVALID.Substring(i + 1, 1)
+        Next
+        PollMultiChoiceQuestion(Globalization.TPLanguage.DISPLAYTEXT("Question") & " " & (m_oSession.QuestionCount + 1), saAnswers)
+    End Sub
+
+    Public Sub PollMultiChoiceQuestion(ByVal sTitle As String, ByVal saAnswers() As String)
+        Dim oQuestion As TPQuestion = m_oSession.AddSingleQuestion()
+        oQuestion.Text = sTitle
+        oQuestion.SetAnswers(saAnswers)
+        StartPolling(Nothing)
+    End Sub
+
+    Public Sub PollShortAnswerQuestion()
+        m_oSession.AddFillBlankQuestion().Text = Globalization.TPLanguage.DISPLAYTEXT("FIBQues")
+        StartPolling(Nothing)
+    End Sub
+
+    Public Sub PollNumericResponseQuestion()
+        m_oSession.AddNumericResponseQuestion().Text = Globalization.TPLanguage.DISPLAYTEXT("NumericResponse")
+        StartPolling(Nothing)
+    End Sub
+
+    ''' <summary>
+    ''' Opens the poll of the current question again; its responses are kept.
+    ''' </summary>
+    Public Sub RePoll()
+        If m_oSession.CurrentQuestion IsNot Nothing Then StartPolling(Nothing)
+    End Sub
+
+    ''' <summary>
+    ''' A new session: any poll ends.
+    ''' </summary>
+    Public Sub ResetSession()
+        EndPolling()
+        bFreshData = False
+    End Sub
+
+    ''' <summary>
+    ''' Results, messages and the web connection are for web devices (ResponseWare); keypads show
+    ''' none of them.
+    ''' </summary>
+    Public Sub ShowResults(ByVal oResults As TPResults)
+    End Sub
+
+    Public Sub SendSessionMessage(ByVal sMessage As String)
+    End Sub
+
+    Public Sub SendDeviceMessage(ByVal sDeviceID As String, ByVal sMessage As String)
+    End Sub
+
+    Private Sub oSource_Response(ByVal Source As String, ByVal DeviceID As String, ByVal Keys As String) Handles oSource.Response
+        If Keys.StartsWith("?") Then
+            If bPolling AndAlso oPollingObject IsNot Nothing Then
+                oPollingObject.Feedback(Source, DeviceID, Keys.Substring(1))
+            ElseIf m_oSession IsNot Nothing Then
+                m_oSession.AddFeedback(DeviceID, Keys.Substring(1), Now)
+                FeedbackForm.FeedbackForm.AddFeedback(DeviceID, "", Keys.Substring(1))
+            End If
+        ElseIf bPolling AndAlso oPollingObject IsNot Nothing Then
+            oPollingObject.Response(Source, DeviceID, Keys)
+        ElseIf bPolling AndAlso m_oSession.CurrentQuestion IsNot Nothing Then
+            If m_oSession.CurrentQuestion.AddResponse(DeviceID, Keys, Now) IsNot Nothing Then bFreshData = True
+        End If
+    End Sub
+
+End Module

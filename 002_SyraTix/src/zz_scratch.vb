@@ -1,0 +1,58 @@
+' THROWAWAY placeholders for types that other developers are writing in parallel; each is deleted
+' when its real type is merged. This file must be gone before the work lands on main.
+Public Class frmParticipantListEditor
+    Inherits Form
+    Public Enum TTProducts
+        None
+    End Enum
+    Public Sub New(a As Object, b As String, c As TTProducts)
+    End Sub
+    Public Edited As Boolean
+    Public FileName As String
+    Public Function ReturnParticipantListObject() As Object
+        Return Nothing
+    End Function
+End Class
+Public Class frmDelPList
+    Inherits Form
+End Class
+Public Class frmSessionViewer
+    Inherits Form
+End Class
+Public Class TPReportsForm2
+    Inherits Form
+End Class
+Public Module TPReports
+    Public Function ReplaceSpecialCharacters(s As String) As String
+        Return s
+    End Function
+End Module
+Public Class frmQuestionEditor
+    Inherits Form
+    Public Shared Sub ShowForm(b As Boolean)
+    End Sub
+End Class
+Namespace LMSForm
+    Public Module TPLMS
+        Public Sub DisplayForm(s As String)
+        End Sub
+    End Module
+End Namespace
+Public Module OverlayForm
+    Public Sub ShowOverlay(s As String)
+    End Sub
+End Module
+Namespace AboutForm
+    Public Class AboutForm
+        Public Shared Sub Display()
+        End Sub
+    End Class
+End Namespace
+Partial Class frmCharts
+    Public Sub New()
+        InitializeComponent()
+    End Sub
+    Public Sub New(q As Object)
+        InitializeComponent()
+    End Sub
+End Class
