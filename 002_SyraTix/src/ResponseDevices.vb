@@ -106,12 +106,21 @@ Public Module ResponseDevices
         oPollingObject = oTarget
         bFreshData = False
         bPolling = True
+        If Showbar() IsNot Nothing Then Showbar.UpdatePollingStatus()
     End Sub
 
     Public Sub EndPolling()
         bPolling = False
         oPollingObject = Nothing
+        If Showbar() IsNot Nothing Then Showbar.UpdatePollingStatus()
     End Sub
+
+    ''' <summary>
+    ''' The showbar, while it is open.
+    ''' </summary>
+    Private Function Showbar() As frmMain
+        Return Application.OpenForms.OfType(Of frmMain)().FirstOrDefault()
+    End Function
 
     ''' <summary>
     ''' Polls the question of the question list that the showbar shows.
@@ -186,11 +195,16 @@ Public Module ResponseDevices
             ElseIf m_oSession IsNot Nothing Then
                 m_oSession.AddFeedback(DeviceID, Keys.Substring(1), Now)
                 FeedbackForm.FeedbackForm.AddFeedback(DeviceID, "", Keys.Substring(1))
+                If Showbar() IsNot Nothing Then Showbar.lblFeedback.Text = m_oSession.UserSubmittedFeedbackCount.ToString
             End If
         ElseIf bPolling AndAlso oPollingObject IsNot Nothing Then
             oPollingObject.Response(Source, DeviceID, Keys)
         ElseIf bPolling AndAlso m_oSession.CurrentQuestion IsNot Nothing Then
-            If m_oSession.CurrentQuestion.AddResponse(DeviceID, Keys, Now) IsNot Nothing Then bFreshData = True
+            Dim oResponse As TPResponse = m_oSession.CurrentQuestion.AddResponse(DeviceID, Keys, Now)
+            If oResponse IsNot Nothing Then
+                bFreshData = True
+                If Showbar() IsNot Nothing Then Showbar.ShowResponse(oResponse)
+            End If
         End If
     End Sub
 

@@ -799,7 +799,7 @@ Partial Public Class frmMain
         reg = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Control Panel\\Mouse", True)
         ' The value is returned in milliseconds, as stored in the registry, for example "500"
         ' gives 500.
-        value = reg.GetValue("DoubleClickSpeed")
+        value = If(reg?.GetValue("DoubleClickSpeed"), SystemInformation.DoubleClickTime)
         Return CDbl(value)
     End Function
 

@@ -97,7 +97,7 @@ Partial Public Class frmMain
         lSize = 50
 
         'Call the Win API function
-        lR = Me.GetUserName(sBuff, lSize)
+        sBuff = Environment.UserName & Chr(0)
         'Strip away unused buffer and show what's left
         GetUserName = sBuff.Substring(0, sBuff.IndexOf(Chr(0)))
     End Function

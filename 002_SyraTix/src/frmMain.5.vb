@@ -30,7 +30,7 @@ Partial Public Class frmMain
     ''' </summary>
     Private Sub Initialize()
         tpStyle = TPStyle.GetInstance
-        IconClickSpan = TimeSpan.FromMilliseconds(SystemInformation.DoubleClickTime)
+        IconClickSpan = TimeSpan.FromMilliseconds(GetMouseDoubleClickSpeed())
         VerifySettingsFile()
         TPFileCheck.InitializeDirectories(TPSettings.TPAllSettings.TPAppSettings.ApplicationSettings.FileLocation)
         SetFormText()
@@ -63,6 +63,16 @@ Partial Public Class frmMain
     Private Sub ParticipantListChanged()
         If m_oGrid IsNot Nothing AndAlso Not m_oGrid.IsDisposed Then m_oGrid.LoadParticipants(m_oSession.ParticipantList)
         UpdatePollingStatus()
+    End Sub
+
+    ''' <summary>
+    ''' A press that the question being polled took: the count, the response grid and the chart
+    ''' follow it.
+    ''' </summary>
+    Friend Sub ShowResponse(ByVal oResponse As TPResponse)
+        lblResponses.Text = m_oSession.CurrentQuestion.ResponseCount.ToString
+        If m_oGrid IsNot Nothing AndAlso Not m_oGrid.IsDisposed Then m_oGrid.Toggle(oResponse.Participant.DeviceID, oResponse.Response)
+        UpdateChartFlag = True
     End Sub
 
     ''' <summary>
