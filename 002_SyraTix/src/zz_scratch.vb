@@ -16,17 +16,6 @@ End Class
 Public Class frmDelPList
     Inherits Form
 End Class
-Public Class frmSessionViewer
-    Inherits Form
-End Class
-Public Class TPReportsForm2
-    Inherits Form
-End Class
-Public Module TPReports
-    Public Function ReplaceSpecialCharacters(s As String) As String
-        Return s
-    End Function
-End Module
 Public Class frmQuestionEditor
     Inherits Form
     Public Shared Sub ShowForm(b As Boolean)

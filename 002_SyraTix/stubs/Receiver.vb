@@ -103,10 +103,8 @@ Public Class RIDevice
                     Using oStream As New IO.FileStream(oPath, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.ReadWrite Or IO.FileShare.Delete)
                         If oStream.Length < lPosition Then lPosition = 0
                         oStream.Position = lPosition
-                        Using oReader As New IO.StreamReader(oStream)
-                            sPending &= oReader.ReadToEnd()
-                        End Using
-                        lPosition = oStream.Length
+                        sPending &= New IO.StreamReader(oStream).ReadToEnd()
+                        lPosition = oStream.Position
                     End Using
                     Dim iEnd As Integer = sPending.IndexOf(vbLf)
                     Do While iEnd >= 0
