@@ -32,12 +32,6 @@ Public Class frmQuestionEditor
     Public Shared Sub ShowForm(b As Boolean)
     End Sub
 End Class
-Namespace LMSForm
-    Public Module TPLMS
-        Public Sub DisplayForm(s As String)
-        End Sub
-    End Module
-End Namespace
 Public Module OverlayForm
     Public Sub ShowOverlay(s As String)
     End Sub

@@ -507,7 +507,7 @@ Public Class TPLanguage
         AddLanguageEntry("LMSServices-UnableGetInst", "Unable to get institutions.", True)
         AddLanguageEntry("LMSServices-UnableGetCourses", "Unable to get courses.", True)
         AddLanguageEntry("LMSServices-UnableLogin", "Unable to login. Please verify the server name and username/password.", True)
-        AddLanguageEntry("LMSServices-UncableToImport", "Unable to import roster.", True)
+        AddLanguageEntry("LMSServices-UnableToImport", "Unable to import roster.", True)
         AddLanguageEntry("LMSServices-UnableTGetExistingGradeEntries", "Unable to get existing grade entries.", True)
         AddLanguageEntry("LMSServices-UnableToGetParticipantList", "Unable to upload grades.", True)
         AddLanguageEntry("LMSServices-UnableCreateGradeEntry", "Unable to create gradebook column.", True)

@@ -274,6 +274,9 @@ Namespace PMGradeWS
     End Class
     
     '''<remarks/>
+    Public Delegate Sub GetTestAttributesCompletedEventHandler(ByVal sender As Object, ByVal e As GetTestAttributesCompletedEventArgs)
+    
+    '''<remarks/>
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.3053"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.ComponentModel.DesignerCategoryAttribute("code")>  _
@@ -299,6 +302,9 @@ Namespace PMGradeWS
     End Class
     
     '''<remarks/>
+    Public Delegate Sub AddStudentTestResultsCompletedEventHandler(ByVal sender As Object, ByVal e As AddStudentTestResultsCompletedEventArgs)
+    
+    '''<remarks/>
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.3053"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.ComponentModel.DesignerCategoryAttribute("code")>  _
@@ -321,6 +327,9 @@ Namespace PMGradeWS
             End Get
         End Property
     End Class
+    
+    '''<remarks/>
+    Public Delegate Sub GetTestExistanceCompletedEventHandler(ByVal sender As Object, ByVal e As GetTestExistanceCompletedEventArgs)
     
     '''<remarks/>
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.3053"),  _

@@ -259,6 +259,9 @@ Namespace PMLoginWS
     End Class
     
     '''<remarks/>
+    Public Delegate Sub EchoStringCompletedEventHandler(ByVal sender As Object, ByVal e As EchoStringCompletedEventArgs)
+    
+    '''<remarks/>
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.3053"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.ComponentModel.DesignerCategoryAttribute("code")>  _
@@ -284,6 +287,9 @@ Namespace PMLoginWS
     End Class
     
     '''<remarks/>
+    Public Delegate Sub GetAuthenticationCompletedEventHandler(ByVal sender As Object, ByVal e As GetAuthenticationCompletedEventArgs)
+    
+    '''<remarks/>
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.3053"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.ComponentModel.DesignerCategoryAttribute("code")>  _
@@ -307,6 +313,9 @@ Namespace PMLoginWS
             End Get
         End Property
     End Class
+    
+    '''<remarks/>
+    Public Delegate Sub SetRemoveSessionCompletedEventHandler(ByVal sender As Object, ByVal e As SetRemoveSessionCompletedEventArgs)
     
     '''<remarks/>
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.3053"),  _

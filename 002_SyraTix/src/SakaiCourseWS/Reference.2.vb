@@ -11,6 +11,9 @@ Imports System.Xml.Serialization
 Namespace SakaiCourseWS
     
     '''<remarks/>
+    Public Delegate Sub getClassRosterCompletedEventHandler(ByVal sender As Object, ByVal e As getClassRosterCompletedEventArgs)
+    
+    '''<remarks/>
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.3053"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.ComponentModel.DesignerCategoryAttribute("code")>  _
@@ -289,6 +292,9 @@ Namespace SakaiFunctionalCapabilitiesWS
     End Class
     
     '''<remarks/>
+    Public Delegate Sub getFunctionalCapabilitiesCompletedEventHandler(ByVal sender As Object, ByVal e As getFunctionalCapabilitiesCompletedEventArgs)
+    
+    '''<remarks/>
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.3053"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.ComponentModel.DesignerCategoryAttribute("code")>  _
@@ -318,6 +324,9 @@ Namespace SakaiFunctionalCapabilitiesWS
     End Class
     
     '''<remarks/>
+    Public Delegate Sub getAlternateLoginUrlCompletedEventHandler(ByVal sender As Object, ByVal e As getAlternateLoginUrlCompletedEventArgs)
+    
+    '''<remarks/>
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.3053"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.ComponentModel.DesignerCategoryAttribute("code")>  _
@@ -339,6 +348,9 @@ Namespace SakaiFunctionalCapabilitiesWS
             End Get
         End Property
     End Class
+    
+    '''<remarks/>
+    Public Delegate Sub getAlternateLogoutUrlCompletedEventHandler(ByVal sender As Object, ByVal e As getAlternateLogoutUrlCompletedEventArgs)
     
     '''<remarks/>
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.3053"),  _

@@ -310,6 +310,9 @@ Namespace SakaiCourseWS
         End Property
     End Class
 
+    '''<remarks/>
+    Public Delegate Sub getTaughtCoursesCompletedEventHandler(ByVal sender As Object, ByVal e As getTaughtCoursesCompletedEventArgs)
+    
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.3053"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.ComponentModel.DesignerCategoryAttribute("code")>  _

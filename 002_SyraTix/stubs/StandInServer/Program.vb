@@ -131,3 +131,41 @@ Public MustInherit Class Service
     End Function
 
 End Class
+
+''' <summary>
+''' RPC/encoded SOAP as the proxies send and read it: parameters are the request element's
+''' children in order (an array or other reference is an href to a multiRef element of the
+''' Body), and the answer is one &lt;operationResponse&gt; holding the typed result.
+''' </summary>
+Public Module Rpc
+
+    Public Function RpcParameters(ByVal oRequest As XmlElement) As List(Of XmlElement)
+        Dim oParams As New List(Of XmlElement)
+        For Each oParam As XmlElement In oRequest.ChildNodes.OfType(Of XmlElement)()
+            Dim sHref As String = oParam.GetAttribute("href")
+            If sHref.StartsWith("#") Then
+                oParam = oRequest.ParentNode.ChildNodes.OfType(Of XmlElement)().First(Function(e) e.GetAttribute("id") = sHref.Substring(1))
+            End If
+            oParams.Add(oParam)
+        Next
+        Return oParams
+    End Function
+
+    Public Sub WriteRpcResult(ByVal oWriter As XmlWriter, ByVal sOperation As String, ByVal sNamespace As String, ByVal sResult As String)
+        oWriter.WriteStartElement("tns", sOperation & "Response", sNamespace)
+        oWriter.WriteAttributeString("soap", "encodingStyle", SoapNamespace, "http://schemas.xmlsoap.org/soap/encoding/")
+        oWriter.WriteStartElement(sOperation & "Return")
+        oWriter.WriteAttributeString("xsi", "type", "http://www.w3.org/2001/XMLSchema-instance", "xsd:string")
+        oWriter.WriteAttributeString("xmlns", "xsd", Nothing, "http://www.w3.org/2001/XMLSchema")
+        oWriter.WriteString(sResult)
+        oWriter.WriteEndElement()
+        oWriter.WriteEndElement()
+    End Sub
+
+    ''' <summary>A text as an XPath string literal.</summary>
+    Public Function Quote(ByVal s As String) As String
+        If Not s.Contains("'") Then Return "'" & s & "'"
+        Return "concat('" & s.Replace("'", "',""'"",'") & "')"
+    End Function
+
+End Module

@@ -89,7 +89,7 @@ Namespace LMS.Services.Blackboard
                 Dim bbCourseElm As XmlNode = elm.SelectSingleNode("BB_Course")
                 If (Not (bbCourseElm Is Nothing)) Then
                     If (Not (bbCourseElm.Attributes.GetNamedItem("role") Is Nothing)) Then
-                        bbStudent.Role = bbCourseElm.Attributes.Item("role").Value
+                        bbStudent.Role = bbCourseElm.Attributes.GetNamedItem("role").Value
                     End If
                 End If
 

@@ -157,7 +157,7 @@ Namespace LMS.Services.PerformanceMatters
             Return getFilteredGradebookDescriptors(lmsType, institution, course)
         End Function
 
-        Public Function getFilteredGradebookDescriptors(ByVal lmsType As SyraTix.LMS.API.ILMSDescriptor, ByVal institution As SyraTix.LMS.API.ILMSInstitution, ByVal course As SyraTix.LMS.API.ILMSCourse, Optional ByVal gradeIds As List(Of String) = Nothing, Optional ByVal subjectId As String = Nothing) As List(Of SyraTix.LMS.API.ILMSGradebookDescriptor) Implements SyraTix.LMS.API.ILMSServiceAdapter.getFilteredGradebookDescriptors
+        Public Function getFilteredGradebookDescriptors(ByVal lmsType As SyraTix.LMS.API.ILMSDescriptor, ByVal institution As SyraTix.LMS.API.ILMSInstitution, ByVal course As SyraTix.LMS.API.ILMSCourse, Optional ByVal gradeIds As List(Of String) = Nothing, Optional ByVal subjectId As String = Nothing) As List(Of SyraTix.LMS.API.ILMSGradebookDescriptor)
 
             Dim useGradeSubject As Boolean = True
             ' Grade and subject filtering applies only when at least one grade id and a subject id

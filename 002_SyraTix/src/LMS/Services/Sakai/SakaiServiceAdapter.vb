@@ -127,7 +127,7 @@ Public Class SakaiServiceAdapter
         Return helper.createParticipantList(students)
     End Function
 
-    Public Function addGrades(lmsType As ILMSDescriptor, lmsInstitution As ILMSInstitution, lmsCourse As ILMSCourse, session As SyraTix.TPSessionLibrary.TPSession, gradebookInfo As LMSGradebookDescriptor, overrideExisting As Boolean, ignoreNonResponders As Boolean) As Object
+    Public Function addGrades(lmsType As ILMSDescriptor, lmsInstitution As ILMSInstitution, lmsCourse As ILMSCourse, session As SyraTix.TPSessionLibrary.TPSession, gradebookInfo As LMSGradebookDescriptor, overrideExisting As Boolean, ignoreNonResponders As Boolean) As Object Implements ILMSServiceAdapter.addGrades
         host = lmsType.URL
         Dim user = helper.encrypt(lmsType.UserName)
         Dim pass = helper.encrypt(lmsType.Password)
@@ -190,7 +190,7 @@ Public Class SakaiServiceAdapter
         Return Me.addGrades(lmsType, lmsInstitution, lmsCourse, session, gradebookInfo, True, ignoreNonResponders)
     End Function
 
-    Public Function convertToStudentList(participantList As SyraTix.TPSessionLibrary.TPParticipantList, ignoreNonResponders As Boolean) As System.Collections.Generic.List(Of ILMSStudent) Implements ILMSServiceAdapter.convertToStudentList
+    Public Function convertToStudentList(participantList As SyraTix.TPSessionLibrary.TPParticipantList, ignoreNonResponders As Boolean) As System.Collections.Generic.List(Of ILMSStudent)
         Dim student As SakaiLMSStudent
         Dim firstName, lastName, deviceId, userId, loginId As String
         Dim studentList As New List(Of ILMSStudent)

@@ -167,7 +167,7 @@ Namespace LMS.Services.TTRoster
             Throw New LMSException("updateGrades is not supported", LMSException.Type.LMSGeneral)
         End Function
 
-        Public Function convertToStudentList(ByVal participantList As TPSessionLibrary.TPParticipantList, ByVal ignoreNonResponders As Boolean) As System.Collections.Generic.List(Of API.ILMSStudent) Implements API.ILMSServiceAdapter.convertToStudentList
+        Public Function convertToStudentList(ByVal participantList As TPSessionLibrary.TPParticipantList, ByVal ignoreNonResponders As Boolean) As System.Collections.Generic.List(Of API.ILMSStudent)
             Throw New LMSException("convertToMoodleStudenList is not supported", LMSException.Type.LMSGeneral)
         End Function
 

@@ -1,0 +1,94 @@
+Imports System.Net
+Imports System.Security.Cryptography
+Imports System.IO
+Imports System.Text
+Imports SyraTix.TPSessionLibrary
+Imports SyraTix.Globalization
+
+Namespace LMS.Common
+
+    Public Class LMSUtil
+        ''' <summary>
+        ''' True when the server at url answers at all; an HTTP error status still counts as an
+        ''' answer, only no connection does not.
+        ''' </summary>
+        Public Shared Function IsAlive(ByVal url As String) As Boolean
+            Try
+                Dim req As HttpWebRequest = WebRequest.Create(url)
+                req.Method = "GET"
+                req.Timeout = 15000
+                req.GetResponse().Close()
+                Return True
+            Catch wex As WebException
+                If wex.Response IsNot Nothing Then
+                    wex.Response.Close()
+                    Return True
+                End If
+                Return False
+            Catch ex As Exception
+                Return False
+            End Try
+        End Function
+    End Class
+
+    ''' <summary>
+    ''' The grade report e-mailed to one participant: each question with the participant's
+    ''' response and the correct answer(s), then the grade, points and number correct.
+    ''' </summary>
+    Public Class ReportHelper
+        Public Function createGradeReport(ByVal participant As TPParticipant, ByVal session As TPSession) As String
+            Dim sb As New StringBuilder
+            Dim iNumber As Integer = 0
+            Dim dMax As Double = 0
+            For Each q As TPQuestion In session.Questions
+                iNumber += 1
+                dMax += q.MaxPoints
+                sb.AppendLine(iNumber & ". " & q.Text)
+                Dim oResponse As TPResponse = q.Responses(participant.DeviceID)
+                sb.AppendLine(TPLanguage.DISPLAYTEXT("LMSServices-ReportUsersAnswers") & If(oResponse Is Nothing, "", AnswerText(q, oResponse.Response)))
+                Dim sCorrect As String = String.Join(", ", q.Answers.Where(Function(a) a.ValueType = eValueType.Correct).Select(Function(a) a.Text).ToArray())
+                If sCorrect <> "" Then sb.AppendLine(TPLanguage.DISPLAYTEXT("LMSServices-ReportCorrectAnswers") & " " & sCorrect)
+                sb.AppendLine()
+            Next
+            sb.AppendLine(TPLanguage.DISPLAYTEXT("LMSServices-ReportUserGrade", CStr(Math.Round(participant.PercentCorrect, 2))))
+            sb.AppendLine(TPLanguage.DISPLAYTEXT("LMSServices-ReportUserPoints", CStr(participant.CalculatePoints()), CStr(dMax)))
+            sb.AppendLine(TPLanguage.DISPLAYTEXT("LMSServices-ReportUserCorrect", CStr(participant.TotalCorrect), CStr(iNumber)))
+            Return sb.ToString()
+        End Function
+
+        ''' <summary>A response given by answer number reads as that answer's text.</summary>
+        Private Function AnswerText(ByVal q As TPQuestion, ByVal sResponse As String) As String
+            If IsNumeric(sResponse) AndAlso CInt(sResponse) >= 1 AndAlso CInt(sResponse) <= q.AnswerCount Then
+                Return q.Answers(CInt(sResponse) - 1).Text
+            End If
+            Return sResponse
+        End Function
+    End Class
+
+    ''' <summary>
+    ''' DES encryption of a text with the given key and IV, as Base64 of the encrypted UTF-8
+    ''' bytes (the string handling of DESEncryption).
+    ''' </summary>
+    Public Class KPAE
+        Private m_DES As New DESCryptoServiceProvider
+        Private m_key As Byte()
+        Private m_iv As Byte()
+
+        Public Sub New(ByVal key As Byte(), ByVal iv As Byte())
+            m_key = key
+            m_iv = iv
+        End Sub
+
+        Public Function Encrypt(ByVal s As String) As String
+            Dim input As Byte() = Encoding.UTF8.GetBytes(s)
+            Using memStream As New MemoryStream
+                Using cryptStream As New CryptoStream(memStream, m_DES.CreateEncryptor(m_key, m_iv), CryptoStreamMode.Write)
+                    cryptStream.Write(input, 0, input.Length)
+                    cryptStream.FlushFinalBlock()
+                    Return Convert.ToBase64String(memStream.ToArray())
+                End Using
+            End Using
+        End Function
+    End Class
+
+End Namespace
