@@ -1655,6 +1655,7 @@ Public Class TPLanguage
         'frmStandards
         AddLanguageEntry("Standards-msgOpenSess", "You must have a session loaded to add standards.")
         AddLanguageEntry("Standards-msgOpenQuesList", "You must have a question list loaded to add standards.")
+        AddLanguageEntry("Standards-MsgInvalidChars", "A filename cannot contain any of the following characters:")
         AddLanguageEntry("Standards-MsgFileBlank", "A filename cannot be blank.")
         AddLanguageEntry("Standards-FileTrunc", "The filename specified is too long.  The name will be truncated before the file is saved.")
         AddLanguageEntry("Standards-MsgSelCat", "You must select a category before you can perform this action.")
@@ -1665,6 +1666,7 @@ Public Class TPLanguage
         AddLanguageEntry("Standards-MsgModified", "has been modified, would you like to save it?")
         AddLanguageEntry("Standards-MsgDelCategory", "Deleting a category will delete all catagories and standards below it. Are you sure you want to continue?")
         AddLanguageEntry("Standards-InputNewStandList", "Enter a name for the new standards list:")
+        AddLanguageEntry("Standards-NewList", "New Standards List")
         AddLanguageEntry("Standards-MsgFileExists", "File name already exists; continuing will overwrite the existing standards file. Are you sure you want to continue?")
         AddLanguageEntry("Standards-InputEntNewCat", "Enter the new text for the category you selected:")
         AddLanguageEntry("Standards-InputEntNewStand", "Enter the new text for the standard you selected:")

@@ -408,8 +408,7 @@ Public Class TPSession
                     oQuestion.InnerText = i.Text
                     oSlide.AppendChild(oQuestion)
 
-                    ' For single-response slides, standards go under the slide element; numeric
-                    ' and fill-in-blank slides put them under the question element.
+                    ' Standards go under the slide element, where LoadQuestionList reads them.
                     oStandardsCounter = oSlides.CreateElement("standards")
                     oStandardsCounter.SetAttribute("count", i.Standards.Count)
                     oSlide.AppendChild(oStandardsCounter)
@@ -454,7 +453,7 @@ Public Class TPSession
 
                     oStandardsCounter = oSlides.CreateElement("standards")
                     oStandardsCounter.SetAttribute("count", i.Standards.Count)
-                    oQuestion.AppendChild(oStandardsCounter)
+                    oSlide.AppendChild(oStandardsCounter)
 
                     For Each o As TPStandard In i.Standards
                         oStandard = oSlides.CreateElement("standard")
@@ -535,7 +534,7 @@ Public Class TPSession
 
                     oStandardsCounter = oSlides.CreateElement("standards")
                     oStandardsCounter.SetAttribute("count", i.Standards.Count)
-                    oQuestion.AppendChild(oStandardsCounter)
+                    oSlide.AppendChild(oStandardsCounter)
                     For Each o As TPStandard In i.Standards
                         oStandard = oSlides.CreateElement("standard")
                         oStandard.SetAttribute("id", ShowGUID(o.GUID))

@@ -1,0 +1,174 @@
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports SyraTix
+Imports SyraTix.TPSessionLibrary
+
+' The question editor's jobs: a question list built in the editor and saved as .tpq, a custom
+' standards list assigned to a question; and the rules of its controls.
+Public Class QuestionEditorTests
+    Implements IDisposable
+
+    Private ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
+
+    Public Sub New()
+        Directory.CreateDirectory(Folder)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Directory.Delete(Folder, True)
+    End Sub
+
+    ''' <summary>Types text into a box and leaves it, as a user would.</summary>
+    Private Shared Sub Enter(oParent As Control, sName As String, sText As String)
+        Dim c As Control = oParent.Controls.Find(sName, True)(0)
+        c.Text = sText
+        GetType(Control).GetMethod("OnLostFocus", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
+    End Sub
+
+    Private Shared Function Rows(oParent As Control, sName As String) As String()
+        Dim oView As AnswerView = oParent.Controls.Find(sName, True)(0)
+        Return Enumerable.Range(0, oView.Items.Count).Select(Function(i) oView.Items(i).AnswerText).ToArray()
+    End Function
+
+    <Fact>
+    Public Sub AListBuiltInTheEditorSavesAsTpqAndLoadsBack()
+        Dim oSession As New TPSession With {.FileName = Folder & "\quiz.tpq"}
+        Using oEditor As New frmQuestionEditor(oSession)
+            oEditor.Show()
+            Dim oTools As ToolStrip = oEditor.Controls.Find("tsEditor", True)(0)
+            Dim oAdd As ToolStripDropDownButton = oTools.Items("btnAddQuestion")
+            oAdd.DropDownItems("mnuAddMC").PerformClick()
+            Enter(oEditor, "txtQuestion", "Capital of France?")
+            oAdd.DropDownItems("mnuAddNumeric").PerformClick()
+            Enter(oEditor, "txtQuestion", "2 + 2?")
+            Enter(oEditor, "txtAcceptableVal", "4")
+            oTools.Items("btnSave").PerformClick()
+            Assert.False(oSession.IsDirty)
+        End Using
+
+        Dim oDoc As New XmlDocument
+        oDoc.Load(Folder & "\quiz.tpq")
+        Dim oLoaded As TPSession = TPSession.LoadQuestionList(oDoc)
+        Assert.Equal({"Capital of France?", "2 + 2?"}, oLoaded.Questions.Select(Function(q) q.Text))
+        Assert.Equal(2, oLoaded(0).AnswerCount)
+        Assert.Equal(4.0, CType(oLoaded(1), NumericResponseQuestion).CorrectValue)
+    End Sub
+
+    <Fact>
+    Public Sub ACustomStandardsListIsCreatedAssignedToAQuestionAndSavedWithTheSession()
+        ControlModule.m_sStandardsDirectory = Folder & "\Standards"
+        Dim oSession As New TPSession
+        oSession.AddSingleQuestion().Text = "Half of 8?"
+        Dim oForm As New frmStandards(oSession, False)
+        ' Answers the input boxes and the save prompt the form raises.
+        Dim sInput As String = Nothing
+        Dim oAnswerer As New Timer With {.Interval = 50}
+        AddHandler oAnswerer.Tick, Sub()
+                                       For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                                           If f Is oForm Then Continue For
+                                           Dim oButton As IButtonControl = f.AcceptButton
+                                           For Each c As Control In f.Controls
+                                               If TypeOf c Is TextBox AndAlso sInput IsNot Nothing Then c.Text = sInput
+                                               If TypeOf c Is Button AndAlso c.Text.Replace("&", "") = "Yes" Then oButton = c
+                                           Next
+                                           If oButton IsNot Nothing Then oButton.PerformClick()
+                                       Next
+                                   End Sub
+        AddHandler oForm.Shown, Sub()
+                                    oAnswerer.Start()
+                                    Dim oTabs As TabControl = oForm.Controls.Find("tabStandardType", True)(0)
+                                    oTabs.SelectedIndex = 1
+                                    CType(oForm.Controls.Find("btnNew", True)(0), Button).PerformClick()
+                                    sInput = "Fractions"
+                                    CType(oForm.Controls.Find("btnAddStandard", True)(0), Button).PerformClick()
+                                    Dim oTree As TreeView = oForm.Controls.Find("tvwStans", True)(0)
+                                    oTree.SelectedNode = oTree.Nodes(0).Nodes(0)
+                                    GetType(Control).GetMethod("OnDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(oTree, {EventArgs.Empty})
+                                    CType(oForm.Controls.Find("btnDone", True)(0), Button).PerformClick()
+                                End Sub
+        oForm.ShowWizard()
+        oAnswerer.Stop()
+
+        Assert.Contains("<Standard>Fractions</Standard>", File.ReadAllText(Folder & "\Standards\" & Globalization.TPLanguage.DISPLAYTEXT("Standards-NewList") & ".tps"))
+        Dim oReloaded As New TPSession
+        Assert.True(oReloaded.Load(oSession.Save()))
+        Assert.Equal("Fractions", oReloaded(0).Standards.Single().Text)
+        Assert.Equal(Guid.Empty, oReloaded(0).Standards.Single().GUID)
+    End Sub
+
+    <Fact>
+    Public Sub DeletingRenumbersTheRestAndReorderingMovesTheQuestionInTheSession()
+        Dim oSession As New TPSession
+        For Each s As String In {"A", "B", "C"}
+            oSession.AddSingleQuestion().Text = s
+        Next
+        Using oForm As New Form
+            Dim oList As New TTQuestionList
+            oForm.Controls.Add(oList)
+            oForm.Show()
+            oList.Populate(oSession)
+            oList.DeleteQuestion(oSession(1))
+            Assert.Equal(3, oSession.QuestionCount)
+            oList.AllowDelete = True
+            oList.DeleteQuestion(oSession(1))
+            Dim oRows As ListView = oList.Controls.Find("lstViewQuestions", True)(0)
+            Assert.Equal({"1.", "A", "2.", "C"}, oRows.Items.Cast(Of ListViewItem).SelectMany(Function(r) {r.Text, r.SubItems(1).Text}))
+            Assert.Equal({"A", "C"}, oSession.Questions.Select(Function(q) q.Text))
+        End Using
+        oSession.AddSingleQuestion().Text = "D"
+        oSession.MoveQuestion(0, 1)
+        oSession.MoveQuestion(0, 5)
+        Assert.Equal({"A", "D", "C"}, oSession.Questions.Select(Function(q) q.Text))
+    End Sub
+
+    <Fact>
+    Public Sub NumericRangeBoxesKeepTheCorrectValueInsideTheRange()
+        Dim q As NumericResponseQuestion = New TPSession().AddNumericResponseQuestion()
+        q.ValueType = NumericResponseValueType.CorrectOnly
+        q.CorrectValue = 7
+        Using oForm As New Form
+            Dim oViewer As New TTQuestionViewer
+            oForm.Controls.Add(oViewer)
+            oForm.Show()
+            oViewer.SetQuestion(q)
+            Dim State = Function() (q.ValueType, q.CorrectValue, q.MinimumValue, q.MaximumValue)
+            Enter(oViewer, "txtMaxVal", "10")
+            Assert.Equal((NumericResponseValueType.CorrectAndRange, 7.0, 10.0, 10.0), State())
+            Enter(oViewer, "txtMinVal", "5")
+            Assert.Equal((NumericResponseValueType.CorrectAndRange, 7.0, 5.0, 10.0), State())
+            Enter(oViewer, "txtMaxVal", "6")
+            Assert.Equal((NumericResponseValueType.CorrectAndRange, 6.0, 5.0, 6.0), State())
+            Enter(oViewer, "txtAcceptableVal", "")
+            Assert.Equal((NumericResponseValueType.RangeOnly, 5.0, 6.0), (q.ValueType, q.MinimumValue, q.MaximumValue))
+            Enter(oViewer, "txtMinVal", "")
+            Assert.Equal((NumericResponseValueType.CorrectOnly, 0.0, 0.0, 0.0), State())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub MatchingShowsEachAnswerBesideItsMatchAndStoresTheValuesTyped()
+        Dim q As New MatchingQuestion(New TPSession)
+        q.AddAnswer("Paris")
+        q.AddAnswer("Rome")
+        q.SetMatch("France", 1, q(0))
+        q.SetMatch("Italy", 2, q(1))
+        Using oForm As New Form
+            Dim oView As New TTMatchingView
+            oForm.Controls.Add(oView)
+            oForm.Show()
+            oView.Populate(q)
+            Assert.Equal({"Paris", "Rome"}, Rows(oView, "avAnswers"))
+            Assert.Equal({"France", "Italy"}, Rows(oView, "avMatches"))
+
+            Dim oAnswers As AnswerView = oView.Controls.Find("avAnswers", True)(0)
+            For Each oCase In {(0, "correct", eValueType.Correct, Globalization.TPLanguage.DISPLAYTEXT("Correct")), (1, "2.50", eValueType.Value, "2.5")}
+                Dim oBox As ComboBox = oAnswers.Items(oCase.Item1).cboAnsValue
+                oBox.Text = oCase.Item2
+                GetType(Control).GetMethod("OnLeave", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(oBox, {EventArgs.Empty})
+                Assert.Equal((oCase.Item3, oCase.Item4), (q(oCase.Item1).ValueType, oBox.Text))
+            Next
+            Assert.Equal(2.5, q(1).Points)
+        End Using
+    End Sub
+
+End Class
