@@ -22,7 +22,7 @@ Public Module ControlModule
     ''' <summary>
     ''' The question editor while it is open.
     ''' </summary>
-    Public m_ofrmQuestionEditor As Form
+    Public m_ofrmQuestionEditor As frmQuestionEditor
     ''' <summary>
     ''' Set once the countdown timer has been shown for the question being polled.
     ''' </summary>

@@ -16,11 +16,6 @@ End Class
 Public Class frmDelPList
     Inherits Form
 End Class
-Public Class frmQuestionEditor
-    Inherits Form
-    Public Shared Sub ShowForm(b As Boolean)
-    End Sub
-End Class
 Public Module OverlayForm
     Public Sub ShowOverlay(s As String)
     End Sub
