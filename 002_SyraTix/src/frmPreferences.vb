@@ -788,14 +788,14 @@ Public Class frmPreferences
         End If
     End Sub
 
-    Public Sub ClosePollTest() Implements TPPollingObject.ClosePollTest
+    Public Sub ClosePollTest()
         If (IsPolling = True) Then
             btnPollTest.Text = DISPLAYTEXT("StartTest")
             EndPolling()
         End If
     End Sub
 
-    Public Sub ClearResponses() Implements TPPollingObject.ClearResponses
+    Public Sub ClearResponses()
         If PollView.Items.Count > 0 Then
             For i As Integer = 0 To PollView.Items.Count - 1
                 PollView.Items.RemoveAt(0)
@@ -805,7 +805,7 @@ Public Class frmPreferences
         colDevID.Text = DISPLAYTEXT("PollTestDevID", oDeviceDict.Count)
     End Sub
 
-    Public Sub AddDevice(ByVal DeviceID As String, ByVal Response As String) Implements TPPollingObject.AddDevice
+    Public Sub AddDevice(ByVal DeviceID As String, ByVal Response As String)
         Dim dvItem As ListViewItem
         If (oDeviceDict.ContainsKey(DeviceID)) Then
             dvItem = PollView.Items(oDeviceDict.Item(DeviceID))

@@ -51,7 +51,7 @@ Public Class TPChannelManager
     ''' <summary>
     ''' Reading an index outside 0 to 9 returns 0 instead of throwing.
     ''' </summary>
-    Default Public Property Channel(ByVal Index As Integer) As Integer
+    Default Public Property Item(ByVal Index As Integer) As Integer
         Get
             If Index < 0 Or Index > 9 Then Return 0
             Return iaPreferredChannels(Index)
