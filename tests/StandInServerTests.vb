@@ -10,18 +10,9 @@ Public Class StandInServerTests
         zip(0) = &H50 : zip(1) = &H4B : zip(2) = 5 : zip(3) = 6
         File.WriteAllBytes(Path.Combine(data, "standards", "AL.zip"), zip)
 
-        Dim free As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
-        free.Start()
-        Dim port As Integer = CType(free.LocalEndpoint, Net.IPEndPoint).Port
-        free.Stop()
-
-        Dim exe As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "StandInServer.exe")
-        Dim psi As New Diagnostics.ProcessStartInfo("mono", """" & exe & """ " & port & " """ & data & """")
-        psi.UseShellExecute = False
-        psi.RedirectStandardOutput = True
-        Using server As Diagnostics.Process = Diagnostics.Process.Start(psi)
+        Dim port As Integer
+        Using server As Diagnostics.Process = Start(data, port)
             Try
-                Assert.StartsWith("Listening on", server.StandardOutput.ReadLine())
                 Dim ws As New SyraTix.WSStandards.StandardsDownload
                 ws.Url = "http://127.0.0.1:" & port & "/standardsdownload.asmx"
                 Assert.Equal({"AL"}, ws.AvailableStandards().Select(Function(s) s.StateCode))
@@ -35,5 +26,21 @@ Public Class StandInServerTests
             End Try
         End Using
     End Sub
+
+    ''' <summary>Starts the stand-in server on a free port with its data in data; it is listening on return.</summary>
+    Friend Shared Function Start(ByVal data As String, ByRef port As Integer) As Diagnostics.Process
+        Dim free As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        free.Start()
+        port = CType(free.LocalEndpoint, Net.IPEndPoint).Port
+        free.Stop()
+
+        Dim exe As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "StandInServer.exe")
+        Dim psi As New Diagnostics.ProcessStartInfo("mono", """" & exe & """ " & port & " """ & data & """")
+        psi.UseShellExecute = False
+        psi.RedirectStandardOutput = True
+        Dim server As Diagnostics.Process = Diagnostics.Process.Start(psi)
+        Assert.StartsWith("Listening on", server.StandardOutput.ReadLine())
+        Return server
+    End Function
 
 End Class

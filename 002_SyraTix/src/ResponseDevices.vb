@@ -12,6 +12,8 @@ Public Module ResponseDevices
     Private oPollingObject As TPPollingObject
     Private bPolling As Boolean = False
     Private bFreshData As Boolean = False
+    Private oResponseWare As frmResponseWare
+    Private WithEvents oWebTimer As New Timer With {.Interval = 1000}
 
     ''' <summary>
     ''' The receivers are looked for on first use, on the thread that uses them first: the user
@@ -84,9 +86,18 @@ Public Module ResponseDevices
     ''' </summary>
     Public ReadOnly Property Session() As String
         Get
-            Return Nothing
+            If oResponseWare Is Nothing Then Return Nothing
+            Return oResponseWare.SessionID
         End Get
     End Property
+
+    ''' <summary>
+    ''' The ResponseWare connection window. Closing it keeps the connection.
+    ''' </summary>
+    Public Sub ShowResponseWare()
+        If oResponseWare Is Nothing Then oResponseWare = New frmResponseWare
+        oResponseWare.ShowDialog()
+    End Sub
 
     ''' <summary>
     ''' What the connection window shows: the session and the channels.
@@ -106,9 +117,20 @@ Public Module ResponseDevices
         oPollingObject = oTarget
         bFreshData = False
         bPolling = True
+        CallHost(Sub(oHost, sTicket)
+                     If oTarget IsNot Nothing Then
+                         oHost.SetQuestionData(sTicket, "", oTarget.Title, New String() {})
+                     Else
+                         oHost.SetQuestionData(sTicket, m_oSession.CurrentQuestion.TPQuestionType.ToString, m_oSession.CurrentQuestion.Text, m_oSession.CurrentQuestion.Answers.Select(Function(o) o.Text).ToArray)
+                     End If
+                     oHost.StartPolling(sTicket)
+                     oWebTimer.Start()
+                 End Sub)
     End Sub
 
     Public Sub EndPolling()
+        oWebTimer.Stop()
+        CallHost(Sub(oHost, sTicket) AddWebData(oHost.EndPolling(sTicket)))
         bPolling = False
         oPollingObject = Nothing
     End Sub
@@ -171,15 +193,55 @@ Public Module ResponseDevices
     ''' none of them.
     ''' </summary>
     Public Sub ShowResults(ByVal oResults As TPResults)
+        CallHost(Sub(oHost, sTicket) oHost.ShowResults(sTicket, oResults.Title, oResults.GetAnswers, oResults.GetCounts))
     End Sub
 
     Public Sub SendSessionMessage(ByVal sMessage As String)
+        CallHost(Sub(oHost, sTicket) oHost.ShowMessage(sTicket, "", sMessage))
     End Sub
 
     Public Sub SendDeviceMessage(ByVal sDeviceID As String, ByVal sMessage As String)
+        CallHost(Sub(oHost, sTicket) oHost.ShowMessage(sTicket, sDeviceID, sMessage))
+    End Sub
+
+    ''' <summary>
+    ''' One call to the ResponseWare host while a session is connected. A host that doesn't answer
+    ''' ends the connection.
+    ''' </summary>
+    Private Sub CallHost(ByVal oCall As Action(Of RWWHostService.WebPadHost, String))
+        If Session Is Nothing Then Return
+        Try
+            oCall(oResponseWare.Host, oResponseWare.SessionTicket)
+        Catch ex As Exception
+            oWebTimer.Stop()
+            oResponseWare.Disconnect()
+            DisplayWarning(Globalization.TPLanguage.DISPLAYTEXT("RWW-Disconnect"), MsgBoxStyle.OkOnly, Globalization.TPLanguage.RWARENAME)
+        End Try
+    End Sub
+
+    Private Sub oWebTimer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles oWebTimer.Tick
+        CallHost(Sub(oHost, sTicket) AddWebData(oHost.GetData(sTicket)))
+    End Sub
+
+    ''' <summary>
+    ''' Web feedback and responses take the way of keypad presses.
+    ''' </summary>
+    Private Sub AddWebData(ByVal oData As RWWHostService.WebPadData)
+        Dim oNone() As RWWHostService.ResponseStruct = {}
+        For Each oResponse As RWWHostService.ResponseStruct In If(oData.Feedback, oNone)
+            AddPress(Globalization.TPLanguage.RWARENAME, oResponse.DeviceID, "?" & oResponse.Response)
+        Next
+        For Each oResponse As RWWHostService.ResponseStruct In If(oData.Responses, oNone)
+            AddPress(Globalization.TPLanguage.RWARENAME, oResponse.DeviceID, oResponse.Response)
+        Next
+        If oData.NewDevices IsNot Nothing Then oResponseWare.Connections += oData.NewDevices.Length
     End Sub
 
     Private Sub oSource_Response(ByVal Source As String, ByVal DeviceID As String, ByVal Keys As String) Handles oSource.Response
+        AddPress(Source, DeviceID, Keys)
+    End Sub
+
+    Private Sub AddPress(ByVal Source As String, ByVal DeviceID As String, ByVal Keys As String)
         If Keys.StartsWith("?") Then
             If bPolling AndAlso oPollingObject IsNot Nothing Then
                 oPollingObject.Feedback(Source, DeviceID, Keys.Substring(1))

@@ -252,7 +252,7 @@ Partial Public Class frmMain
             DisplayWarning(Globalization.TPLanguage.DISPLAYTEXT("NetworkNotAvailable"), MsgBoxStyle.OkOnly, "DraleZa AnyWhere")
         Else
             mnuMain.Enabled = False 'Disable menu to prevent duplicate windows
-            'ResponseDevices.ShowResponseWare()
+            ResponseDevices.ShowResponseWare()
             mnuMain.Enabled = True
         End If
     End Sub

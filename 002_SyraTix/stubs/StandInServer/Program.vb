@@ -1,5 +1,5 @@
-' STAND-IN for the servers SyraTix talks to (the standards download service now; the LMS and
-' ResponseWare services join later), which can't be had here. It serves on 127.0.0.1 only:
+' STAND-IN for the servers SyraTix talks to (the standards download service and the ResponseWare host now; the LMS
+' services join later), which can't be had here. It serves on 127.0.0.1 only:
 '
 '     mono StandInServer.exe [port] [data folder]
 '
