@@ -119,7 +119,7 @@ Public Class TPButton
     ''' </summary>
     Public Overrides Property Text() As String
         Get
-            Return btnText
+            Return If(btnText, "")
         End Get
         Set(ByVal Value As String)
             btnText = Value

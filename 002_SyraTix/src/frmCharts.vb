@@ -2,9 +2,9 @@ Imports System.Drawing.Drawing2D
 
 Public Class frmCharts
     Private m_bCaptureChartSize As Boolean
-    Private bFlip As Boolean
+    Private bFlip As Boolean = True
     Private oZeroPoint As System.Drawing.Point
-    Private oSeriesPaths As System.Collections.Generic.List(Of Rectangle)
+    Private oSeriesPaths As New System.Collections.Generic.List(Of Rectangle)
     ''' <summary>
     ''' This is the 1-based answer number of the last bar that was right-clicked.
     ''' </summary>
@@ -12,7 +12,7 @@ Public Class frmCharts
 
     ' Used for returning results
     Private m_oAxisLabels() As String
-    Private m_oElements() As Double
+    Private m_oElements() As Double = {}
     ''' <summary>
     ''' A Denominator of 0 shows every percentage as zero.
     ''' </summary>
@@ -20,8 +20,19 @@ Public Class frmCharts
 
     ' Use a seperate private member for the QData object
     ' Will likely need to be refreshed with a call to Session.GetQuestion()
-    Private m_oSettings As TPSettings.TPAllSettings
+    Private m_oSettings As TPSettings.TPAllSettings = TPSettings.TPAllSettings.TPAppSettings
     Private m_oQuestion As TPSessionLibrary.TPQuestion
+
+    Public Sub New()
+        MyBase.New()
+        InitializeComponent()
+        SetFormText()
+    End Sub
+
+    Public Sub New(ByVal oQuestion As TPSessionLibrary.TPQuestion)
+        Me.New()
+        UpdateData(oQuestion)
+    End Sub
 
     ''' <summary>
     ''' Drawing indexes the answers by the count array's positions, so the answers must have at
@@ -855,7 +866,7 @@ Public Class frmCharts
 
 
     End Sub
-    Private Sub frmCharts_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs)
+    Private Sub frmCharts_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 
         ' When closing, save our size to the settings if the user hasn't minimized it. We can't properly get sizes if minimized
         If (Not WindowState = FormWindowState.Minimized) Then
@@ -876,7 +887,7 @@ Public Class frmCharts
     ''' Bounds from Resize and Move are stored only once the flag is set after SetFormDimensions, so
     ''' sizes applied while the form is built and restored do not overwrite the saved ones.
     ''' </summary>
-    Private Sub frmCharts_Load(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub frmCharts_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
 
         ' User painting, all painting in WM_PAINT and double buffering let the whole chart redraw
         ' on every resize without flicker.
@@ -895,7 +906,7 @@ Public Class frmCharts
     ''' Only right clicks are handled. The loop stops on the first rectangle that contains the
     ''' point, and a click that misses every bar shows no menu.
     ''' </summary>
-    Private Sub frmCharts_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub frmCharts_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseUp
 
         Dim bInRectangle As Boolean = False
 
@@ -922,7 +933,7 @@ Public Class frmCharts
         End If
 
     End Sub
-    Private Sub frmCharts_Resize(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub frmCharts_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
 
         ' The layout depends on the form size, so every resize redraws.
         Me.Refresh()
@@ -940,7 +951,7 @@ Public Class frmCharts
         End If
 
     End Sub
-    Private Sub frmCharts_Move(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub frmCharts_Move(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Move
 
         ' Save our x,y positions changes to the settings
         If (Not WindowState = FormWindowState.Minimized) Then
@@ -953,7 +964,7 @@ Public Class frmCharts
         End If
 
     End Sub
-    Private Sub frmCharts_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs)
+    Private Sub frmCharts_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
         Me.DrawRect(e)
     End Sub
     Private Sub btnToggle_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnToggle.Click
