@@ -32,6 +32,21 @@ Public Module ResponseDevices
         End Get
     End Property
 
+    ''' <summary>
+    ''' The participants the receivers' licences allow.
+    ''' </summary>
+    Public ReadOnly Property Capacity() As Integer
+        Get
+            Return Source.iCapacity
+        End Get
+    End Property
+
+    Public ReadOnly Property Unlimited() As Boolean
+        Get
+            Return Source.bUnlimited
+        End Get
+    End Property
+
     Public ReadOnly Property IsPolling() As Boolean
         Get
             Return bPolling

@@ -16,21 +16,3 @@ End Class
 Public Class frmDelPList
     Inherits Form
 End Class
-Public Module OverlayForm
-    Public Sub ShowOverlay(s As String)
-    End Sub
-End Module
-Namespace AboutForm
-    Public Class AboutForm
-        Public Shared Sub Display()
-        End Sub
-    End Class
-End Namespace
-Partial Class frmCharts
-    Public Sub New()
-        InitializeComponent()
-    End Sub
-    Public Sub New(q As Object)
-        InitializeComponent()
-    End Sub
-End Class
