@@ -1,0 +1,71 @@
+Imports System.Windows.Forms
+Imports SyraTix
+Imports SyraTix.TPSessionLibrary
+
+' Polling through the receiver stand-in: presses appended to the SYRATIX_KEYPADS file (set by
+' test.runsettings) reach the poll's target as the program routes them.
+Public Class PollingTests
+    Implements TPPollingObject
+
+    Private ReadOnly KeypadFile As String = Environment.GetEnvironmentVariable("SYRATIX_KEYPADS")
+    Private ReadOnly Taken As New List(Of String)
+
+    Private Sub Press(ParamArray lines() As String)
+        File.AppendAllText(KeypadFile, String.Join(vbLf, lines) & vbLf)
+    End Sub
+
+    ''' <summary>Lets the user interface's thread take the presses until test is True.</summary>
+    Private Shared Sub WaitFor(test As Func(Of Boolean))
+        Dim until As Date = Now.AddSeconds(10)
+        While Not test() AndAlso Now < until
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        End While
+    End Sub
+
+    Public Sub New()
+        ControlModule.m_oSession = New TPSession
+        Assert.NotNull(ResponseDevices.ChannelManager)
+    End Sub
+
+    <Fact>
+    Public Sub PressesDuringAPollBecomeTheQuestionsResponsesAndResults()
+        ResponseDevices.PollMultiChoiceQuestion(4)
+        Dim q As TPQuestion = ControlModule.m_oSession.CurrentQuestion
+        Press("D1 2", "D2 3", "D1 4", "D3 7", "D4 1")
+        WaitFor(Function() q.ResponseCount = 3)
+        ResponseDevices.EndPolling()
+        Press("D5 2")
+        WaitFor(Function() False)
+
+        Assert.True(ResponseDevices.HasFreshData)
+        Assert.Equal(3, q.ResponseCount)
+        Assert.Equal("4", q.Responses("D1").Response)
+        Assert.Equal(New Double() {1, 0, 1, 1}, q.GetResults().GetCounts())
+    End Sub
+
+    <Fact>
+    Public Sub APollingObjectTakesThePressesAndFeedbackInsteadOfTheSession()
+        ResponseDevices.StartPolling(Me)
+        Press("E1 5", "E2 ?lost")
+        WaitFor(Function() Taken.Count = 2)
+        ResponseDevices.EndPolling()
+        Assert.Equal({"E1:5", "E2:?lost"}, Taken)
+        Assert.Equal(0, ControlModule.m_oSession.UserFeedBack.Count)
+    End Sub
+
+    Public ReadOnly Property Title As String Implements TPPollingObject.Title
+        Get
+            Return "test"
+        End Get
+    End Property
+
+    Public Sub Feedback(Source As String, DeviceID As String, Feedback As String) Implements TPPollingObject.Feedback
+        Taken.Add(DeviceID & ":?" & Feedback)
+    End Sub
+
+    Public Sub Response(Source As String, DeviceID As String, Response As String) Implements TPPollingObject.Response
+        Taken.Add(DeviceID & ":" & Response)
+    End Sub
+
+End Class
