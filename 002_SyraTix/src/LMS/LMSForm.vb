@@ -82,6 +82,7 @@ Namespace LMSForm
             AddHandler btnBack.Click, Sub() ShowStep(iStep - 1)
             AddHandler btnCancel.Click, Sub() Close()
             AddHandler btnBrowse.Click, AddressOf BrowseClick
+            AddHandler rbExistingItem.Click, AddressOf FindPMTest
             ShowStep(0)
         End Sub
 
@@ -221,7 +222,16 @@ Namespace LMSForm
             Catch ex As LMSException
                 ' This system lists no gradebook items: only a new item can be written.
             End Try
-            rbExistingItem.Enabled = cboExisting.Items.Count > 0
+            rbExistingItem.Enabled = cboExisting.Items.Count > 0 OrElse oLMS.Name = TPLanguage.PERFNAME
+        End Sub
+
+        ''' <summary>A Performance Matters test is found by grade and subject.</summary>
+        Private Sub FindPMTest(ByVal sender As Object, ByVal e As EventArgs)
+            If oLMS.Name <> TPLanguage.PERFNAME Then Return
+            Using f As New LMS.Extended.frmFindPMTest(oLMS)
+                f.ShowDialog(Me)
+                If f.SelectedTest IsNot Nothing Then cboExisting.DataSource = New List(Of ILMSGradebookDescriptor) From {f.SelectedTest}
+            End Using
         End Sub
 
         Private Sub BrowseClick(ByVal sender As Object, ByVal e As EventArgs)
@@ -239,7 +249,7 @@ Namespace LMSForm
             Dim oItem As LMSGradebookDescriptor
             If rbExistingItem.Checked AndAlso cboExisting.SelectedItem IsNot Nothing Then
                 Dim oExisting As ILMSGradebookDescriptor = cboExisting.SelectedItem
-                oItem = New LMSGradebookDescriptor(oExisting.EntryName, oExisting.MaximumValue, oExisting.EntryID)
+                oItem = If(TryCast(oExisting, LMSGradebookDescriptor), New LMSGradebookDescriptor(oExisting.EntryName, oExisting.MaximumValue, oExisting.EntryID))
             Else
                 If txtHeader.Text.Trim = "" Then Warn(TPLanguage.DISPLAYTEXT(If(oLMS.Name = TPLanguage.PERFNAME, "LMSGUI-PM-InvalidHeader", "LMSGUI-InvalidHeader"))) : Return
                 If Not IsNumeric(txtMax.Text) OrElse CDbl(txtMax.Text) <= 0 Then Warn(TPLanguage.DISPLAYTEXT("LMSGUI-InvalidMaxValue")) : Return

@@ -12,6 +12,7 @@ Public Class frmFindPMTest
     Public Sub New(ByVal lms As LMS.API.ILMSDescriptor)
         oLMS = lms
         oPMService = Config.Registry.getLMSService(lms)
+        oPMService.connect(lms, Nothing)
 
         InitializeComponent()
     End Sub
