@@ -20,7 +20,7 @@ End Interface
 Friend Class StandInReceiver
     Implements iReceiver
 
-    Private sChannel As String = "041"
+    Private sChannel As String = "021"
 
     Public Property Channel() As String Implements iReceiver.Channel
         Get

@@ -93,7 +93,7 @@ Public Class TPAllSettings
             .OverwriteUserInformation = False
             .InvalidResponseNotification = False
             For i As Integer = 0 To 9
-                .Item(i) = CStr(41 + i)
+                .Item(i) = CStr(21 + 5 * i)
             Next
             .URL = ""
             .Username = ""
