@@ -647,7 +647,6 @@ Namespace TPSessionLibrary
             oNode.SetAttribute("speed", CStr(ScoringInfo.SpeedScoring))
             oNode.SetAttribute("demo", CStr(Demo))
             oNode.SetAttribute("team", CStr(Team))
-            oNode.SetAttribute("team", CStr(Anonymous))
             oNode.SetAttribute("picture", CStr(Picture))
             oNode.SetAttribute("priorityranking", CStr(PriorityRanking))
             oNode.SetAttribute("zerobased", CStr(False))
