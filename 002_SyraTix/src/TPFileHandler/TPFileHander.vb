@@ -171,6 +171,7 @@ Namespace TPFileHandler
             Try
                 ' Any exception from Load, whatever its cause, yields Nothing.
                 lst.Load(doc)
+                lst.LongName = _ParticipantListSavePath
                 Return lst
             Catch ex As Exception
                 Return Nothing

@@ -1,0 +1,121 @@
+Imports System.Windows.Forms
+Imports SyraTix
+Imports SyraTix.TPSessionLibrary
+Imports SyraTix.TPFileHandler
+
+' The Participant menu's jobs: the wizard's templates, the editor's import and save, and the
+' delete dialog.
+Public Class ParticipantListTests
+    Implements IDisposable
+
+    Private ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
+
+    Public Sub New()
+        Directory.CreateDirectory(Folder)
+        ControlModule.m_sParticipantsDirectory = Folder
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Directory.Delete(Folder, True)
+    End Sub
+
+    Private Shared Function Headers(oList As TPParticipantList) As String()
+        Return oList.oHeaders.Select(Function(h) h.Name).ToArray()
+    End Function
+
+    ' Answers the modal windows a step opens: Import in the text preview, then Yes in any message box.
+    Private Shared Function Answering() As Timer
+        Dim t As New Timer With {.Interval = 200}
+        Dim bImported As Boolean = False
+        AddHandler t.Tick, Sub()
+                               For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                   If TypeOf f Is frmTxtImport AndAlso Not bImported Then
+                                       bImported = True
+                                       f.BeginInvoke(New Action(AddressOf CType(f, frmTxtImport).btnImport.PerformClick))
+                                   ElseIf f.GetType().Name.Contains("MessageBox") Then
+                                       f.DialogResult = DialogResult.Yes
+                                   End If
+                               Next
+                           End Sub
+        t.Start()
+        Return t
+    End Function
+
+    <Fact>
+    Public Sub WizardAllFieldsTemplateGivesDeviceIdAndTheFieldsItNames()
+        Using oWizard As New frmParticipantListWizard("")
+            oWizard.Show()
+            oWizard.btnAllFields.Checked = True
+            oWizard.btnNext.PerformClick()
+            oWizard.LoadIntoParticipantListInOjbect("Class")
+
+            Assert.Equal({"Device ID", "Last Name", "First Name", "Voting Weight", "Address 1", "Address 2", "City", "State/Province",
+                          "Zip/Postal Code", "Country", "Phone", "Mobile", "Fax", "Company", "Title", "Email", "Department",
+                          "Student ID", "Initial Points", "User ID"}, Headers(oWizard.ReturnParticipantListObject()))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ImportedTextFileGivesItsRowsInTheEditor()
+        Dim oList As New TPParticipantList
+        oList.AddHeader("Device ID")
+        oList.AddHeader("First Name")
+        File.WriteAllText(Folder & "\class.txt", "0A1" & vbTab & "Ann" & vbCrLf & "0B2" & vbTab & "Bob" & vbCrLf)
+
+        Using oEditor As New frmParticipantListEditor(oList, "", frmParticipantListEditor.TTProducts.None)
+            oEditor.Show()
+            Using t As Timer = Answering()
+                oEditor.ImportFile(Folder & "\class.txt")
+            End Using
+            Dim oResult As TPParticipantList = oEditor.ReturnParticipantListObject()
+
+            Assert.Equal(2, oResult.Count)
+            Assert.Equal("Ann", oResult.Participants("A1").Header("First Name"))
+            Assert.Equal("Bob", oResult.Participants("B2").Header("First Name"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub EditorRefusesToSaveARepeatedDeviceId()
+        Dim oList As New TPParticipantList
+        oList.AddHeader("Device ID")
+        ParticipantMethods.m_oTPListFileControl = New TPPListFile
+        ParticipantMethods.m_oTPListFileControl.ParticipantListSavePath = Folder & "\dup.tpl"
+
+        Using oEditor As New frmParticipantListEditor(oList, "", frmParticipantListEditor.TTProducts.None)
+            oEditor.Show()
+            oEditor.dgvList.Rows.Add("12")
+            oEditor.dgvList.Rows.Add("012")
+            Using t As Timer = Answering()
+                Assert.False(oEditor.SaveList(False))
+            End Using
+            Assert.False(File.Exists(Folder & "\dup.tpl"))
+            Assert.False(oEditor.Edited)
+
+            oEditor.dgvList.Rows(1).Cells(0).Value = "13"
+            Assert.True(oEditor.SaveList(False))
+            Assert.True(oEditor.Edited)
+            Assert.Equal(2, New TPPListFile().SilentOpen(Folder & "\dup.tpl").GetElementsByTagName("participant").Count)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DeleteRemovesTheChosenListAndFlagsTheSessionsOwn()
+        File.WriteAllText(Folder & "\keep.tpl", "<participantlist/>")
+        File.WriteAllText(Folder & "\gone.tpl", "<participantlist/>")
+        ControlModule.m_oSession = New TPSession
+        ControlModule.m_oSession.ParticipantList.LongName = Folder & "\gone.tpl"
+
+        Using oForm As New frmDelPList
+            oForm.Show()
+            oForm.lstLists.SelectedItem = "gone"
+            oForm.DeleteSelected()
+
+            Assert.False(File.Exists(Folder & "\gone.tpl"))
+            Assert.True(File.Exists(Folder & "\keep.tpl"))
+            Assert.Equal({"keep"}, oForm.lstLists.Items.Cast(Of String)())
+            Assert.True(oForm.SessionListDeleted)
+        End Using
+        ControlModule.m_oSession = Nothing
+    End Sub
+End Class
