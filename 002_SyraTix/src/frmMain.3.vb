@@ -806,6 +806,7 @@ Partial Public Class frmMain
     Private Sub mnuDelPList_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDelPList.Click
         Dim oFrm As New frmDelPList
         oFrm.ShowDialog()
+        If oFrm.SessionListDeleted Then ResetPListMenu()
         oFrm = Nothing
     End Sub
 
