@@ -15,8 +15,8 @@ Public Class PollingTests
     End Sub
 
     ''' <summary>Lets the user interface's thread take the presses until test is True.</summary>
-    Private Shared Sub WaitFor(test As Func(Of Boolean))
-        Dim until As Date = Now.AddSeconds(10)
+    Private Shared Sub WaitFor(test As Func(Of Boolean), Optional seconds As Integer = 10)
+        Dim until As Date = Now.AddSeconds(seconds)
         While Not test() AndAlso Now < until
             Application.DoEvents()
             Threading.Thread.Sleep(20)
@@ -36,7 +36,7 @@ Public Class PollingTests
         WaitFor(Function() q.ResponseCount = 3)
         ResponseDevices.EndPolling()
         Press("D5 2")
-        WaitFor(Function() False)
+        WaitFor(Function() False, 1)
 
         Assert.True(ResponseDevices.HasFreshData)
         Assert.Equal(3, q.ResponseCount)
@@ -52,6 +52,28 @@ Public Class PollingTests
         ResponseDevices.EndPolling()
         Assert.Equal({"E1:5", "E2:?lost"}, Taken)
         Assert.Equal(0, ControlModule.m_oSession.UserFeedBack.Count)
+    End Sub
+
+    <Fact>
+    Public Sub TheRegistrationToolGivesAPressedDeviceToTheRowOfItsKeyAndZeroIsRowTen()
+        ControlModule.m_sWorkingDirectory = Path.GetTempPath()
+        With ControlModule.m_oSession.ParticipantList
+            .AddHeader("First Name")
+            .AddHeader("Last Name")
+            For i As Integer = 1 To 10
+                ControlModule.m_oSession.AddParticipant("X" & i).LastName = "P" & i
+            Next
+        End With
+        Using oTool As New frmRegistration
+            oTool.Show()
+            ResponseDevices.StartPolling(oTool)
+            Press("R9 0", "R3 3")
+            WaitFor(Function() "R3".Equals(oTool.dgvRegistration.Rows(2).Cells(2).Value))
+            ResponseDevices.EndPolling()
+            Assert.Equal("R9", oTool.dgvRegistration.Rows(9).Cells(2).Value)
+            Assert.Equal("P10", oTool.dgvRegistration.Rows(9).Cells(1).Value.ToString.Trim)
+            oTool.Hide()
+        End Using
     End Sub
 
     Public ReadOnly Property Title As String Implements TPPollingObject.Title
