@@ -39,6 +39,7 @@ Public Class PollingTests
         WaitFor(Function() False, 1)
 
         Assert.True(ResponseDevices.HasFreshData)
+        Assert.True(ControlModule.m_oSession.IsDirty)
         Assert.Equal(3, q.ResponseCount)
         Assert.Equal("4", q.Responses("D1").Response)
         Assert.Equal(New Double() {1, 0, 1, 1}, q.GetResults().GetCounts())

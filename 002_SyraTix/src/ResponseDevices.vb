@@ -271,6 +271,7 @@ Public Module ResponseDevices
                 oPollingObject.Feedback(Source, DeviceID, Keys.Substring(1))
             ElseIf m_oSession IsNot Nothing Then
                 m_oSession.AddFeedback(DeviceID, Keys.Substring(1), Now)
+                m_oSession.MakeDirty()
                 FeedbackForm.FeedbackForm.AddFeedback(DeviceID, "", Keys.Substring(1))
                 If Showbar() IsNot Nothing Then Showbar.lblFeedback.Text = m_oSession.UserSubmittedFeedbackCount.ToString
             End If
@@ -280,6 +281,7 @@ Public Module ResponseDevices
             Dim oResponse As TPResponse = m_oSession.CurrentQuestion.AddResponse(DeviceID, Keys, Now)
             If oResponse IsNot Nothing Then
                 bFreshData = True
+                m_oSession.MakeDirty()
                 If Showbar() IsNot Nothing Then Showbar.ShowResponse(oResponse)
             End If
         End If
