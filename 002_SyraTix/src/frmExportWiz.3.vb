@@ -260,6 +260,8 @@ Partial Friend Class frmExportWiz
         ' Set after InitializeComponent, because the split container is created there.
         SplitContainer3.Panel1MinSize = 200
         SplitContainer3.Panel2MinSize = 220
+        ' The image buttons' text is left Nothing by the designer, and Mono makes no window without one.
+        btnMenu.ButtonText = "" : btnSave.ButtonText = "" : btnJoinBlank.ButtonText = ""
     End Sub
 
     ''' <summary>
