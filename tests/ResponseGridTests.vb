@@ -1,0 +1,45 @@
+Imports System.Windows.Forms
+Imports SyraTix
+Imports SyraTix.TPSessionLibrary
+
+' The response grid: responders take a response colour, and the non-response grid shows only those
+' who have not answered.
+Public Class ResponseGridTests
+
+    Private Shared Function Colours(oGrid As frmResponseGrid) As HashSet(Of Integer)
+        Using oBitmap As New Bitmap(oGrid.Width, oGrid.Height)
+            oGrid.DrawToBitmap(oBitmap, New Rectangle(0, 0, oGrid.Width, oGrid.Height))
+            Dim oFound As New HashSet(Of Integer)
+            For x As Integer = 0 To oBitmap.Width - 1 Step 2
+                For y As Integer = 0 To oBitmap.Height - 1 Step 2
+                    oFound.Add(oBitmap.GetPixel(x, y).ToArgb)
+                Next
+            Next
+            Return oFound
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub RespondersAreMarkedAndTheNonResponseGridShowsTheOthers()
+        Dim oSession As New TPSession
+        oSession.AddParticipant("A1")
+        oSession.AddParticipant("B2")
+        Dim iAnswered As Integer = Color.FromArgb(255, TPSettings.TPAllSettings.TPAppSettings.ApplicationSettings.GridCellColor1).ToArgb
+        Dim iBlank As Integer = TPSettings.TPAllSettings.TPAppSettings.ApplicationSettings.GridBlankColor.ToArgb
+        Using oGrid As New frmResponseGrid
+            oGrid.Show()
+            oGrid.LoadParticipants(oSession.ParticipantList)
+            Assert.DoesNotContain(iAnswered, Colours(oGrid))
+            oGrid.Toggle("A1", "1")
+            Dim oResponseGrid As HashSet(Of Integer) = Colours(oGrid)
+            Assert.Contains(iAnswered, oResponseGrid)
+            Assert.Contains(iBlank, oResponseGrid)
+            oGrid.NonResponseGrid = True
+            Dim oNonResponseGrid As HashSet(Of Integer) = Colours(oGrid)
+            Assert.DoesNotContain(iAnswered, oNonResponseGrid)
+            Assert.Contains(iBlank, oNonResponseGrid)
+            oGrid.Hide()
+        End Using
+    End Sub
+
+End Class
