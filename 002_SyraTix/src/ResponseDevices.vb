@@ -141,7 +141,7 @@ Public Module ResponseDevices
                      oHost.StartPolling(sTicket)
                      oWebTimer.Start()
                  End Sub)
-        If Showbar() IsNot Nothing Then Showbar.UpdatePollingStatus()
+        Showbar()?.UpdatePollingStatus()
     End Sub
 
     Public Sub EndPolling()
@@ -149,7 +149,7 @@ Public Module ResponseDevices
         CallHost(Sub(oHost, sTicket) AddWebData(oHost.EndPolling(sTicket)))
         bPolling = False
         oPollingObject = Nothing
-        If Showbar() IsNot Nothing Then Showbar.UpdatePollingStatus()
+        Showbar()?.UpdatePollingStatus()
     End Sub
 
     ''' <summary>
@@ -273,7 +273,8 @@ Public Module ResponseDevices
                 m_oSession.AddFeedback(DeviceID, Keys.Substring(1), Now)
                 m_oSession.MakeDirty()
                 FeedbackForm.FeedbackForm.AddFeedback(DeviceID, "", Keys.Substring(1))
-                If Showbar() IsNot Nothing Then Showbar.lblFeedback.Text = m_oSession.UserSubmittedFeedbackCount.ToString
+                Dim oShowbar As frmMain = Showbar()
+                If oShowbar IsNot Nothing Then oShowbar.lblFeedback.Text = m_oSession.UserSubmittedFeedbackCount.ToString
             End If
         ElseIf bPolling AndAlso oPollingObject IsNot Nothing Then
             oPollingObject.Response(Source, DeviceID, Keys)
@@ -282,7 +283,7 @@ Public Module ResponseDevices
             If oResponse IsNot Nothing Then
                 bFreshData = True
                 m_oSession.MakeDirty()
-                If Showbar() IsNot Nothing Then Showbar.ShowResponse(oResponse)
+                Showbar()?.ShowResponse(oResponse)
             End If
         End If
     End Sub
