@@ -186,7 +186,7 @@ Public Class StandardsSelection
                         sFiles = IO.Directory.GetFiles(SyraTix.TPSettings.TPApplicationSettings.STANDARDSPATH)
                         i = 0
                         For i = 0 To sFiles.Length - 1
-                            If sFiles(i).Substring(sFiles(i).LastIndexOf("\") + 1, 2).ToUpper = sAbbrev Then
+                            If sFiles(i).Substring(sFiles(i).LastIndexOfAny("\/".ToCharArray) + 1, 2).ToUpper = sAbbrev Then
                                 bFound = True
                                 Exit For
                             End If
@@ -265,7 +265,7 @@ Public Class StandardsSelection
             sFiles = IO.Directory.GetFiles(SyraTix.TPSettings.TPApplicationSettings.STANDARDSPATH)
             For i = 0 To sFiles.Length - 1
                 ' Get the standard code from the file name
-                sStandard = sFiles(i).Substring(sFiles(i).LastIndexOf("\") + 1, 2).ToUpper
+                sStandard = sFiles(i).Substring(sFiles(i).LastIndexOfAny("\/".ToCharArray) + 1, 2).ToUpper
                 Select Case sStandard
                     Case "AL"
                         ckbAlabama.Checked = True
@@ -593,7 +593,7 @@ Public Class StandardsSelection
             sFiles = IO.Directory.GetFiles(SyraTix.TPSettings.TPApplicationSettings.STANDARDSPATH)
             i = 0
             For i = 0 To sFiles.Length - 1
-                If sFiles(i).Substring(sFiles(i).LastIndexOf("\") + 1, 2).ToUpper = sAbbrev Then
+                If sFiles(i).Substring(sFiles(i).LastIndexOfAny("\/".ToCharArray) + 1, 2).ToUpper = sAbbrev Then
                     ' If we find the file the user is only getting rid of then remove it from their machine
                     Try
                         IO.File.Delete(sFiles(i))

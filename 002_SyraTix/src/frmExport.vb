@@ -280,7 +280,7 @@ Public Class frmExport
                     ' dot throws here and is skipped by the Catch.
                     If s(i).Substring(s(i).LastIndexOf(".")) = ".tpz" Then
 
-                        li = .Items.Add(s(i).Substring(s(i).LastIndexOf("\") + 1), 10)
+                        li = .Items.Add(s(i).Substring(s(i).LastIndexOfAny("\/".ToCharArray) + 1), 10)
                         li.Name = li.Text
                         ' The date column shows the file creation time, not when the session was
                         ' run.
@@ -335,7 +335,7 @@ Public Class frmExport
         If UBound(Files) = 0 Then      'One File Selected
 
             strFileName = FileDialog.FileName
-            strFileName = strFileName.Substring(strFileName.LastIndexOf("\") + 1)
+            strFileName = strFileName.Substring(strFileName.LastIndexOfAny("\/".ToCharArray) + 1)
 
             sel_Session = CopySession(Files(0), strFileName)
 
@@ -346,7 +346,7 @@ Public Class frmExport
         Else
             For I = 0 To UBound(Files)
                 strFileName = Files(I)
-                strFileName = strFileName.Substring(strFileName.LastIndexOf("\") + 1)
+                strFileName = strFileName.Substring(strFileName.LastIndexOfAny("\/".ToCharArray) + 1)
                 If I = UBound(Files) Then 'save last schedule and return filename of last saved scheme
 
                     sel_Session = CopySession(Files(I), strFileName)
@@ -370,7 +370,7 @@ Public Class frmExport
         For I = 0 To SessionView.Items.Count - 1
             ' sel_Session may hold a full path or a bare name, so only the part after the last
             ' backslash is compared with the row text.
-            If SessionView.Items(I).Text = sel_Session.Substring(sel_Session.LastIndexOf("\") + 1) Then
+            If SessionView.Items(I).Text = sel_Session.Substring(sel_Session.LastIndexOfAny("\/".ToCharArray) + 1) Then
                 SessionView.Items(I).Selected = True
                 row = I
                 Exit For
@@ -506,7 +506,7 @@ Public Class frmExport
         Dim SessionName As String = SessionFileName
 
         CSVFile = ""
-        SessionName = SessionFileName.Substring(SessionFileName.LastIndexOf("\") + 1)
+        SessionName = SessionFileName.Substring(SessionFileName.LastIndexOfAny("\/".ToCharArray) + 1)
         'remove the file extension
         SessionName = SessionName.Remove(SessionName.LastIndexOf("."), 4)
 

@@ -417,7 +417,7 @@ Partial Friend Class frmExportWiz
         opnDialog.InitialDirectory = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments)
         opnDialog.Filter = TPLanguage.DISPLAYTEXT("Sessions") & " (*.tpz)|*.tpz"
         If opnDialog.ShowDialog = Windows.Forms.DialogResult.OK Then
-            sPath = Split(opnDialog.FileName, "\")
+            sPath = Split(opnDialog.FileName.Replace("/", "\"), "\")
             ' File.Copy does not overwrite, so importing a file whose name already exists in the
             ' sessions folder raises an IOException. The same applies to schemes.
             File.Copy(opnDialog.FileName, m_sSessionsDirectory & "\" & sPath(UBound(sPath)))
@@ -514,7 +514,7 @@ Partial Friend Class frmExportWiz
         opnDialog.InitialDirectory = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments)
         opnDialog.Filter = TPLanguage.DISPLAYTEXT("ExportSchemes") & " (*.tpx)|*.tpx"
         If opnDialog.ShowDialog = Windows.Forms.DialogResult.OK Then
-            sPath = Split(opnDialog.FileName, "\")
+            sPath = Split(opnDialog.FileName.Replace("/", "\"), "\")
             File.Copy(opnDialog.FileName, SCHEMESPATH & "\" & sPath(UBound(sPath)))
             FillcboSchemes()
             Dim sImportedScheme As String = sPath(UBound(sPath))

@@ -625,7 +625,7 @@ Partial Friend Class frmExportWiz
             For intcount As Integer = 0 To oOpenDlg.FileNames.Length - 1
                 ' The last piece after splitting on "\" is the file name, so "C:\x\a.tpz" gives
                 ' "a.tpz".
-                fName = Split(oOpenDlg.FileNames(intcount), "\")
+                fName = Split(oOpenDlg.FileNames(intcount).Replace("/", "\"), "\")
                 File.Copy(oOpenDlg.FileNames(intcount), m_sSessionsDirectory & "\" & fName(UBound(fName)))
             Next
 

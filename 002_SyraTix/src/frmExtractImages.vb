@@ -68,7 +68,7 @@ Public Class frmExtractImages
                     If Not Directory.Exists(sFolderName) AndAlso Not File.Exists(sFolderName) Then
                         Directory.CreateDirectory(sFolderName)
                         For Each s As String In lScreenshots
-                            Dim sShortName = s.Substring(s.LastIndexOf("\") + 1)
+                            Dim sShortName = s.Substring(s.LastIndexOfAny("\/".ToCharArray) + 1)
                             Dim sFileName As String = GetQuesName(sShortName.Remove(sShortName.LastIndexOf(".")))
                             Dim sDestPath As String = sFolderName & "\" & sFileName
                             ' The first name that is empty or escapes the folder ends the loop.

@@ -269,7 +269,7 @@ Public Class frmStandards
                 If sFiles(iSlide).Substring(sFiles(iSlide).Length - 3).ToLower = "xml" Then
                     ' The first two characters of a file name are the state code, so "ca_math.xml"
                     ' gives "ca".
-                    sCurState = sFiles(iSlide).Substring(sFiles(iSlide).LastIndexOf("\") + 1, 2)
+                    sCurState = sFiles(iSlide).Substring(sFiles(iSlide).LastIndexOfAny("\/".ToCharArray) + 1, 2)
                     If Not sStates.Contains(sCurState) Then
                         sStates.Add(sCurState)
                     End If
@@ -715,7 +715,7 @@ Public Class frmStandards
             ' 248 and 260 are the .NET limits for the directory part and the full path. When the
             ' directory part is 248 characters or longer, nothing is written and no message is
             ' shown.
-            If outfile.LastIndexOf("\") < 248 Then
+            If outfile.LastIndexOfAny("\/".ToCharArray) < 248 Then
                 If outfile.Length > 260 Then
                     MsgBox(TPLanguage.DISPLAYTEXT("Standards-FileTrunc"))
                     m_bBadStandardFilename = True
@@ -1414,8 +1414,8 @@ Public Class frmStandards
         ofDl.CheckFileExists = True
         If ofDl.ShowDialog = DialogResult.OK Then
             Dim open_file_name As String = ofDl.FileName
-            Dim path As String = open_file_name.Substring(0, open_file_name.LastIndexOf("\") + 1)
-            Dim file_name As String = open_file_name.Substring(open_file_name.LastIndexOf("\") + 1)
+            Dim path As String = open_file_name.Substring(0, open_file_name.LastIndexOfAny("\/".ToCharArray) + 1)
+            Dim file_name As String = open_file_name.Substring(open_file_name.LastIndexOfAny("\/".ToCharArray) + 1)
             If Not path.Equals(sFilePath) And file_name.IndexOf(".tps") >= 0 Then
                 If System.IO.File.Exists(sFilePath & "\" & file_name) Then
                     If MsgBox(TPLanguage.DISPLAYTEXT("Standards-MsgFileExists"), MsgBoxStyle.YesNoCancel, "DraleZa AnyWhere") = MsgBoxResult.Yes Then
@@ -1571,7 +1571,7 @@ Public Class frmStandards
         cboTopic.Items.Clear()
         oStateTypes = New ArrayList
         For iFile = 0 To (sFiles.Length - 1)
-            If cboState.SelectedItem.ToString.Substring(0, 2) = sFiles(iFile).Substring(sFiles(iFile).LastIndexOf("\") + 1, 2) Then
+            If cboState.SelectedItem.ToString.Substring(0, 2) = sFiles(iFile).Substring(sFiles(iFile).LastIndexOfAny("\/".ToCharArray) + 1, 2) Then
                 oDoc.Load(sFiles(iFile))
                 Dim sSubject As String = ExtractType(oDoc.DocumentElement)
                 Dim i As Integer = 0

@@ -19,10 +19,10 @@ Friend Class frmTxtImport
             radComma.Enabled = False
             radOther.Enabled = False
 
-            Dim arrF() As String = Split(FileType, "\")
+            Dim arrF() As String = Split(FileType.Replace("/", "\"), "\")
             Text = Globalization.TPLanguage.DISPLAYTEXT("txtimport-ExcelImp") & " - " & arrF(arrF.Length - 1)
         Else
-            Dim arrF() As String = Split(FileType, "\")
+            Dim arrF() As String = Split(FileType.Replace("/", "\"), "\")
             Text = Globalization.TPLanguage.DISPLAYTEXT("txtimport-TxtImp") & " - " & arrF(arrF.Length - 1)
         End If
 

@@ -122,7 +122,7 @@ Public Class TPBundledFile
 
     Public Sub SetFileNames(ByVal sFilePath As String)
         LongFileName = sFilePath
-        ShortFileName = sFilePath.Substring(sFilePath.LastIndexOf("\") + 1)
+        ShortFileName = sFilePath.Substring(sFilePath.LastIndexOfAny("\/".ToCharArray) + 1)
     End Sub
 
     Public Function Save(ByVal eType As TPFile.FileType, ByRef sFullPath As String, Optional ByVal sFileName As String = "", Optional ByVal sInitialDirectory As String = "", Optional ByVal bIsCurrentSession As Boolean = False) As Boolean
@@ -164,7 +164,7 @@ Public Class TPBundledFile
                 If sFile <> sTPSessionPath & "\TPSession.xml" Then
                     If Not sFile.Contains("\Screenshots\") Then
                         If File.Exists(sFile) Then
-                            Dim sShortFileName As String = sFile.Substring(sFile.LastIndexOf("\"))
+                            Dim sShortFileName As String = sFile.Substring(sFile.LastIndexOfAny("\/".ToCharArray))
                             File.Copy(sFile, sTPSessionPath & "\TPTempDir" & sShortFileName)
                         End If
                     Else
@@ -225,17 +225,17 @@ Public Class TPBundledFile
             oZip.Extract(sDirectory + "\TPTemp")
             For Each sFile In Directory.GetFiles(sDirectory + "\TPTemp")
                 If sFile <> sDirectory + "\TPTemp\TPSession.xml" Then
-                    oFiles.Add(sDirectory + "\" + sFile.Substring(sFile.LastIndexOf("\") + 1))
+                    oFiles.Add(sDirectory + "\" + sFile.Substring(sFile.LastIndexOfAny("\/".ToCharArray) + 1))
                 End If
             Next
             If Directory.Exists(sDirectory + "\TPTemp\Images") Then
                 For Each sFile In Directory.GetFiles(sDirectory + "\TPTemp\Images")
-                    oFiles.Add(sDirectory + "\Images\" + sFile.Substring(sFile.LastIndexOf("\") + 1))
+                    oFiles.Add(sDirectory + "\Images\" + sFile.Substring(sFile.LastIndexOfAny("\/".ToCharArray) + 1))
                 Next
             End If
             If Directory.Exists(sDirectory + "\TPTemp\Screenshots") Then
                 For Each sFile In Directory.GetFiles(sDirectory + "\TPTemp\Screenshots")
-                    oFiles.Add(sDirectory + "\Screenshots\" + sFile.Substring(sFile.LastIndexOf("\") + 1))
+                    oFiles.Add(sDirectory + "\Screenshots\" + sFile.Substring(sFile.LastIndexOfAny("\/".ToCharArray) + 1))
                 Next
             End If
             Directory.Delete(sDirectory + "\TPTemp", True)
@@ -247,7 +247,7 @@ Public Class TPBundledFile
 
     Public Function AddFile(ByVal sFileToAdd As String, ByVal bReplaceExisting As Boolean) As Boolean
         If sFileToAdd IsNot Nothing Then
-            Dim sFileName As String = sFileToAdd.Substring(sFileToAdd.LastIndexOf("\") + 1)
+            Dim sFileName As String = sFileToAdd.Substring(sFileToAdd.LastIndexOfAny("\/".ToCharArray) + 1)
             If File.Exists(WorkingDirectory + "\Current Session\" + sFileName) Then
                 If bReplaceExisting Then
                     File.Delete(WorkingDirectory + "\Current Session\" + sFileName)

@@ -252,7 +252,7 @@ Namespace TPFileHandler
             If doc IsNot Nothing Then
                 ' SavePath must contain a backslash, since the folder part is everything before
                 ' the last one. The existing file has already been deleted when this check fails.
-                If Directory.Exists(SavePath.Remove(SavePath.LastIndexOf("\"))) Then
+                If Directory.Exists(SavePath.Remove(SavePath.LastIndexOfAny("\/".ToCharArray))) Then
                     doc.Save(SavePath)
                     _ParticipantListSavePath = SavePath
                     Return True
@@ -632,8 +632,8 @@ Namespace TPFileHandler
 
             ' Splits the full path into its folder and file name. For example, "C:\Data\Quiz.tpz"
             ' gives the folder "C:\Data\" and the name "Quiz.tpz", which becomes "Quiz.txt".
-            sFilePath = SessionFileName.Remove(SessionFileName.LastIndexOf("\") + 1)
-            sFileName = SessionFileName.Substring(SessionFileName.LastIndexOf("\") + 1)
+            sFilePath = SessionFileName.Remove(SessionFileName.LastIndexOfAny("\/".ToCharArray) + 1)
+            sFileName = SessionFileName.Substring(SessionFileName.LastIndexOfAny("\/".ToCharArray) + 1)
             ' Removes four characters starting at the last dot, so this assumes a three-letter
             ' extension such as ".tpz". A name without a dot makes Remove throw.
             sFileName = sFileName.Remove(sFileName.LastIndexOf("."), 4)
@@ -844,7 +844,7 @@ Namespace TPFileHandler
             oSession.LongFileName = sFileName
             ' The short name is everything after the last backslash. For example,
             ' "C:\Data\Quiz.tpz" gives "Quiz.tpz".
-            oSession.ShortFileName = sFileName.Substring(sFileName.LastIndexOf("\") + 1)
+            oSession.ShortFileName = sFileName.Substring(sFileName.LastIndexOfAny("\/".ToCharArray) + 1)
         End Sub
 
         Private Function SetFolderPath(ByVal IsCurrentSession As Boolean) As String

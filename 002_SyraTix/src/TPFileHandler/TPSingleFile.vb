@@ -25,7 +25,7 @@ Public Class TPSingleFile
     ''' </summary>
     Public ReadOnly Property ShortFileName() As String
         Get
-            Dim sName As String = _FileSavePath.Substring(_FileSavePath.LastIndexOf("\") + 1)
+            Dim sName As String = _FileSavePath.Substring(_FileSavePath.LastIndexOfAny("\/".ToCharArray) + 1)
             If sName <> "" Then
                 Return sName.Remove(sName.LastIndexOf("."))
             End If
@@ -112,7 +112,7 @@ Public Class TPSingleFile
                         ' by the chosen file name without its extension, e.g. "C:\x\Class A.tpl"
                         ' gives "Class A".
                         If eType = FileType.ParticipantList AndAlso sSavePath <> "" AndAlso sFileName <> "" Then
-                            sFileName = sSavePath.Substring(sSavePath.LastIndexOf("\") + 1)
+                            sFileName = sSavePath.Substring(sSavePath.LastIndexOfAny("\/".ToCharArray) + 1)
                             sFileName = sFileName.Remove(sFileName.LastIndexOf("."))
                         End If
                         Return WriteXML(oDoc, _oDialog.FileName)
