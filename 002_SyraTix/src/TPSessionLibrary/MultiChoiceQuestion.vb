@@ -285,7 +285,7 @@ Public Class MultiChoiceQuestion
             ' response can earn at most the best answer.
             If ResponseLength = 1 Then
                 For Each Answer In oAnswers
-                    dummy = Answer.Points
+                    dummy = AnswerPoints(Answer)
                     If dummy > Score Then Score = dummy
                 Next
                 Return Score
@@ -294,7 +294,7 @@ Public Class MultiChoiceQuestion
             ' With duplicates allowed, the best key can be sent ResponseLength times.
             If AllowDuplicates Then
                 For Each Answer In oAnswers
-                    dummy = Answer.Points
+                    dummy = AnswerPoints(Answer)
                     If dummy > Score Then Score = dummy
                 Next
                 Return Score * ResponseLength
@@ -305,7 +305,7 @@ Public Class MultiChoiceQuestion
             ' Get the answers
             Dim oTempList As New List(Of Double)
             For Each Answer In oAnswers
-                oTempList.Add(Answer.Points)
+                oTempList.Add(AnswerPoints(Answer))
             Next
 
             ' Sort and reverse the list
@@ -319,6 +319,20 @@ Public Class MultiChoiceQuestion
             Return Score
         End Get
     End Property
+
+    ''' <summary>
+    ''' What one answer earns when scored: a correct or incorrect answer earns the scoring values.
+    ''' </summary>
+    Private Function AnswerPoints(ByVal Answer As TPAnswer) As Double
+        Select Case Answer.ValueType
+            Case eValueType.Correct
+                Return ScoringInfo.Correct
+            Case eValueType.Incorrect
+                Return ScoringInfo.Incorrect
+            Case Else
+                Return Answer.Points
+        End Select
+    End Function
 
 #Region "Results"
 
