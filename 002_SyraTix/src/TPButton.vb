@@ -315,10 +315,10 @@ Public Class TPButton
 #End Region
 
         ' While the fade runs, the ButtonAlpha setter drives BackColor. Only after it finishes is
-        ' the final hover or form colour applied here, using the same rule as the animationStopped
-        ' handler.
+        ' the final hover or form colour applied here, by the pointer alone: the hover colour has
+        ' its own alpha, so ButtonAlpha no longer tells which one was applied last.
         If buttonAlphaAnimation.finished = True Then
-            If ButtonAlpha = 255 AndAlso b_MouseOver Then
+            If b_MouseOver Then
                 Me.BackColor = m_tpStyle.ButtonBackColor
             Else
                 Me.BackColor = m_tpStyle.FormBackColor
