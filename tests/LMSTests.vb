@@ -81,6 +81,31 @@ Public Class LMSTests
     End Sub
 
     <Fact>
+    Public Sub TheMailedGradeReportGivesTwoOfTwoCorrectAsAHundredPercentOutOfTwo()
+        Dim bb As LMSForm.LMSDescriptor = Descriptor("Blackboard", "teach", "pw")
+        Dim adapter As ILMSServiceAdapter = SyraTix.LMS.Config.Registry.getLMSService(bb)
+        Dim inst As ILMSInstitution = adapter.getInstitutions(bb)(0)
+        adapter.connect(bb, inst)
+        Dim course As ILMSCourse = adapter.getCourses(bb, inst)(0)
+        Dim session As New TPSession
+        session.ParticipantList.Load(adapter.getParticipantList(bb, inst, course).Save())
+        For i As Integer = 1 To 2
+            Dim q As TPQuestion = session.AddSingleQuestion()
+            q.AddAnswer("Yes", eValueType.Correct)
+            q.AddAnswer("No", eValueType.Incorrect)
+            q.AddResponse("1A2B3C", "1", Now)
+            q.Score()
+        Next
+        adapter.emailGrades(bb, inst, course, session, New LMSForm.LMSReportDescriptor With {.EmailFrom = "t@x.org", .EmailHeader = "", .EmailFooter = ""}, True)
+
+        Dim saved As New XmlDocument
+        saved.Load(Path.Combine(Data, "blackboard", "blackboard.xml"))
+        Dim mail As String = saved.SelectSingleNode("//member[@user='ann']/email").InnerText
+        Assert.Contains("Your grade was 100%", mail)
+        Assert.Contains("Your score is 2 out of 2", mail)
+    End Sub
+
+    <Fact>
     Public Sub AWrongPasswordIsALoginErrorAndAnUnknownSystemHasNoConfiguration()
         Dim bb As LMSForm.LMSDescriptor = Descriptor("Blackboard", "teach", "wrong")
         Dim adapter As ILMSServiceAdapter = SyraTix.LMS.Config.Registry.getLMSService(bb)

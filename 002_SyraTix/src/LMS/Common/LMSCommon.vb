@@ -50,7 +50,7 @@ Namespace LMS.Common
                 If sCorrect <> "" Then sb.AppendLine(TPLanguage.DISPLAYTEXT("LMSServices-ReportCorrectAnswers") & " " & sCorrect)
                 sb.AppendLine()
             Next
-            sb.AppendLine(TPLanguage.DISPLAYTEXT("LMSServices-ReportUserGrade", CStr(Math.Round(participant.PercentCorrect, 2))))
+            sb.AppendLine(TPLanguage.DISPLAYTEXT("LMSServices-ReportUserGrade", CStr(Math.Round(participant.PercentCorrect * 100, 2))))
             sb.AppendLine(TPLanguage.DISPLAYTEXT("LMSServices-ReportUserPoints", CStr(participant.CalculatePoints()), CStr(dMax)))
             sb.AppendLine(TPLanguage.DISPLAYTEXT("LMSServices-ReportUserCorrect", CStr(participant.TotalCorrect), CStr(iNumber)))
             Return sb.ToString()
