@@ -116,6 +116,16 @@ Public Class LMSAdapterTests
     End Sub
 
     <Fact>
+    Public Sub ASakaiRosterKeepsUserIdAndLoginIdApart()
+        Dim sakai As LMSForm.LMSDescriptor = Nothing
+        Dim service As ILMSServiceAdapter = Adapter(TPLanguage.SAKAINAME, "teach", "pw", sakai)
+        Dim inst As ILMSInstitution = service.getInstitutions(sakai)(0)
+        service.connect(sakai, inst)
+        Dim p As TPParticipant = service.getParticipantList(sakai, inst, service.getCourses(sakai, inst)(0)).Participants.Single()
+        Assert.Equal({"u2", "ann"}, {p.Header("Sakai User ID"), p.Header("Sakai Login ID")})
+    End Sub
+
+    <Fact>
     Public Sub WebCTImportsASectionWithCalendarDevicesAndUploadsAndMailsGrades()
         Dim wct As LMSForm.LMSDescriptor = Nothing
         Dim service As ILMSServiceAdapter = Adapter(TPLanguage.WCTNAME, "teach", "pw", wct)

@@ -121,7 +121,7 @@ Public Class SakaiServiceAdapter
         Dim roster As SakaiCourseWS.courseParticipantDto() = getCourseService().getClassRoster(user, pass, course.Id)
         If roster IsNot Nothing Then
             For Each student In roster
-                students.Add(New SakaiLMSStudent(student.userId, student.deviceId, student.firstName, student.lastName, student.loginId))
+                students.Add(New SakaiLMSStudent(student.loginId, student.deviceId, student.firstName, student.lastName, student.userId))
             Next
         End If
         Return helper.createParticipantList(students)
