@@ -115,6 +115,32 @@ Public Class LMSAdapterTests
         Assert.Throws(Of LMSException)(Function() service.connect(New LMSForm.LMSDescriptor With {.Name = TPLanguage.SAKAINAME, .URL = Url, .UserName = "teach", .Password = "x"}, inst))
     End Sub
 
+    ''' <summary>The wizard signed in to Sakai on the stand-in at its course step.</summary>
+    Private Function SakaiWizard() As LMSForm.frmLMS
+        Dim f As New LMSForm.frmLMS("SyraTix")
+        f.Show()
+        f.cboLMS.SelectedItem = TPLanguage.SAKAINAME
+        f.txtURL.Text = Url : f.txtUser.Text = "teach" : f.txtPassword.Text = "pw"
+        For i As Integer = 1 To 3 : f.btnNext.PerformClick() : Next
+        Return f
+    End Function
+
+    ''' <summary>Clicks Next (Finish), closing the message boxes it opens; gives their texts.</summary>
+    Private Shared Function Finish(f As LMSForm.frmLMS) As List(Of String)
+        Dim shown As New List(Of String)
+        Using t As New Windows.Forms.Timer With {.Interval = 100}
+            AddHandler t.Tick, Sub()
+                                   For Each m As Windows.Forms.Form In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form).Where(Function(x) x.GetType().Name = "MessageBoxForm").ToList()
+                                       shown.Add(m.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(m))
+                                       m.DialogResult = Windows.Forms.DialogResult.OK
+                                   Next
+                               End Sub
+            t.Start()
+            f.btnNext.PerformClick()
+        End Using
+        Return shown
+    End Function
+
     <Fact>
     Public Sub ASakaiRosterKeepsUserIdAndLoginIdApart()
         Dim sakai As LMSForm.LMSDescriptor = Nothing
@@ -123,6 +149,23 @@ Public Class LMSAdapterTests
         service.connect(sakai, inst)
         Dim p As TPParticipant = service.getParticipantList(sakai, inst, service.getCourses(sakai, inst)(0)).Participants.Single()
         Assert.Equal({"u2", "ann"}, {p.Header("Sakai User ID"), p.Header("Sakai Login ID")})
+    End Sub
+
+    <Fact>
+    Public Sub TheWizardUploadsTheCurrentSessionIntoAnExistingItem()
+        Dim sakai As LMSForm.LMSDescriptor = Nothing
+        Dim service As ILMSServiceAdapter = Adapter(TPLanguage.SAKAINAME, "teach", "pw", sakai)
+        Dim inst As ILMSInstitution = service.getInstitutions(sakai)(0)
+        service.connect(sakai, inst)
+        ControlModule.m_oSession = Answered(service.getParticipantList(sakai, inst, service.getCourses(sakai, inst)(0)))
+        Using f As LMSForm.frmLMS = SakaiWizard()
+            f.rbExport.Checked = True
+            f.btnNext.PerformClick()
+            f.rbExistingItem.PerformClick()
+            Assert.Equal({TPLanguage.DISPLAYTEXT("LMSGUI-SuccessfulExportMsg")}, Finish(f))
+        End Using
+        ControlModule.m_oSession = Nothing
+        Assert.Equal("u2", CType(Saved("sakai").SelectSingleNode("//item[@title='Quiz 0']/score"), XmlElement).GetAttribute("user"))
     End Sub
 
     <Fact>

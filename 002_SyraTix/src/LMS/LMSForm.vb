@@ -69,7 +69,10 @@ Namespace LMSForm
             AddStep(New Control() {Caption("LMSGUI-Institution"), cboInstitution})
             AddStep(New Control() {Caption("LMSGUI-LikeToDo"), Labelled(rbImport, "LMSGUI-ImportPList"), Labelled(rbExport, "LMSGUI-ExportData")})
             AddStep(New Control() {Caption("LMSGUI-SelectCourseExport"), lstCourses})
-            AddStep(New Control() {Caption("SelectSession"), Labelled(rbCurrent, "CurrentSession"), Labelled(rbOther, "OtherSession"), txtSession, Labelled(btnBrowse, "Browse"),
+            ' The session pair sits in its own panel, so it is a choice apart from the item pair.
+            Dim oSessionChoice As New FlowLayoutPanel With {.FlowDirection = FlowDirection.TopDown, .AutoSize = True, .Margin = Padding.Empty}
+            oSessionChoice.Controls.AddRange(New Control() {Labelled(rbCurrent, "CurrentSession"), Labelled(rbOther, "OtherSession")})
+            AddStep(New Control() {Caption("SelectSession"), oSessionChoice, txtSession, Labelled(btnBrowse, "Browse"),
                                    Caption("LMSGUI-ColHeader"), Labelled(rbNewItem, "LMSGUI-NewColHeader"), txtHeader, Labelled(rbExistingItem, "LMSGUI-ExistingColHeader"), cboExisting,
                                    Caption("LMSGUI-MaxVal"), txtMax, chkEmail, Caption("LMSGUI-YourEmail"), txtEmail, Labelled(chkIgnore, "LMSGUI-IgnoreNonResponders")})
             chkEmail.Text = TPLanguage.DISPLAYTEXT("LMSGUI-EmailResults", sAppName)
