@@ -169,6 +169,19 @@ Public Class LMSAdapterTests
     End Sub
 
     <Fact>
+    Public Sub AnImportedRosterBecomesTheSessionListWithItsFileOrSaysItWasNotSaved()
+        ControlModule.m_oSession = New TPSession
+        ControlModule.m_sParticipantsDirectory = Path.Combine(Data, "Participants")
+        Using f As LMSForm.frmLMS = SakaiWizard()
+            Assert.Equal({TPLanguage.DISPLAYTEXT("XMLSaveError")}, Finish(f))
+            Directory.CreateDirectory(ControlModule.m_sParticipantsDirectory)
+            Assert.Equal({TPLanguage.DISPLAYTEXT("LMSGUI-SuccessfulImportMsg", "SyraTix")}, Finish(f))
+        End Using
+        Assert.True(File.Exists(ControlModule.m_oSession.ParticipantList.LongName))
+        ControlModule.m_oSession = Nothing
+    End Sub
+
+    <Fact>
     Public Sub WebCTImportsASectionWithCalendarDevicesAndUploadsAndMailsGrades()
         Dim wct As LMSForm.LMSDescriptor = Nothing
         Dim service As ILMSServiceAdapter = Adapter(TPLanguage.WCTNAME, "teach", "pw", wct)

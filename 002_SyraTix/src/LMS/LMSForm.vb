@@ -211,7 +211,9 @@ Namespace LMSForm
             Dim oList As TPParticipantList = oService.getParticipantList(oLMS, Institution, Course)
             oList.Name = Course.Name
             If ControlModule.m_oSession IsNot Nothing Then ControlModule.m_oSession.ParticipantList = oList
-            Call New TPFileHandler.TPPListFile().SilentSave(oList, ControlModule.m_sParticipantsDirectory & "\" & ControlModule.ReplaceSpecialChars(Course.Name) & ".tpl")
+            Dim sFile As String = ControlModule.m_sParticipantsDirectory & "\" & ControlModule.ReplaceSpecialChars(Course.Name) & ".tpl"
+            If Not New TPFileHandler.TPPListFile().SilentSave(oList, sFile) Then Warn(TPLanguage.DISPLAYTEXT("XMLSaveError")) : Return
+            oList.LongName = sFile
             MessageBox.Show(Me, TPLanguage.DISPLAYTEXT("LMSGUI-SuccessfulImportMsg", sAppName), Text)
             DialogResult = DialogResult.OK
             Close()
