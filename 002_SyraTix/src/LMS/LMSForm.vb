@@ -69,7 +69,10 @@ Namespace LMSForm
             AddStep(New Control() {Caption("LMSGUI-Institution"), cboInstitution})
             AddStep(New Control() {Caption("LMSGUI-LikeToDo"), Labelled(rbImport, "LMSGUI-ImportPList"), Labelled(rbExport, "LMSGUI-ExportData")})
             AddStep(New Control() {Caption("LMSGUI-SelectCourseExport"), lstCourses})
-            AddStep(New Control() {Caption("SelectSession"), Labelled(rbCurrent, "CurrentSession"), Labelled(rbOther, "OtherSession"), txtSession, Labelled(btnBrowse, "Browse"),
+            ' The session pair sits in its own panel, so it is a choice apart from the item pair.
+            Dim oSessionChoice As New FlowLayoutPanel With {.FlowDirection = FlowDirection.TopDown, .AutoSize = True, .Margin = Padding.Empty}
+            oSessionChoice.Controls.AddRange(New Control() {Labelled(rbCurrent, "CurrentSession"), Labelled(rbOther, "OtherSession")})
+            AddStep(New Control() {Caption("SelectSession"), oSessionChoice, txtSession, Labelled(btnBrowse, "Browse"),
                                    Caption("LMSGUI-ColHeader"), Labelled(rbNewItem, "LMSGUI-NewColHeader"), txtHeader, Labelled(rbExistingItem, "LMSGUI-ExistingColHeader"), cboExisting,
                                    Caption("LMSGUI-MaxVal"), txtMax, chkEmail, Caption("LMSGUI-YourEmail"), txtEmail, Labelled(chkIgnore, "LMSGUI-IgnoreNonResponders")})
             chkEmail.Text = TPLanguage.DISPLAYTEXT("LMSGUI-EmailResults", sAppName)
@@ -208,7 +211,9 @@ Namespace LMSForm
             Dim oList As TPParticipantList = oService.getParticipantList(oLMS, Institution, Course)
             oList.Name = Course.Name
             If ControlModule.m_oSession IsNot Nothing Then ControlModule.m_oSession.ParticipantList = oList
-            Call New TPFileHandler.TPPListFile().SilentSave(oList, ControlModule.m_sParticipantsDirectory & "\" & ControlModule.ReplaceSpecialChars(Course.Name) & ".tpl")
+            Dim sFile As String = ControlModule.m_sParticipantsDirectory & "\" & ControlModule.ReplaceSpecialChars(Course.Name) & ".tpl"
+            If Not New TPFileHandler.TPPListFile().SilentSave(oList, sFile) Then Warn(TPLanguage.DISPLAYTEXT("XMLSaveError")) : Return
+            oList.LongName = sFile
             MessageBox.Show(Me, TPLanguage.DISPLAYTEXT("LMSGUI-SuccessfulImportMsg", sAppName), Text)
             DialogResult = DialogResult.OK
             Close()
