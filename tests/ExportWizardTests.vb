@@ -154,4 +154,50 @@ Public Class ExportWizardTests
         Assert.Equal({"""First Name Device ID"",""Scores (percent)"",""Scores (letter)"",""Scores (points)"",""Total Points""", """Ann 7"",80,""B"",4,5", """Bob 8"",40,""F"",2,5"}, SaveThroughWizard("comma"))
     End Sub
 
+    <Fact>
+    Public Sub AnAnswerListHoldingTheDelimiterIsQualifiedAsOneField()
+        ControlModule.m_oSession = New TPSessionFile().SilentOpenSession(Folder & "/Sessions/quiz.tpz", False)
+        For Each q As TPQuestion In ControlModule.m_oSession.Questions
+            q.Answers(0).Text = "1"
+            q.Answers(1).Text = "2"
+        Next
+        CallForm("FillSessions")
+        Assert.Equal("7,""Ann"",""bb7"",""Q1"",""Q2"",""1,2"",""1,2"",1,1,100", SaveThroughWizard(Ctl("cboSchemes").Items(0))(1))
+    End Sub
+
+    <Fact>
+    Public Sub TheSakaiQuickExportEndsEachRowWithTheMaximumOfTheCorrectAnswers()
+        ControlModule.m_oSession = New TPSessionFile().SilentOpenSession(Folder & "/Sessions/quiz.tpz", False)
+        ControlModule.m_oSession.ParticipantList.Participants.ToList.ForEach(Sub(p) p.CalculatePoints())
+        CallForm("FillSessions")
+        Ctl("optQuick").Checked = True
+        Ctl("cboSchemes").SelectedItem = "*Sakai"
+        Assert.True(CallForm("LoadExport"))
+        Assert.True(CallForm("SaveExport", Folder & "/sakai.txt"))
+        Assert.Equal({"000007,4,4", "000008,2,4"}, File.ReadAllLines(Folder & "/sakai.txt"))
+    End Sub
+
+    <Fact>
+    Public Sub ASavedSchemeBringsBackTheCustomFieldsTickedInIt()
+        CallForm("ChangeStep", False)
+        CallForm("ChangeStep", False)
+        CallForm("SaveScheme", Folder & "\Export Schemes/mine.tpx")
+        CallForm("ChangeStep", True)
+        CallForm("ChangeStep", True)
+        CallForm("FillcboSchemes")
+        Ctl("optQuick").Checked = True
+        Ctl("cboSchemes").SelectedItem = "mine"
+        Assert.True(CallForm("LoadExport"))
+        CallForm("FillExportFields")
+        Assert.True(CallForm("SaveExport", Folder & "/mine.txt"))
+        Assert.StartsWith("""Device ID"",""First Name"",""Blackboard User ID"",", File.ReadAllLines(Folder & "/mine.txt")(0))
+    End Sub
+
+    <Fact>
+    Public Sub TheWizardsButtonsLieInsideItsWindow()
+        For Each sPanel As String In {"pnlMain", "pnlExport"}
+            Assert.True(oForm.ClientRectangle.Contains(CType(oForm.Controls(sPanel), Control).Bounds), sPanel)
+        Next
+    End Sub
+
 End Class

@@ -446,7 +446,8 @@ Partial Friend Class frmExportWiz
     End Sub
 
     Private Sub frmExportWiz_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Me.Size = New Drawing.Size(640, 480)
+        ' The form fits the panel as scaled, since Mono scales the controls to its own font.
+        Me.ClientSize = New Drawing.Size(pnlMain.Right + pnlMain.Left, pnlMain.Bottom + pnlMain.Top)
         MovePanels()
         WaitCursor(True)
         Me.CreateExportDirectory()

@@ -159,11 +159,11 @@ Partial Friend Class frmExportWiz
                 ReDim PartCheckedFields(0)
                 k = 0
                 For Each x In doc.DocumentElement.SelectSingleNode("participantinfo")
-                    ' The name must match an entry in Common.FieldName, and FieldText is read at
-                    ' that same position.
+                    ' A standard field's name is an entry in Common.FieldName, and FieldText is read
+                    ' at that same position. A custom field is saved under its own name.
                     i = Array.IndexOf(Common.FieldName, x.InnerText)
                     ReDim Preserve PartCheckedFields(k)
-                    PartCheckedFields(k) = ParticipantMethods.GetValueFromKey(Common.FieldText(i))
+                    PartCheckedFields(k) = ParticipantMethods.GetValueFromKey(If(i > 0, Common.FieldText(i), x.InnerText))
                     k += 1
                 Next
 

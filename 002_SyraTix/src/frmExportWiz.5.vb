@@ -568,7 +568,7 @@ Partial Friend Class frmExportWiz
     End Function
 
     Private Function Qualify(ByVal sValue As String) As String
-        If m_oExport.Format.Qualifier = "" OrElse IsNumeric(sValue) Then Return sValue
+        If m_oExport.Format.Qualifier = "" OrElse IsNumeric(sValue) AndAlso Not sValue.Contains(m_oExport.Format.Delimiter) Then Return sValue
         Return m_oExport.Format.Qualifier & sValue & m_oExport.Format.Qualifier
     End Function
 
@@ -706,9 +706,7 @@ Partial Friend Class frmExportWiz
             x = doc.CreateElement("participantinfo")
             y.AppendChild(x)
             For Each oField As ListViewItem In lvFields.CheckedItems
-                If LookupFieldText(oField.Tag) <> TPStandardHeaders.Custom Then
-                    x.AppendChild(doc.CreateElement("field")).InnerText = FieldName(LookupFieldText(oField.Tag))
-                End If
+                x.AppendChild(doc.CreateElement("field")).InnerText = If(LookupFieldText(oField.Tag) <> TPStandardHeaders.Custom, FieldName(LookupFieldText(oField.Tag)), oField.Tag)
             Next
 
             x = doc.CreateElement("exportorder")
