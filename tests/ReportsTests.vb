@@ -1,3 +1,4 @@
+Imports System.Reflection
 Imports System.Windows.Forms
 Imports SyraTix
 Imports SyraTix.TPSessionLibrary
@@ -106,6 +107,31 @@ Public Class ReportsTests
             Assert.Equal(eValueType.Correct, oSession(0).Responses("2").State)
             Assert.Equal(1.0, oSession.ParticipantList.Participants("2").Points)
             Assert.Equal("100%", CType(oForm.Controls.Find("lstViewQuestions", True)(0), ListView).Items(0).SubItems(2).Text)
+        End Using
+    End Sub
+
+    ' Screenshots taken at two polls, saved with the session and extracted from its file by
+    ' Tools > Extract Screenshots (its message box closed).
+    <Fact>
+    Public Sub ScreenshotsOfThePollsAreSavedWithTheSessionAndExtractedUnderTheirQuestions()
+        Directory.Delete(Folder & "\Current Session\Screenshots", True)
+        For Each q As TPQuestion In oSession.Questions
+            Assert.True(New TPSessionFile().AddScreenshot(New Bitmap(8, 8), q.SlideID.ToString()))
+        Next
+        Dim oFile As New TPSessionFile
+        Assert.True(oFile.SaveBackupData(oSession))
+        Assert.True(oFile.SilentSaveSession(Folder & "\saved.tpz", True, True))
+        Directory.CreateDirectory(Folder & "\out")
+        Using oForm As New frmExtractImages, t As New Timer With {.Interval = 200}
+            Dim oFormFile As TPSessionFile = GetType(frmExtractImages).GetField("oFile", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(oForm)
+            Dim oSaved As TPSession = oFormFile.SilentOpenSession(Folder & "\saved.tpz", False)
+            GetType(frmExtractImages).GetField("oSession", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(oForm, oSaved)
+            oForm.Controls.Find("lblSessionPath", True)(0).Text = oSaved.LongFileName
+            oForm.Controls.Find("lblFolderPath", True)(0).Text = Folder & "\out"
+            AddHandler t.Tick, Sub() Application.OpenForms.Cast(Of Form).Where(Function(f) f.GetType().Name.Contains("MessageBox")).ToList.ForEach(Sub(f) f.Close())
+            t.Start()
+            GetType(frmExtractImages).GetMethod("btnExtract_Click", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(oForm, {Nothing, EventArgs.Empty})
+            Assert.Equal({"/out/Images From saved/City.jpg", "/out/Images From saved/Pick.jpg"}, Directory.GetFiles(Folder & "/out", "*", SearchOption.AllDirectories).Select(Function(s) s.Substring(Folder.Length)).OrderBy(Function(s) s))
         End Using
     End Sub
 

@@ -880,7 +880,9 @@ Namespace TPFileHandler
 
             Try
                 ' With the same name, an earlier screenshot is replaced.
-                Bmp.Save(sessionPath & "\Screenshots\" & FileName, Imaging.ImageFormat.Jpeg)
+                ' The image library doesn't map "\" as the file functions do, so the path takes this
+                ' system's separator.
+                Bmp.Save((sessionPath & "\Screenshots\" & FileName).Replace("\", Path.DirectorySeparatorChar), Imaging.ImageFormat.Jpeg)
             Catch ex As Exception
                 Return False
             End Try
