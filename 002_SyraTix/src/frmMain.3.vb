@@ -89,6 +89,7 @@ Partial Public Class frmMain
         Dim oPrefForm As New frmPreferences
         mnuMain.Enabled = False
         oPrefForm.ShowDialog()
+        nicoTPAW.Visible = TPAllSettings.TPAppSettings.GeneralSettings.ShowStatusItem
         mnuMain.Enabled = True
     End Sub
 

@@ -11,6 +11,7 @@ Partial Public Class frmMain
     Private m_oScreenshots As New List(Of String)
     Private m_oKeyStrokes As New ShowbarKeyStrokes(Me)
     Private m_bShowingCustom As Boolean
+    Private WithEvents oChannelManager As TPResponseSources.TPChannelManager
 
     ''' <summary>
     ''' What Load needs before it runs: the animation steps, the working folder and the session.
@@ -26,15 +27,26 @@ Partial Public Class frmMain
     End Sub
 
     ''' <summary>
-    ''' Start-up work of Load: style, settings file, folders, texts and the polling state.
+    ''' Start-up work of Load: style, status icon, receivers, settings file, folders, texts and the
+    ''' polling state.
     ''' </summary>
     Private Sub Initialize()
         tpStyle = TPStyle.GetInstance
+        tpStyle.FormBackColor = TPSettings.TPAllSettings.TPAppSettings.ApplicationSettings.BackgroundColor
+        nicoTPAW.Visible = TPSettings.TPAllSettings.TPAppSettings.GeneralSettings.ShowStatusItem
+        oChannelManager = ResponseDevices.ChannelManager
         IconClickSpan = TimeSpan.FromMilliseconds(GetMouseDoubleClickSpeed())
         VerifySettingsFile()
         TPFileCheck.InitializeDirectories(TPSettings.TPAllSettings.TPAppSettings.ApplicationSettings.FileLocation)
         SetFormText()
         UpdatePollingStatus()
+    End Sub
+
+    ''' <summary>
+    ''' A receiver without a licence: the user is warned.
+    ''' </summary>
+    Private Sub oChannelManager_LicenseWarning() Handles oChannelManager.LicenseWarning
+        DisplayWarning(Globalization.TPLanguage.DISPLAYTEXT("LicenseWarning", Globalization.TPLanguage.TPAWNAME), MsgBoxStyle.OkOnly, "DraleZa AnyWhere")
     End Sub
 
     ''' <summary>

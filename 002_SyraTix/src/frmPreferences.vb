@@ -162,7 +162,7 @@ Public Class frmPreferences
         ' Display/Hide Question and Answers
         settingsViewDetail.AddItem(New SettingsItem(SettingsItem.SettingsItemType.List, "displayqa", DISPLAYTEXT("DisplayQA"), DISPLAYTEXT("DisplayQADesc"), IIf(TPAllSettings.TPAppSettings.PresentationSettings.DisplayQA, sTrueFalse(0), sTrueFalse(1)), sTrueFalse, -10000, 10000))
         ' Fullscreen Presentation
-        settingsViewDetail.AddItem(New SettingsItem(SettingsItem.SettingsItemType.List, "fullscreen", DISPLAYTEXT(""), DISPLAYTEXT(""), IIf(TPAllSettings.TPAppSettings.PresentationSettings.Fullscreen, sTrueFalse(0), sTrueFalse(1)), sTrueFalse, -10000, 10000))
+        settingsViewDetail.AddItem(New SettingsItem(SettingsItem.SettingsItemType.List, "fullscreen", DISPLAYTEXT("Fullscreen"), DISPLAYTEXT("FullscreenDesc"), IIf(TPAllSettings.TPAppSettings.PresentationSettings.Fullscreen, sTrueFalse(0), sTrueFalse(1)), sTrueFalse, -10000, 10000))
         'Question Font
         settingsViewDetail.AddItem(New SettingsItem(SettingsItem.SettingsItemType.Font, "questionfont", DISPLAYTEXT("QuestionFont"), DISPLAYTEXT("QuestionFontDesc"), TPAllSettings.TPAppSettings.PresentationSettings.QuestionFont, Nothing, -10000, 10000))
         'Answer Font
@@ -333,6 +333,7 @@ Public Class frmPreferences
             Case "backgroundcolor"
                 TPAllSettings.TPAppSettings.ApplicationSettings.BackgroundColor = Value
                 TPStyle.GetInstance.UseDefaults = False
+                TPStyle.GetInstance.FormBackColor = Value
             Case "language"
                 SyraTix.Globalization.TPLanguage.Language.ChangeLanguageFile(Value)
             Case "CSVFormat"
@@ -399,6 +400,7 @@ Public Class frmPreferences
                 ' *****************************************************RESPONSE DEVICE SETTINGS********************************************
             Case "forcechannelchange"
                 TPAllSettings.TPAppSettings.ResponseDeviceSettings.ForceChannelChange = CheckTrueFalse(Value)
+                ResponseDevices.ChannelManager.ForceChannelChange = CheckTrueFalse(Value)
             Case "enforceparticipantlist"
                 TPAllSettings.TPAppSettings.ResponseDeviceSettings.EnforceParticipantList = CheckTrueFalse(Value)
             Case "overwriteuserinformation"

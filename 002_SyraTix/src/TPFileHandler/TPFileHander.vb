@@ -569,7 +569,10 @@ Namespace TPFileHandler
             End If
 
             Try
-                Return ZipFile(Dir, FileName, bOverwrite)
+                If Not ZipFile(Dir, FileName, bOverwrite) Then Return False
+                ' With a CSV Format set, the results are saved beside the session in it too.
+                If TPSettings.TPAllSettings.TPAppSettings.ApplicationSettings.CSVFormat <> TPSettings.TPApplicationSettings.CSVSaveFormat.None Then SaveCSVFile(FileName)
+                Return True
             Catch ex As Exception
                 Return False
             End Try

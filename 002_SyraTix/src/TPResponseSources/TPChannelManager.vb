@@ -27,8 +27,9 @@ Public Class TPChannelManager
     Public Sub RaiseEventLicenseWarning()
         Dim RaiseDevicesLicenseWarningDelegate As New RaiseLicenseWarningDelegate(AddressOf RaiseLicenseWarning)
         ' The event is raised through the response source's sync object rather than directly, so
-        ' handlers run in that object's context.
-        oRS.oSyncObject.Invoke(RaiseDevicesLicenseWarningDelegate, Nothing)
+        ' handlers run in that object's context. It is posted, so that it reaches the handlers of
+        ' a source that is still being made.
+        oRS.oSyncObject.BeginInvoke(RaiseDevicesLicenseWarningDelegate, Nothing)
     End Sub
 
     Private Delegate Sub RaiseDevicesChangedDelegate()
@@ -123,6 +124,11 @@ Public Class TPChannelManager
 
     Friend Sub New(ByVal ResponseSource As TPResponseSource)
         oRS = ResponseSource
+        ' The channels and Force Channel Change start as the settings saved them.
+        For idx As Integer = 0 To 9
+            iaPreferredChannels(idx) = CInt(TPSettings.TPAllSettings.TPAppSettings.ResponseDeviceSettings(idx))
+        Next
+        bForceChannelChange = TPSettings.TPAllSettings.TPAppSettings.ResponseDeviceSettings.ForceChannelChange
     End Sub
 
     Private Function LookupInfo(ByVal SerialNumber As String) As TPReceiverInfo

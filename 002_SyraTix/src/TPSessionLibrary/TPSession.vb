@@ -1164,13 +1164,14 @@ Public Class TPSession
 #End Region
 
     ''' <summary>
-    ''' The getter returns True when the stored flag is set, when the session is anonymous, or when
+    ''' The getter returns True when the stored flag is set and Enforce Participant List is off,
+    ''' when the session is anonymous, or when
     ''' the participant list is an auto list. Setting False only takes effect when neither of the
     ''' last two holds.
     ''' </summary>
     Public Property AcceptNewDevices() As Boolean
         Get
-            If bAcceptNewDevices Then Return True
+            If bAcceptNewDevices AndAlso Not TPSettings.TPAllSettings.TPAppSettings.ResponseDeviceSettings.EnforceParticipantList Then Return True
             If Me.Anonymous Then Return True
             If (ParticipantList IsNot Nothing) AndAlso ParticipantList.IsAutoList Then
                 Return True

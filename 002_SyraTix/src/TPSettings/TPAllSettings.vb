@@ -44,7 +44,7 @@ Public Class TPAllSettings
             .DisplayConnectInfo = False
             .ShowbarExpanded = True
             .ShowbarLocation = New Point(0, 0)
-            .BackgroundColor = Color.White
+            .BackgroundColor = TPStyle.DEFAULT_BG_COLOR
             .DefaultState = ""
             .CorrectPointValue = "1"
             .IncorrectPointValue = "0"
