@@ -1165,9 +1165,8 @@ Public Class TPSession
 
     ''' <summary>
     ''' The getter returns True when the stored flag is set and Enforce Participant List is off,
-    ''' when the session is anonymous, or when
-    ''' the participant list is an auto list. Setting False only takes effect when neither of the
-    ''' last two holds.
+    ''' when the session is anonymous, or when the participant list is an auto list. Setting False
+    ''' only takes effect when neither of the last two holds.
     ''' </summary>
     Public Property AcceptNewDevices() As Boolean
         Get
