@@ -569,7 +569,10 @@ Namespace TPFileHandler
             End If
 
             Try
-                Return ZipFile(Dir, FileName, bOverwrite)
+                If Not ZipFile(Dir, FileName, bOverwrite) Then Return False
+                ' With a CSV Format set, the results are saved beside the session in it too.
+                If TPSettings.TPAllSettings.TPAppSettings.ApplicationSettings.CSVFormat <> TPSettings.TPApplicationSettings.CSVSaveFormat.None Then SaveCSVFile(FileName)
+                Return True
             Catch ex As Exception
                 Return False
             End Try
@@ -880,7 +883,9 @@ Namespace TPFileHandler
 
             Try
                 ' With the same name, an earlier screenshot is replaced.
-                Bmp.Save(sessionPath & "\Screenshots\" & FileName, Imaging.ImageFormat.Jpeg)
+                ' The image library doesn't map "\" as the file functions do, so the path takes this
+                ' system's separator.
+                Bmp.Save((sessionPath & "\Screenshots\" & FileName).Replace("\", Path.DirectorySeparatorChar), Imaging.ImageFormat.Jpeg)
             Catch ex As Exception
                 Return False
             End Try
