@@ -26,7 +26,7 @@ Friend Class frmTxtImport
             Text = Globalization.TPLanguage.DISPLAYTEXT("txtimport-TxtImp") & " - " & arrF(arrF.Length - 1)
         End If
 
-        m_sInput = FileText
+        m_sInput = FileText.Replace(ControlChars.CrLf, ControlChars.Lf).Replace(ControlChars.Lf, ControlChars.CrLf)
         'make sure there is a return at the end
         If Not m_sInput.EndsWith(ControlChars.Cr) And Not m_sInput.EndsWith(ControlChars.Lf) And Not m_sInput.EndsWith(ControlChars.CrLf) Then
             m_sInput += ControlChars.CrLf
