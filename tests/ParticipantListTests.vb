@@ -60,18 +60,27 @@ Public Class ParticipantListTests
         Dim oList As New TPParticipantList
         oList.AddHeader("Device ID")
         oList.AddHeader("First Name")
-        File.WriteAllText(Folder & "\class.txt", "0A1" & vbTab & "Ann" & vbCrLf & "0B2" & vbTab & "Bob" & vbCrLf)
+        For Each sEnd As String In {vbCrLf, vbLf}
+            File.WriteAllText(Folder & "\class.txt", "0A1" & vbTab & "Ann" & sEnd & "0B2" & vbTab & "Bob" & sEnd)
 
-        Using oEditor As New frmParticipantListEditor(oList, "", frmParticipantListEditor.TTProducts.None)
-            oEditor.Show()
-            Using t As Timer = Answering()
-                oEditor.ImportFile(Folder & "\class.txt")
+            Using oEditor As New frmParticipantListEditor(oList, "", frmParticipantListEditor.TTProducts.None)
+                oEditor.Show()
+                Using t As Timer = Answering()
+                    oEditor.ImportFile(Folder & "\class.txt")
+                End Using
+                Dim oResult As TPParticipantList = oEditor.ReturnParticipantListObject()
+
+                Assert.Equal(2, oResult.Count)
+                Assert.Equal("Ann", oResult.Participants("A1").Header("First Name"))
+                Assert.Equal("Bob", oResult.Participants("B2").Header("First Name"))
             End Using
-            Dim oResult As TPParticipantList = oEditor.ReturnParticipantListObject()
+        Next
+    End Sub
 
-            Assert.Equal(2, oResult.Count)
-            Assert.Equal("Ann", oResult.Participants("A1").Header("First Name"))
-            Assert.Equal("Bob", oResult.Participants("B2").Header("First Name"))
+    <Fact>
+    Public Sub TheImportDialogNamesItsImportButtonAndOtherOption()
+        Using oImport As New frmTxtImport("A" & vbTab & "B" & vbCrLf, Folder & "/class.txt")
+            Assert.Equal({"Import", "Other"}, {oImport.btnImport.Text, oImport.radOther.Text})
         End Using
     End Sub
 

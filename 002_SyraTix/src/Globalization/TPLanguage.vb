@@ -1113,6 +1113,10 @@ Public Class TPLanguage
         AddLanguageEntry("txtimport-TxtQual", "Text qualifier")
         'Label for No Text Qualifier in Text Qualified List Box - Cell Editor Form
         AddLanguageEntry("txtimport-None", "(none)")
+        'Other delimiter radio button label - Cell Editor Form
+        AddLanguageEntry("txtimport-Other", "Other")
+        'Import button label in the Text Import Dialog - Cell Editor Form
+        AddLanguageEntry("txtimport-Import", "Import")
         'Message Displayed when the user clicks on the Import Button in the Text Import Dialog - Cell Editor Form
         AddLanguageEntry("txtimport-ImportWarn", "Importing data will overwrite all of the data currently in the grid. Do you want to proceed?")
 
