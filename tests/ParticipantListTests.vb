@@ -23,8 +23,9 @@ Public Class ParticipantListTests
         Return oList.oHeaders.Select(Function(h) h.Name).ToArray()
     End Function
 
-    ' Answers the modal windows a step opens: Import in the text preview, then Yes in any message box.
-    Private Shared Function Answering() As Timer
+    ' Answers the modal windows a step opens: Import in the text preview, sFile in a file dialog,
+    ' then Yes in any message box.
+    Friend Shared Function Answering(Optional sFile As String = Nothing) As Timer
         Dim t As New Timer With {.Interval = 200}
         Dim bImported As Boolean = False
         AddHandler t.Tick, Sub()
@@ -32,6 +33,9 @@ Public Class ParticipantListTests
                                    If TypeOf f Is frmTxtImport AndAlso Not bImported Then
                                        bImported = True
                                        f.BeginInvoke(New Action(AddressOf CType(f, frmTxtImport).btnImport.PerformClick))
+                                   ElseIf f.GetType().Name = "DialogForm" AndAlso sFile IsNot Nothing Then
+                                       f.Controls.OfType(Of ComboBox)().Where(Function(c) c.GetType() Is GetType(ComboBox))(1).Text = sFile
+                                       CType(f.AcceptButton, Button).PerformClick()
                                    ElseIf f.GetType().Name.Contains("MessageBox") Then
                                        f.DialogResult = DialogResult.Yes
                                    End If
@@ -81,6 +85,31 @@ Public Class ParticipantListTests
     Public Sub TheImportDialogNamesItsImportButtonAndOtherOption()
         Using oImport As New frmTxtImport("A" & vbTab & "B" & vbCrLf, Folder & "/class.txt")
             Assert.Equal({"Import", "Other"}, {oImport.btnImport.Text, oImport.radOther.Text})
+        End Using
+    End Sub
+
+    ' A showbar whose Participants > Load > Browse has loaded sFile.
+    Private Function Browse(sFile As String, ParamArray names() As String) As frmMain
+        File.WriteAllText(sFile, "<participantlist><headeritems><item type=""field"">Device ID</item><item type=""field"">First Name</item></headeritems><participants>" &
+            String.Concat(names.Select(Function(n) "<participant id=""" & n.Substring(1) & """><firstname>" & n & "</firstname></participant>")) & "</participants></participantlist>")
+        TPSettings.TPAllSettings.TPAppSettings.ApplicationSettings.FileLocation = Folder
+        Dim oMain As New frmMain
+        ControlModule.m_sWorkingDirectory = Folder
+        oMain.Show()
+        Using t As Timer = Answering(sFile)
+            GetType(frmMain).GetMethod("mnuBrowse_Click", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(oMain, {Nothing, EventArgs.Empty})
+        End Using
+        Return oMain
+    End Function
+
+    <Fact>
+    Public Sub ABrowsedListIsNamedByItsFileAndOpensInTheRegistrationTool()
+        Using oMain As frmMain = Browse(Folder & "/Algebra 1.tpl", "Ann", "Bob")
+            Assert.Equal("Algebra 1", ControlModule.m_oSession.ParticipantList.Name)
+            Using oTool As New frmRegistration
+                oTool.Show()
+                Assert.Equal("Bob", oTool.dgvRegistration.Rows(1).Cells(1).Value.ToString.Trim)
+            End Using
         End Using
     End Sub
 
