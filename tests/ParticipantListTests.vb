@@ -89,9 +89,9 @@ Public Class ParticipantListTests
     End Sub
 
     ' A showbar whose Participants > Load > Browse has loaded sFile.
-    Private Function Browse(sFile As String, ParamArray names() As String) As frmMain
+    Private Function Browse(sFile As String, ParamArray ids() As String) As frmMain
         File.WriteAllText(sFile, "<participantlist><headeritems><item type=""field"">Device ID</item><item type=""field"">First Name</item></headeritems><participants>" &
-            String.Concat(names.Select(Function(n) "<participant id=""" & n.Substring(1) & """><firstname>" & n & "</firstname></participant>")) & "</participants></participantlist>")
+            String.Concat(ids.Select(Function(id, i) "<participant id=""" & id & """><firstname>P" & i & "</firstname></participant>")) & "</participants></participantlist>")
         TPSettings.TPAllSettings.TPAppSettings.ApplicationSettings.FileLocation = Folder
         Dim oMain As New frmMain
         ControlModule.m_sWorkingDirectory = Folder
@@ -104,12 +104,28 @@ Public Class ParticipantListTests
 
     <Fact>
     Public Sub ABrowsedListIsNamedByItsFileAndOpensInTheRegistrationTool()
-        Using oMain As frmMain = Browse(Folder & "/Algebra 1.tpl", "Ann", "Bob")
+        Using oMain As frmMain = Browse(Folder & "/Algebra 1.tpl", "", "")
             Assert.Equal("Algebra 1", ControlModule.m_oSession.ParticipantList.Name)
             Using oTool As New frmRegistration
                 oTool.Show()
-                Assert.Equal("Bob", oTool.dgvRegistration.Rows(1).Cells(1).Value.ToString.Trim)
+                Assert.Equal("P1", oTool.dgvRegistration.Rows(1).Cells(1).Value.ToString.Trim)
             End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RegistrationKeepsEachPersonOnceWithTheClaimedId()
+        Using oMain As frmMain = Browse(Folder & "/class.tpl", "", "", "7")
+            Using oTool As New frmRegistration
+                oTool.Show()
+                oTool.SetDevice("05", "2")
+                Using t As Timer = Answering()
+                    oTool.Close()
+                End Using
+            End Using
+            Dim oList As TPParticipantList = ControlModule.m_oSession.ParticipantList
+            Assert.Equal({"", "5", "7"}, oList.Participants.Select(Function(p) p.DeviceID))
+            Assert.Equal("P1", oList.Participants("5").FirstName)
         End Using
     End Sub
 

@@ -151,7 +151,8 @@ Namespace TPSessionLibrary
 
         ''' <summary>
         ''' Takes the source's name, headers and participants. A participant whose device ID is
-        ''' already here keeps its object and responses and gets the source's header values.
+        ''' already here keeps its object and responses and gets the source's header values; one
+        ''' with no device ID here and the same header values is the same person and takes the ID.
         ''' </summary>
         Public Sub MergeParticipantList(ByVal oSource As TPParticipantList)
             Name = oSource.Name
@@ -164,10 +165,13 @@ Namespace TPSessionLibrary
             Next
             For Each oPart As TPParticipant In oSource.oParticipants
                 Dim oMine As TPParticipant = Participants(oPart.DeviceID)
+                If oMine Is Nothing Then oMine = oParticipants.Find(Function(p) p.DeviceID = "" AndAlso oSource.oHeaders.All(Function(h) h.Name = "Device ID" OrElse p.Header(h.Name) = oPart.Header(h.Name)))
                 If oMine Is Nothing Then
                     oMine = New TPParticipant(Me, oPart.DeviceID)
                     oParticipants.Add(oMine)
                     RegisterDeviceID(oMine)
+                ElseIf oMine.DeviceID = "" AndAlso oPart.DeviceID <> "" Then
+                    oMine.AssignDeviceID(oPart.DeviceID)
                 End If
                 oMine.bFromParticipantFile = oPart.bFromParticipantFile
                 For Each sKey As String In oPart.oHeaders.Keys
