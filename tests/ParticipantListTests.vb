@@ -130,6 +130,23 @@ Public Class ParticipantListTests
     End Sub
 
     <Fact>
+    Public Sub ABrowsedListMendedForRepeatedIdsKeepsItsNameAndFile()
+        Using t As New Timer With {.Interval = 300}
+            AddHandler t.Tick, Sub()
+                                   For Each oEditor As frmParticipantListEditor In Application.OpenForms.OfType(Of frmParticipantListEditor).ToList()
+                                       oEditor.dgvList.Rows(1).Cells(0).Value = "8"
+                                       oEditor.SaveList(False)
+                                       oEditor.Close()
+                                   Next
+                               End Sub
+            t.Start()
+            Using oMain As frmMain = Browse(Folder & "/dup.tpl", "7", "7")
+                Assert.Equal(("dup", Folder & "/dup.tpl"), (ControlModule.m_oSession.ParticipantList.Name, ControlModule.m_oSession.ParticipantList.LongName))
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub EditorRefusesToSaveARepeatedDeviceId()
         Dim oList As New TPParticipantList
         oList.AddHeader("Device ID")

@@ -373,7 +373,7 @@ Partial Public Class frmMain
             Dim oPFileCtrl As New TPPListFile
             Dim oXML As System.Xml.XmlDocument = oPFileCtrl.SilentOpen(FileName)
             If Not (oXML Is Nothing) Then
-                oPartList = New TPParticipantList
+                oPartList = New TPParticipantList With {.Name = oPartList.Name, .LongName = oPartList.LongName}
                 oPartList.Load(oXML)
                 ' Only a list that passes Valid after the re-read is accepted. Declining the edit,
                 ' an unreadable file, or remaining duplicates all return False.
