@@ -88,23 +88,28 @@ Public Class ParticipantListTests
         End Using
     End Sub
 
-    ' A showbar whose Participants > Load > Browse has loaded sFile.
-    Private Function Browse(sFile As String, ParamArray ids() As String) As frmMain
+    ' A list file of one participant, P0, P1..., for each ID.
+    Private Shared Function ListFile(sFile As String, ParamArray ids() As String) As String
         File.WriteAllText(sFile, "<participantlist><headeritems><item type=""field"">Device ID</item><item type=""field"">First Name</item></headeritems><participants>" &
             String.Concat(ids.Select(Function(id, i) "<participant id=""" & id & """><firstname>P" & i & "</firstname></participant>")) & "</participants></participantlist>")
+        Return sFile
+    End Function
+
+    ' A showbar whose menu handler (Load > Browse, Continue Session) has opened sFile.
+    Private Function Showbar(sHandler As String, sFile As String) As frmMain
         TPSettings.TPAllSettings.TPAppSettings.ApplicationSettings.FileLocation = Folder
         Dim oMain As New frmMain
         ControlModule.m_sWorkingDirectory = Folder
-        oMain.Show()
         Using t As Timer = Answering(sFile)
-            GetType(frmMain).GetMethod("mnuBrowse_Click", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(oMain, {Nothing, EventArgs.Empty})
+            oMain.Show()
+            GetType(frmMain).GetMethod(sHandler, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(oMain, {Nothing, EventArgs.Empty})
         End Using
         Return oMain
     End Function
 
     <Fact>
     Public Sub ABrowsedListIsNamedByItsFileAndOpensInTheRegistrationTool()
-        Using oMain As frmMain = Browse(Folder & "/Algebra 1.tpl", "", "")
+        Using oMain As frmMain = Showbar("mnuBrowse_Click", ListFile(Folder & "/Algebra 1.tpl", "", ""))
             Assert.Equal("Algebra 1", ControlModule.m_oSession.ParticipantList.Name)
             Using oTool As New frmRegistration
                 oTool.Show()
@@ -115,7 +120,7 @@ Public Class ParticipantListTests
 
     <Fact>
     Public Sub RegistrationKeepsEachPersonOnceWithTheClaimedId()
-        Using oMain As frmMain = Browse(Folder & "/class.tpl", "", "", "7")
+        Using oMain As frmMain = Showbar("mnuBrowse_Click", ListFile(Folder & "/class.tpl", "", "", "7"))
             Using oTool As New frmRegistration
                 oTool.Show()
                 oTool.SetDevice("05", "2")
@@ -130,6 +135,28 @@ Public Class ParticipantListTests
     End Sub
 
     <Fact>
+    Public Sub RegistrationOnAContinuedSessionKeepsTheClaimsInItsList()
+        ControlModule.m_sWorkingDirectory = Folder
+        Dim oSession As New TPSession
+        oSession.ParticipantList.Load(New TPPListFile().SilentOpen(ListFile(Folder & "/class.tpl", "", "")))
+        oSession.AddSingleQuestion().AddAnswer("A", eValueType.Correct)
+        Dim oFile As New TPSessionFile
+        oFile.SaveBackupData(oSession, False)
+        oFile.SilentSaveSession(Folder & "/s.tpz", False, True)
+
+        Using oMain As frmMain = Showbar("mnuContinueSession_Click", Folder & "/s.tpz")
+            Using oTool As New frmRegistration
+                oTool.Show()
+                oTool.SetDevice("5", "2")
+                Using t As Timer = Answering()
+                    oTool.Close()
+                End Using
+            End Using
+            Assert.Equal("P1", ControlModule.m_oSession.ParticipantList.Participants("5").FirstName)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ABrowsedListMendedForRepeatedIdsKeepsItsNameAndFile()
         Using t As New Timer With {.Interval = 300}
             AddHandler t.Tick, Sub()
@@ -140,7 +167,7 @@ Public Class ParticipantListTests
                                    Next
                                End Sub
             t.Start()
-            Using oMain As frmMain = Browse(Folder & "/dup.tpl", "7", "7")
+            Using oMain As frmMain = Showbar("mnuBrowse_Click", ListFile(Folder & "/dup.tpl", "7", "7"))
                 Assert.Equal(("dup", Folder & "/dup.tpl"), (ControlModule.m_oSession.ParticipantList.Name, ControlModule.m_oSession.ParticipantList.LongName))
             End Using
         End Using

@@ -258,6 +258,7 @@ Partial Public Class frmMain
                 ' Adding new participant list to Participants menu
                 ResetPListMenu()
                 m_oSession.ParticipantList.Name = sLoadedFilename
+                m_oSession.ParticipantList.LongName = sFilePath
                 mnuLoadPList.DropDownItems.Add("-")
                 Dim oItem As ToolStripMenuItem = CType(mnuLoadPList.DropDownItems.Add(sLoadedFilename), ToolStripMenuItem)
                 oItem.Text = sLoadedFilename
