@@ -95,21 +95,28 @@ Public Class ParticipantListTests
         Return sFile
     End Function
 
-    ' A showbar whose menu handler (Load > Browse, Continue Session) has opened sFile.
-    Private Function Showbar(sHandler As String, sFile As String) As frmMain
-        TPSettings.TPAllSettings.TPAppSettings.ApplicationSettings.FileLocation = Folder
+    ' A showbar working in sFolder.
+    Friend Shared Function Showbar(sFolder As String) As frmMain
+        TPSettings.TPAllSettings.TPAppSettings.ApplicationSettings.FileLocation = sFolder
         Dim oMain As New frmMain
-        ControlModule.m_sWorkingDirectory = Folder
-        Using t As Timer = Answering(sFile)
+        ControlModule.m_sWorkingDirectory = sFolder
+        Using t As Timer = Answering()
             oMain.Show()
-            GetType(frmMain).GetMethod(sHandler, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(oMain, {Nothing, EventArgs.Empty})
         End Using
         Return oMain
     End Function
 
+    ' Runs the showbar's menu handler (Load > Browse, Continue Session...), choosing sFile in its dialog.
+    Friend Shared Sub Choose(oMain As frmMain, sHandler As String, Optional sFile As String = Nothing)
+        Using t As Timer = Answering(sFile)
+            GetType(frmMain).GetMethod(sHandler, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(oMain, {Nothing, EventArgs.Empty})
+        End Using
+    End Sub
+
     <Fact>
     Public Sub ABrowsedListIsNamedByItsFileAndOpensInTheRegistrationTool()
-        Using oMain As frmMain = Showbar("mnuBrowse_Click", ListFile(Folder & "/Algebra 1.tpl", "", ""))
+        Using oMain As frmMain = Showbar(Folder)
+            Choose(oMain, "mnuBrowse_Click", ListFile(Folder & "/Algebra 1.tpl", "", ""))
             Assert.Equal("Algebra 1", ControlModule.m_oSession.ParticipantList.Name)
             Using oTool As New frmRegistration
                 oTool.Show()
@@ -120,7 +127,8 @@ Public Class ParticipantListTests
 
     <Fact>
     Public Sub RegistrationKeepsEachPersonOnceWithTheClaimedId()
-        Using oMain As frmMain = Showbar("mnuBrowse_Click", ListFile(Folder & "/class.tpl", "", "", "7"))
+        Using oMain As frmMain = Showbar(Folder)
+            Choose(oMain, "mnuBrowse_Click", ListFile(Folder & "/class.tpl", "", "", "7"))
             Using oTool As New frmRegistration
                 oTool.Show()
                 oTool.SetDevice("05", "2")
@@ -144,7 +152,8 @@ Public Class ParticipantListTests
         oFile.SaveBackupData(oSession, False)
         oFile.SilentSaveSession(Folder & "/s.tpz", False, True)
 
-        Using oMain As frmMain = Showbar("mnuContinueSession_Click", Folder & "/s.tpz")
+        Using oMain As frmMain = Showbar(Folder)
+            Choose(oMain, "mnuContinueSession_Click", Folder & "/s.tpz")
             Using oTool As New frmRegistration
                 oTool.Show()
                 oTool.SetDevice("5", "2")
@@ -167,7 +176,8 @@ Public Class ParticipantListTests
                                    Next
                                End Sub
             t.Start()
-            Using oMain As frmMain = Showbar("mnuBrowse_Click", ListFile(Folder & "/dup.tpl", "7", "7"))
+            Using oMain As frmMain = Showbar(Folder)
+                Choose(oMain, "mnuBrowse_Click", ListFile(Folder & "/dup.tpl", "7", "7"))
                 Assert.Equal(("dup", Folder & "/dup.tpl"), (ControlModule.m_oSession.ParticipantList.Name, ControlModule.m_oSession.ParticipantList.LongName))
             End Using
         End Using

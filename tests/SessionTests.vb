@@ -223,6 +223,19 @@ Public Class SessionTests
     End Sub
 
     <Fact>
+    Public Sub AfterAFailedContinueSessionSaveStillWritesTheSession()
+        File.WriteAllText(Folder & "/notes.tpz", "not a session")
+        Using oMain As frmMain = ParticipantListTests.Showbar(Folder)
+            MultiChoice(ControlModule.m_oSession, eValueType.Correct)
+            ControlModule.m_oSession.MakeDirty()
+            ParticipantListTests.Choose(oMain, "mnuSaveSession_Click", Folder & "/first.tpz")
+            ParticipantListTests.Choose(oMain, "mnuContinueSession_Click", Folder & "/notes.tpz")
+            ParticipantListTests.Choose(oMain, "mnuSaveSession_Click", Folder & "/again.tpz")
+            Assert.True(File.Exists(Folder & "/again.tpz"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub AnEnforcedListRefusesUnknownDevicesUntilItBecomesAnAutoList()
         Dim oSession As New TPSession
         Dim oLoaded As New TPParticipantList

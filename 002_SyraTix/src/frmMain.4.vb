@@ -169,12 +169,10 @@ Partial Public Class frmMain
         ' instead.
         If m_oSession IsNot Nothing AndAlso m_oSession.QuestionCount > 0 Then
 
-            ' The backup is written only when there are unsaved changes, and always before the
-            ' save itself.
-            If m_oSession.IsDirty() Then
-                'make a backup...
-                oFile.SaveBackupData(m_oSession, True)
-            End If
+            ' The backup is always written before the save itself: a Continue Session that failed
+            ' may have removed it.
+            'make a backup...
+            oFile.SaveBackupData(m_oSession, True)
 
             ' The dirty flag is cleared only on a successful save. A cancelled or failed save
             ' still counts as unsaved.
