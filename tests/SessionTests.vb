@@ -236,6 +236,22 @@ Public Class SessionTests
     End Sub
 
     <Fact>
+    Public Sub APollTakenAfterTheLastSaveIsOfferedBackAtTheNextStart()
+        ControlModule.m_oSession = New TPSession
+        ResponseDevices.PollMultiChoiceQuestion(2)
+        File.AppendAllText(Environment.GetEnvironmentVariable("SYRATIX_KEYPADS"), "S22 1" & vbLf)
+        Dim dUntil As Date = Now.AddSeconds(10)
+        While ControlModule.m_oSession.CurrentQuestion.ResponseCount = 0 AndAlso Now < dUntil
+            Windows.Forms.Application.DoEvents()
+        End While
+        ResponseDevices.EndPolling()
+
+        Using oMain As frmMain = ParticipantListTests.Showbar(Folder)
+            Assert.Equal("1", ControlModule.m_oSession(0).Responses("S22").Response)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub AnEnforcedListRefusesUnknownDevicesUntilItBecomesAnAutoList()
         Dim oSession As New TPSession
         Dim oLoaded As New TPParticipantList

@@ -147,6 +147,8 @@ Public Module ResponseDevices
     Public Sub EndPolling()
         oWebTimer.Stop()
         CallHost(Sub(oHost, sTicket) AddWebData(oHost.EndPolling(sTicket)))
+        ' A poll that took responses is written to the backup, which the next start offers back.
+        If bPolling AndAlso bFreshData Then Call New TPFileHandler.TPSessionFile().SaveBackupData(m_oSession)
         bPolling = False
         oPollingObject = Nothing
         Showbar()?.UpdatePollingStatus()
