@@ -11,7 +11,8 @@ Partial Public Class frmMain
     Public Function VerifyWorkingDirectory() As Boolean
         ' Order of preference: a subfolder of the user temp folder, then the executable folder,
         ' then the configured file location. False is returned only when none of them passes the
-        ' read-only check.
+        ' read-only check. The configured file location is made here on a first start.
+        IO.Directory.CreateDirectory(TPSettings.TPAllSettings.TPAppSettings.ApplicationSettings.FileLocation)
         If TPFileCheck.CheckFolderReadOnly(IO.Path.GetTempPath) = TPFileCheck.PathMsg.PathOK Then
             'User has write privileces to C:\Documents and Settings\user\Local Settings\Temp
             If Not IO.Directory.Exists(IO.Path.GetTempPath & "AlvaTra") Then
