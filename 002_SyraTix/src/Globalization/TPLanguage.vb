@@ -661,7 +661,7 @@ Public Class TPLanguage
         ' reading Value throws. A known Type value overwrites the language setting, so the file
         ' content, not the file name, decides the language. An unknown value leaves the setting as
         ' it was.
-        sLangAttribute = root.Attributes.Item("Type").Value
+        sLangAttribute = root.Attributes("Type").Value
 
         If sLangAttribute = "English-US" Then
             TPAllSettings.TPAppSettings.ApplicationSettings.Language = TPApplicationSettings.LanguageType.English_US
@@ -700,12 +700,12 @@ Public Class TPLanguage
 
                 Stringx = New TPLanguageEntry
                 Stringx.Text = Node.InnerText
-                Stringx.Comment = Node.Attributes.Item("comment").Value
+                Stringx.Comment = Node.Attributes("comment").Value
                 ' Assigning through Item adds new keys and replaces existing ones. A file can
                 ' therefore also bring keys the code never registered. Example: <String
                 ' Key="Cancel" comment="Button">translated text</String> replaces the English
                 ' "Cancel".
-                LanguageDictionary.Item(Node.Attributes.Item("Key").Value) = Stringx
+                LanguageDictionary.Item(Node.Attributes("Key").Value) = Stringx
             Next
         End If
 
