@@ -515,11 +515,11 @@ Partial Public Class frmMain
     Public Sub EndPolling(Optional ByVal OverrideShowResults As Boolean = False)
         ' Polling is ended first so that no response arrives while the results are read below.
         ResponseDevices.EndPolling()
-        ' In an anonymous session the anonymous state stays on. Only the per-question anonymous
-        ' option is undone here.
+        ' In an anonymous session the anonymous state stays on. A question polled with the
+        ' per-question anonymous option is made anonymous, and the option is undone here.
         If Not m_oSession.Anonymous Then
             mnuAnonymousQuestion.Enabled = True
-            SetAnonymous(False)
+            If mnuAnonymousQuestion.Checked Then m_oSession.CurrentQuestion.MakeAnonymous()
         End If
         mnuAnonymousQuestion.Checked = False
 
