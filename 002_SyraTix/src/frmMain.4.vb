@@ -449,6 +449,8 @@ Partial Public Class frmMain
                 mnuAnonymousQuestion.Enabled = False
                 SetAnonymous(True)
             End If
+            ' The response grid shows only the responders of the question now polled.
+            If m_oGrid IsNot Nothing AndAlso Not m_oGrid.IsDisposed Then m_oGrid.Clear()
 
             DisplayStopPollingButton()
 
