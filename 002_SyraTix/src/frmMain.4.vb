@@ -794,9 +794,10 @@ Partial Public Class frmMain
         Dim iReadFileType As Integer = TPFile.FileType.Unknown
         Dim nQuestionTypeCounts As QuestionTypeCounts = Nothing
         'to read and open any type of file
-        m_oTest = LoadQuestionList(CType(iReadFileType, TPFile.FileType), nQuestionTypeCounts, True)
+        Dim oList As TPSession = LoadQuestionList(CType(iReadFileType, TPFile.FileType), nQuestionTypeCounts, True)
 
-        If m_oTest Is Nothing Then Exit Sub
+        If oList Is Nothing Then Exit Sub
+        m_oTest = oList
         'If open succeeds, show the question list for editing.
         QuestionInfo.ResetQuestionInfo()
         mnuCloseQuestionList.Enabled = True

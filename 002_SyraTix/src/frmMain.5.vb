@@ -48,11 +48,13 @@ Partial Public Class frmMain
 
     ''' <summary>
     ''' Opens a question list or session through the open dialog. With bReportSkipped the user is
-    ''' told of the questions that could not be loaded.
+    ''' told of the questions that could not be loaded, and of a file that is not a question list.
     ''' </summary>
     Private Function LoadQuestionList(ByVal eFileType As TPFile.FileType, ByRef oCounts As QuestionTypeCounts, ByVal bReportSkipped As Boolean) As TPSession
         oCounts = New QuestionTypeCounts
-        Dim oList As TPSession = New TPQuestionFile().OpenFile(eFileType, oCounts)
+        Dim oFile As New TPQuestionFile
+        Dim oList As TPSession = oFile.OpenFile(eFileType, oCounts)
+        If oList Is Nothing AndAlso Not oFile.UserCancelled Then DisplayWarning(Globalization.TPLanguage.DISPLAYTEXT("LoadQListErr"), MsgBoxStyle.OkOnly, Globalization.TPLanguage.TPAWNAME)
         If bReportSkipped AndAlso oList IsNot Nothing AndAlso Parser.TPParser.iSkipped > 0 Then Parser.TPParser.DisplayMessage(True, True)
         Return oList
     End Function

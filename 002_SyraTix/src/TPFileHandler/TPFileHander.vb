@@ -395,7 +395,10 @@ Namespace TPFileHandler
 
                     Try ' load the question list
                         doc.Load(oDialog.FileName)
-                        Return TPSessionLibrary.TPSession.LoadQuestionList(doc, , oCounts)
+                        ' The list keeps its file, so the editor saves back to it.
+                        Dim oList As TPSessionLibrary.TPSession = TPSessionLibrary.TPSession.LoadQuestionList(doc, , oCounts)
+                        If oList IsNot Nothing Then oList.FileName = oDialog.FileName
+                        Return oList
 
                     Catch ex As Exception
                         Return Nothing
