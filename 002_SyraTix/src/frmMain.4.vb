@@ -659,6 +659,9 @@ Partial Public Class frmMain
                 Exit Property
             End If
 
+            ' The bar shrinks before the panel and labels are hidden, so the bottom-anchored labels
+            ' move with it (a hidden control is not moved) and come back at the bottom edge.
+            If Not bVisible Then Me.Height = Me.Height - pnlQuestionInfo.Height
             pnlQuestionInfo.Visible = bVisible
             mnuItemQuestionInfo.Checked = bVisible
 
@@ -687,7 +690,6 @@ Partial Public Class frmMain
                 btnPresentation.Visible = bVisible
                 lblSlidesLarge.Visible = bVisible
                 PillGradientOffset = -2
-                Me.Height = Me.Height - pnlQuestionInfo.Height
             End If
 
         End Set
