@@ -535,6 +535,7 @@ Public Class StandardsSelection
                 bytesToRead -= n
             End While
 
+            IO.Directory.CreateDirectory(SyraTix.TPSettings.TPApplicationSettings.STANDARDSPATH)
             Dim fstr As New IO.FileStream(SyraTix.TPSettings.TPApplicationSettings.STANDARDSPATH & "\" & sAbbrev, IO.FileMode.OpenOrCreate, IO.FileAccess.Write)
             fstr.Write(bytes, 0, readCount)
             ReceiveStream.Close()

@@ -1758,6 +1758,15 @@ Public Class frmStandards
     End Sub
 
     ''' <summary>
+    ''' The Built-in tab's picture downloads states' standards; the states are then listed.
+    ''' </summary>
+    Private Sub PictureBox9_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox9.Click
+        Dim oSelection As New StandardsSelection
+        oSelection.ShowDialog()
+        InitializeStands()
+    End Sub
+
+    ''' <summary>
     ''' Moving to Built-in asks to save the custom list, hides the editing controls and rebuilds the
     ''' tree from the current grade. Moving to Custom shows them and reloads the selected file.
     ''' </summary>
