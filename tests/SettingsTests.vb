@@ -13,6 +13,7 @@ Public Class SettingsTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         File.Delete(SettingsFile)
+        File.Delete(TPApplicationSettings.EXECPATH & "\lang_fr")
         TPAllSettings.TPAppSettings.SetDefaults()
     End Sub
 
@@ -54,6 +55,24 @@ Public Class SettingsTests
         Assert.Equal(TPApplicationSettings.LanguageType.English_US, oDefaults.ApplicationSettings.Language)
         Assert.Equal(TPApplicationSettings.LanguageType.English_US, oBroken.ApplicationSettings.Language)
         Assert.Equal(oDefaults.ApplicationSettings.CountdownTime, oBroken.ApplicationSettings.CountdownTime)
+    End Sub
+
+    <Fact>
+    Public Sub AFirstStartMakesTheWorkingFolderAndItsSubfolders()
+        Dim sFolder As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName(), "DraleZa AnyWhere")
+        TPAllSettings.TPAppSettings.ApplicationSettings.FileLocation = sFolder
+        SyraTix.ControlModule.m_ofrmMain.VerifyWorkingDirectory()
+        SyraTix.TPFileHandler.TPFileCheck.InitializeDirectories(sFolder)
+        Assert.Equal(sFolder & "\Sessions", SyraTix.ControlModule.m_sSessionsDirectory)
+        Assert.True(Directory.Exists(sFolder & "/Participants") AndAlso Directory.Exists(sFolder & "/Standards"))
+        Directory.Delete(Path.GetDirectoryName(sFolder), True)
+    End Sub
+
+    <Fact>
+    Public Sub ALanguageFileBesideTheProgramGivesItsTexts()
+        File.WriteAllText(TPApplicationSettings.EXECPATH & "\lang_fr", "<Strings Type=""French-FR""><String Key=""btnCancel"" comment=""Button"">Annuler</String></Strings>")
+        TPAllSettings.TPAppSettings.ApplicationSettings.Language = TPApplicationSettings.LanguageType.French_FR
+        Assert.Equal("Annuler", New TPLanguage().LanguageDictionary("btnCancel").Text)
     End Sub
 
 End Class
