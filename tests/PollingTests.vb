@@ -77,6 +77,22 @@ Public Class PollingTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub AnAnonymousQuestionIsSavedWithoutItsDeviceIDs()
+        Dim oShowbar As frmMain = ControlModule.m_ofrmMain
+        oShowbar.Show()
+        ResponseDevices.PollMultiChoiceQuestion(4)
+        oShowbar.mnuAnonymousQuestion.PerformClick()
+        Dim q As TPQuestion = ControlModule.m_oSession.CurrentQuestion
+        Press("A1 1", "A2 2", "A3 3")
+        WaitFor(Function() q.ResponseCount = 3)
+        oShowbar.EndPolling(True)
+        Dim sSaved As String = ControlModule.m_oSession.Save().OuterXml
+        Assert.Contains("anonymous=""True""", sSaved)
+        Assert.DoesNotContain("<response id=""A1""", sSaved)
+        Assert.False(oShowbar.mnuAnonymousQuestion.Checked)
+    End Sub
+
     Public ReadOnly Property Title As String Implements TPPollingObject.Title
         Get
             Return "test"
