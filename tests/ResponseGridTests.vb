@@ -42,4 +42,25 @@ Public Class ResponseGridTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub APollsStartShowsOnlyItsOwnResponders()
+        ControlModule.m_oSession = New TPSession
+        Dim oShowbar As frmMain = ControlModule.m_ofrmMain
+        oShowbar.Show()
+        oShowbar.ToggleResponseGrid()
+        Dim oGrid As frmResponseGrid = Application.OpenForms.OfType(Of frmResponseGrid).Single
+        Dim iAnswered As Integer = Color.FromArgb(255, TPSettings.TPAllSettings.TPAppSettings.ApplicationSettings.GridCellColor1).ToArgb
+        ResponseDevices.PollMultiChoiceQuestion(4)
+        File.AppendAllText(Environment.GetEnvironmentVariable("SYRATIX_KEYPADS"), "K1 1" & vbLf)
+        While ControlModule.m_oSession.CurrentQuestion.ResponseCount = 0
+            Application.DoEvents()
+        End While
+        oShowbar.EndPolling(True)
+        Assert.Contains(iAnswered, Colours(oGrid))
+        ResponseDevices.PollMultiChoiceQuestion(4)
+        Assert.DoesNotContain(iAnswered, Colours(oGrid))
+        oShowbar.EndPolling(True)
+        oShowbar.ToggleResponseGrid()
+    End Sub
+
 End Class
