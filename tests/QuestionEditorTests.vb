@@ -171,4 +171,64 @@ Public Class QuestionEditorTests
         End Using
     End Sub
 
+    ''' <summary>Runs oAction while modal windows are answered: a file dialog with sFile, a message with OK. Returns their titles.</summary>
+    Private Shared Function Answering(sFile As String, oAction As Action) As List(Of String)
+        Dim oTitles As New List(Of String)
+        Dim oAnswerer As New Timer With {.Interval = 50}
+        Dim Below As Func(Of Control, IEnumerable(Of Control)) = Nothing
+        Below = Function(c) c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(Below(x)))
+        AddHandler oAnswerer.Tick, Sub()
+                                       For Each f As Form In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Modal AndAlso x.AcceptButton IsNot Nothing).ToArray()
+                                           oTitles.Add(f.Text)
+                                           For Each c As ComboBox In Below(f).OfType(Of ComboBox).Where(Function(x) x.DropDownStyle = ComboBoxStyle.DropDown)
+                                               c.Text = sFile
+                                           Next
+                                           f.AcceptButton.PerformClick()
+                                       Next
+                                   End Sub
+        oAnswerer.Start()
+        oAction()
+        oAnswerer.Stop()
+        Return oTitles
+    End Function
+
+    Private Function OpenQuiz() As frmMain
+        File.WriteAllText(Folder & "/quiz.tpq", "<slides><slide type=""Q""><question>Capital of France?</question><answers><answer>Paris</answer><answer>Lyon</answer></answers></slide></slides>")
+        Dim oShowbar As frmMain = ControlModule.m_ofrmMain
+        oShowbar.Show()
+        Answering(Folder & "/quiz.tpq", AddressOf oShowbar.mnuOpenQuestionList.PerformClick)
+        Return oShowbar
+    End Function
+
+    <Fact>
+    Public Sub AFileThatIsNotAQuestionListIsReportedAndTheLoadedListStays()
+        Dim oShowbar As frmMain = OpenQuiz()
+        Dim oLoaded As TPSession = ControlModule.m_oTest
+        File.WriteAllText(Folder & "/notes.txt", "just text")
+        Dim oTitles As List(Of String) = Answering(Folder & "/notes.txt", AddressOf oShowbar.mnuOpenQuestionList.PerformClick)
+        Assert.Contains(Globalization.TPLanguage.TPAWNAME, oTitles)
+        Assert.Same(oLoaded, ControlModule.m_oTest)
+    End Sub
+
+    <Fact>
+    Public Sub AnOpenedListIsSavedBackToItsFile()
+        OpenQuiz()
+        File.Delete(Folder & "/quiz.tpq")
+        Using oEditor As New frmQuestionEditor(ControlModule.m_oTest)
+            oEditor.Show()
+            Dim oTools As ToolStrip = oEditor.Controls.Find("tsEditor", True)(0)
+            Answering(Folder & "/other.tpq", AddressOf oTools.Items("btnSave").PerformClick)
+        End Using
+        Assert.True(File.Exists(Folder & "/quiz.tpq"))
+    End Sub
+
+    <Fact>
+    Public Sub ALoadedListsCountAndPresentationButtonSitInsideTheShowbar()
+        Dim oShowbar As frmMain = OpenQuiz()
+        oShowbar.mnuCloseQuestionList.PerformClick()
+        Answering(Folder & "/quiz.tpq", AddressOf oShowbar.mnuOpenQuestionList.PerformClick)
+        Assert.InRange(oShowbar.lblSlidesSmall.Bottom, 1, oShowbar.ClientSize.Height)
+        Assert.InRange(oShowbar.btnPresentation.Bottom, 1, oShowbar.ClientSize.Height)
+    End Sub
+
 End Class
