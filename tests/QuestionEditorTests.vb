@@ -97,6 +97,43 @@ Public Class QuestionEditorTests
     End Sub
 
     <Fact>
+    Public Sub TheBuiltInTabDownloadsAStateFromTheStandardsServiceAndListsIt()
+        If Directory.Exists(TPSettings.TPApplicationSettings.STANDARDSPATH) Then Directory.Delete(TPSettings.TPApplicationSettings.STANDARDSPATH, True)
+        ControlModule.m_sStandardsDirectory = Folder
+        Directory.CreateDirectory(Folder & "/zip")
+        Directory.CreateDirectory(Folder & "/data/standards")
+        File.WriteAllText(Folder & "/zip/AL_math.xml", "<STANDARDS />")
+        Dim oZip As New Chilkat.Zip
+        oZip.NewZip(Folder & "/data/standards/AL.zip")
+        oZip.AppendFiles(Folder & "/zip", False)
+        oZip.WriteZipAndClose()
+        Dim iPort As Integer
+        Dim oServer As Diagnostics.Process = StandInServerTests.StartServer(Folder & "/data", iPort)
+        SyraTix.My.MySettings.Default("SyraTix_WSStandards_StandardsDownload") = "http://127.0.0.1:" & iPort & "/standardsdownload.asmx"
+        Dim oSession As New TPSession
+        oSession.AddSingleQuestion().Text = "Half of 8?"
+        Dim oForm As New frmStandards(oSession, False)
+        Dim oStates() As String = Nothing
+        Dim oAnswerer As New Timer With {.Interval = 50}
+        AddHandler oAnswerer.Tick, Sub()
+                                       For Each f As StandardsSelection In Application.OpenForms.OfType(Of StandardsSelection).ToArray()
+                                           CType(f.Controls.Find("ckbAlabama", True)(0), CheckBox).Checked = True
+                                           CType(f.Controls.Find("btnDone", True)(0), Button).PerformClick()
+                                       Next
+                                   End Sub
+        AddHandler oForm.Shown, Sub()
+                                    oAnswerer.Start()
+                                    GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(oForm.Controls.Find("PictureBox9", True)(0), {EventArgs.Empty})
+                                    oStates = CType(oForm.Controls.Find("cboState", True)(0), ComboBox).Items.Cast(Of String).ToArray()
+                                    CType(oForm.Controls.Find("btnDone", True)(0), Button).PerformClick()
+                                End Sub
+        Answering(Nothing, AddressOf oForm.ShowWizard)
+        oAnswerer.Stop()
+        StandInServerTests.StopServer(oServer, Folder & "/data")
+        Assert.Equal({"AL - Alabama"}, oStates)
+    End Sub
+
+    <Fact>
     Public Sub DeletingRenumbersTheRestAndReorderingMovesTheQuestionInTheSession()
         Dim oSession As New TPSession
         For Each s As String In {"A", "B", "C"}
