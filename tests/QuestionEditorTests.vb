@@ -231,6 +231,7 @@ Public Class QuestionEditorTests
 
     Private Function OpenQuiz() As frmMain
         File.WriteAllText(Folder & "/quiz.tpq", "<slides><slide type=""Q""><question>Capital of France?</question><answers><answer>Paris</answer><answer>Lyon</answer></answers></slide></slides>")
+        ControlModule.m_oSession = New TPSession
         Dim oShowbar As frmMain = ControlModule.m_ofrmMain
         oShowbar.Show()
         Answering(Folder & "/quiz.tpq", AddressOf oShowbar.mnuOpenQuestionList.PerformClick)
