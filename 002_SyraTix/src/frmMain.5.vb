@@ -48,7 +48,7 @@ Partial Public Class frmMain
 
     ''' <summary>
     ''' Opens a question list or session through the open dialog. With bReportSkipped the user is
-    ''' told of the questions that could not be loaded, and of a file that is not a question list.
+    ''' told of the questions that could not be loaded. A file that is not a question list is reported.
     ''' </summary>
     Private Function LoadQuestionList(ByVal eFileType As TPFile.FileType, ByRef oCounts As QuestionTypeCounts, ByVal bReportSkipped As Boolean) As TPSession
         oCounts = New QuestionTypeCounts
