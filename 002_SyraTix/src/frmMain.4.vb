@@ -448,6 +448,8 @@ Partial Public Class frmMain
                 mnuAnonymousQuestion.Enabled = False
                 SetAnonymous(True)
             End If
+            ' The response grid shows only the responders of the question now polled.
+            If m_oGrid IsNot Nothing AndAlso Not m_oGrid.IsDisposed Then m_oGrid.Clear()
 
             DisplayStopPollingButton()
 
@@ -514,11 +516,11 @@ Partial Public Class frmMain
     Public Sub EndPolling(Optional ByVal OverrideShowResults As Boolean = False)
         ' Polling is ended first so that no response arrives while the results are read below.
         ResponseDevices.EndPolling()
-        ' In an anonymous session the anonymous state stays on. Only the per-question anonymous
-        ' option is undone here.
+        ' In an anonymous session the anonymous state stays on. A question polled with the
+        ' per-question anonymous option is made anonymous, and the option is undone here.
         If Not m_oSession.Anonymous Then
             mnuAnonymousQuestion.Enabled = True
-            SetAnonymous(False)
+            If mnuAnonymousQuestion.Checked Then m_oSession.CurrentQuestion.MakeAnonymous()
         End If
         mnuAnonymousQuestion.Checked = False
 
@@ -656,6 +658,9 @@ Partial Public Class frmMain
                 Exit Property
             End If
 
+            ' The bar shrinks before the panel and labels are hidden, so the bottom-anchored labels
+            ' move with it (a hidden control is not moved) and come back at the bottom edge.
+            If Not bVisible Then Me.Height = Me.Height - pnlQuestionInfo.Height
             pnlQuestionInfo.Visible = bVisible
             mnuItemQuestionInfo.Checked = bVisible
 
@@ -684,7 +689,6 @@ Partial Public Class frmMain
                 btnPresentation.Visible = bVisible
                 lblSlidesLarge.Visible = bVisible
                 PillGradientOffset = -2
-                Me.Height = Me.Height - pnlQuestionInfo.Height
             End If
 
         End Set
@@ -791,9 +795,10 @@ Partial Public Class frmMain
         Dim iReadFileType As Integer = TPFile.FileType.Unknown
         Dim nQuestionTypeCounts As QuestionTypeCounts = Nothing
         'to read and open any type of file
-        m_oTest = LoadQuestionList(CType(iReadFileType, TPFile.FileType), nQuestionTypeCounts, True)
+        Dim oList As TPSession = LoadQuestionList(CType(iReadFileType, TPFile.FileType), nQuestionTypeCounts, True)
 
-        If m_oTest Is Nothing Then Exit Sub
+        If oList Is Nothing Then Exit Sub
+        m_oTest = oList
         'If open succeeds, show the question list for editing.
         QuestionInfo.ResetQuestionInfo()
         mnuCloseQuestionList.Enabled = True
