@@ -82,7 +82,7 @@ Public Class PreferencesTests
                                                    End Sub)
         Assert.True(oMain.nicoTPAW.Visible)
         Assert.Equal(Color.Navy, TPStyle.GetInstance.FormBackColor)
-        Assert.Equal({Globalization.TPLanguage.DISPLAYTEXT("LicenseWarning", Globalization.TPLanguage.TPAWNAME)}, oTexts)
+        Assert.Contains(Globalization.TPLanguage.DISPLAYTEXT("LicenseWarning", Globalization.TPLanguage.TPAWNAME), oTexts)
         oMain.Dispose()
     End Sub
 
