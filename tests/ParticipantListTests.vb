@@ -100,8 +100,18 @@ Public Class ParticipantListTests
         TPSettings.TPAllSettings.TPAppSettings.ApplicationSettings.FileLocation = sFolder
         Dim oMain As New frmMain
         ControlModule.m_sWorkingDirectory = sFolder
+        Return Shown(oMain)
+    End Function
+
+    ' The showbar shown, its start's messages answered: a recovery prompt, and the licence warning
+    ' of the stand-in's receiver, which reaches the showbar just after its start.
+    Friend Shared Function Shown(oMain As frmMain) As frmMain
         Using t As Timer = Answering()
             oMain.Show()
+            Dim until As Date = Now.AddSeconds(1)
+            While Now < until
+                Application.DoEvents()
+            End While
         End Using
         Return oMain
     End Function

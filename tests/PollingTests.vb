@@ -79,8 +79,7 @@ Public Class PollingTests
 
     <Fact>
     Public Sub AnAnonymousQuestionIsSavedWithoutItsDeviceIDs()
-        Dim oShowbar As frmMain = ControlModule.m_ofrmMain
-        oShowbar.Show()
+        Dim oShowbar As frmMain = ParticipantListTests.Shown(ControlModule.m_ofrmMain)
         ResponseDevices.PollMultiChoiceQuestion(4)
         oShowbar.mnuAnonymousQuestion.PerformClick()
         Dim q As TPQuestion = ControlModule.m_oSession.CurrentQuestion

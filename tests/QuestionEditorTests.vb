@@ -232,8 +232,8 @@ Public Class QuestionEditorTests
     Private Function OpenQuiz() As frmMain
         File.WriteAllText(Folder & "/quiz.tpq", "<slides><slide type=""Q""><question>Capital of France?</question><answers><answer>Paris</answer><answer>Lyon</answer></answers></slide></slides>")
         ControlModule.m_oSession = New TPSession
-        Dim oShowbar As frmMain = ControlModule.m_ofrmMain
-        oShowbar.Show()
+        ControlModule.m_sSessionsDirectory = Folder
+        Dim oShowbar As frmMain = ParticipantListTests.Shown(ControlModule.m_ofrmMain)
         Answering(Folder & "/quiz.tpq", AddressOf oShowbar.mnuOpenQuestionList.PerformClick)
         Return oShowbar
     End Function

@@ -45,8 +45,7 @@ Public Class ResponseGridTests
     <Fact>
     Public Sub APollsStartShowsOnlyItsOwnResponders()
         ControlModule.m_oSession = New TPSession
-        Dim oShowbar As frmMain = ControlModule.m_ofrmMain
-        oShowbar.Show()
+        Dim oShowbar As frmMain = ParticipantListTests.Shown(ControlModule.m_ofrmMain)
         oShowbar.ToggleResponseGrid()
         Dim oGrid As frmResponseGrid = Application.OpenForms.OfType(Of frmResponseGrid).Single
         Dim iAnswered As Integer = Color.FromArgb(255, TPSettings.TPAllSettings.TPAppSettings.ApplicationSettings.GridCellColor1).ToArgb
