@@ -200,4 +200,17 @@ Public Class ExportWizardTests
         Next
     End Sub
 
+    <Fact>
+    Public Sub ASessionPolledWithNoParticipantListExportsARowPerAnsweringKeypad()
+        ControlModule.m_oSession = New TPSession
+        Dim q As TPQuestion = ControlModule.m_oSession.AddSingleQuestion()
+        q.SetAnswers({"1", "2", "3", "4"})
+        For Each s As String In {"K1 1", "K2 2", "K3 2"}
+            q.AddResponse(s.Split(" "c)(0), s.Split(" "c)(1), Now)
+        Next
+        CallForm("FillSessions")
+        ' The responses column, next to last in each row after the header.
+        Assert.Equal({"1", "2", "2"}, SaveThroughWizard(Ctl("cboSchemes").Items(0)).Skip(1).Select(Function(l) l.Split(","c).Reverse()(1)))
+    End Sub
+
 End Class

@@ -162,6 +162,12 @@ Public Class LMSAdapterTests
             f.rbExport.Checked = True
             f.btnNext.PerformClick()
             f.rbExistingItem.PerformClick()
+            ' Another session, from a file that is missing: the session load message, and no upload.
+            f.rbOther.Checked = True
+            f.txtSession.Text = Path.Combine(Data, "missing.tpz")
+            Assert.Equal({TPLanguage.DISPLAYTEXT("SessionLoadFailed")}, Finish(f))
+            Assert.Null(Saved("sakai").SelectSingleNode("//item[@title='Quiz 0']/score"))
+            f.rbCurrent.Checked = True
             Assert.Equal({TPLanguage.DISPLAYTEXT("LMSGUI-SuccessfulExportMsg")}, Finish(f))
         End Using
         ControlModule.m_oSession = Nothing

@@ -46,6 +46,19 @@ Public Class PollingTests
     End Sub
 
     <Fact>
+    Public Sub APollIsScoredIntoTheParticipantsPointsWhenItEnds()
+        ResponseDevices.PollMultiChoiceQuestion("Capital?", {"Paris", "Lyon"})
+        Dim q As TPQuestion = ControlModule.m_oSession.CurrentQuestion
+        q.Answers(0).ValueType = eValueType.Correct
+        q.Answers(1).ValueType = eValueType.Incorrect
+        Press("K1 1", "K2 2")
+        WaitFor(Function() q.ResponseCount = 2)
+        ResponseDevices.EndPolling()
+        Assert.Equal({1.0, 0.0}, {"K1", "K2"}.Select(Function(id) ControlModule.m_oSession.ParticipantList.Participants(id).Score))
+        Assert.Equal(eValueType.Correct, q.Responses("K1").State)
+    End Sub
+
+    <Fact>
     Public Sub APollingObjectTakesThePressesAndFeedbackInsteadOfTheSession()
         ResponseDevices.StartPolling(Me)
         Press("E1 5", "E2 ?lost")

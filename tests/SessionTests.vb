@@ -60,6 +60,7 @@ Public Class SessionTests
         Assert.Equal(2.0, r.Responses("7").Points)
         Assert.Equal(eValueType.Incorrect, r.Responses("8").State)
         Assert.Equal("N8", oOpened.ParticipantList.Participants("8").FirstName)
+        Assert.Equal(2.0, oOpened.ParticipantList.Participants("7").Score)
         Assert.Same(r.Responses("7"), oOpened.ParticipantList.Participants("7")(r.Key))
         Assert.Equal("Too fast", oOpened.UserFeedBack(0).Message)
         Assert.False(oOpened.Anonymous)
@@ -200,6 +201,18 @@ Public Class SessionTests
         q.CaseSensitive = True
         Assert.Equal(eValueType.Incorrect, ScoreOf(q, "paris"))
         Assert.Equal(eValueType.Correct, ScoreOf(q, "Paris"))
+    End Sub
+
+    <Fact>
+    Public Sub AFillInTheBlankAnswerOfTheSecondKeywordStaysCorrectWhenTheSessionIsReadBack()
+        Dim oSession As New TPSession
+        Dim q As TPQuestion = oSession.AddFillBlankQuestion()
+        q.ScoringInfo.KeywordValueType = eValueType.Correct
+        q.SetAnswers({"blue", "azure"})
+        q.AddResponse("K2", "azure", T)
+        Dim oRead As New TPSession
+        Assert.True(oRead.Load(oSession.Save()))
+        Assert.Equal(eValueType.Correct, oRead(0).Responses("K2").State)
     End Sub
 
     Private Function ScoreOf(q As TPQuestion, sText As String) As eValueType

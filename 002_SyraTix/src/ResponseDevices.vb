@@ -147,8 +147,14 @@ Public Module ResponseDevices
     Public Sub EndPolling()
         oWebTimer.Stop()
         CallHost(Sub(oHost, sTicket) AddWebData(oHost.EndPolling(sTicket)))
-        ' A poll that took responses is written to the backup, which the next start offers back.
-        If bPolling AndAlso bFreshData Then Call New TPFileHandler.TPSessionFile().SaveBackupData(m_oSession)
+        ' A poll that took responses is scored and written to the backup, which the next start offers back.
+        If bPolling AndAlso bFreshData Then
+            m_oSession.CurrentQuestion.Score()
+            For Each oParticipant As TPParticipant In m_oSession.ParticipantList.Participants
+                oParticipant.CalculatePoints()
+            Next
+            Call New TPFileHandler.TPSessionFile().SaveBackupData(m_oSession)
+        End If
         bPolling = False
         oPollingObject = Nothing
         Showbar()?.UpdatePollingStatus()

@@ -295,7 +295,8 @@ Partial Friend Class frmExportWiz
             dgvInfo.Columns.Add(oHeader.Name, ParticipantMethods.GetValueFromKey(oHeader.Name))
         Next
         For Each oPart As TPParticipant In oSession.ParticipantList.Participants
-            dgvInfo.Rows.Add(oSession.ParticipantList.oHeaders.Select(Function(oHeader) oPart.Header(oHeader.Name)).ToArray)
+            ' A session polled with no participant list has no headers, so no columns to fill.
+            If dgvInfo.ColumnCount > 0 Then dgvInfo.Rows.Add(oSession.ParticipantList.oHeaders.Select(Function(oHeader) oPart.Header(oHeader.Name)).ToArray)
         Next
         For Each oHeader As TPParticipantHeader In oSession.ParticipantList.oHeaders
             oItem = lvFields.Items.Add(ParticipantMethods.GetValueFromKey(oHeader.Name))

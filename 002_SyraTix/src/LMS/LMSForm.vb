@@ -248,7 +248,8 @@ Namespace LMSForm
         ''' <summary>Uploads the scores of the chosen session, and e-mails the reports if asked.</summary>
         Friend Sub ExportGrades()
             Dim oSession As TPSession = If(rbCurrent.Checked, ControlModule.m_oSession, New TPFileHandler.TPSessionFile().SilentOpenSession(txtSession.Text, False))
-            If oSession Is Nothing OrElse Not oSession.ParticipantList.Participants.Any(Function(p) p.DeviceID <> "") Then
+            If oSession Is Nothing Then Warn(TPLanguage.DISPLAYTEXT("SessionLoadFailed")) : Return
+            If Not oSession.ParticipantList.Participants.Any(Function(p) p.DeviceID <> "") Then
                 Warn(TPLanguage.DISPLAYTEXT("LMSGUI-AnonSessionExp")) : Return
             End If
             Dim oItem As LMSGradebookDescriptor

@@ -151,8 +151,8 @@ Namespace TPSessionLibrary
                         '## Set Keywords
                         'Grab the entire raw text passed in to by the Keywords node
                         If Not oChild.InnerText Is Nothing Then
-                            'The keywords are separated by semicolons
-                            Dim saKeywords As String() = Split(oChild.InnerText, ";")
+                            'The keywords are separated by semicolons (Save writes "; ")
+                            Dim saKeywords As String() = Split(oChild.InnerText, ";").Select(Function(s) s.Trim).ToArray
                             SetAnswers(saKeywords)
                         End If
 

@@ -1119,6 +1119,8 @@ Public Class TPSession
                 ParticipantList.oUnassignedAnonymous.Add(H)
             Next
         End If
+        ' Participants were read before their responses, so their points are rebuilt as after a 2006 load.
+        ParticipantList.Fix2006()
         Return True
     End Function
 #End Region
