@@ -62,4 +62,17 @@ Public Class ResponseGridTests
         oShowbar.ToggleResponseGrid()
     End Sub
 
+    <Fact>
+    Public Sub ViewResponseGridOpensOnTheFirstClickAfterTheGridWasClosed()
+        ControlModule.m_oSession = New TPSession
+        Dim oShowbar As frmMain = ParticipantListTests.Shown(ControlModule.m_ofrmMain)
+        oShowbar.mnuResponseGrid.PerformClick()
+        Application.OpenForms.OfType(Of frmResponseGrid).Single.Close()
+        Assert.False(oShowbar.mnuResponseGrid.Checked)
+        oShowbar.mnuResponseGrid.PerformClick()
+        Assert.True(Application.OpenForms.OfType(Of frmResponseGrid).Single.Visible)
+        Assert.True(oShowbar.mnuResponseGrid.Checked)
+        oShowbar.mnuResponseGrid.PerformClick()
+    End Sub
+
 End Class

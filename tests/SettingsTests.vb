@@ -48,6 +48,24 @@ Public Class SettingsTests
     End Sub
 
     <Fact>
+    Public Sub AWindowReopensWhereItWasLeftAfterTheSettingsAreSavedAndLoaded()
+        Using oGrid As New SyraTix.frmResponseGrid
+            oGrid.Show()
+            oGrid.Bounds = New Rectangle(100, 100, 600, 300)
+            oGrid.Close()
+        End Using
+        TPAllSettings.TPAppSettings.UpdateSettingsXML()
+        ' The grid's entry as a new run has it: no settings node, not yet loaded.
+        SyraTix.TPFormInfo.FormData("frmResponseGrid").SettingsNode = Nothing
+        SyraTix.TPFormInfo.FormData("frmResponseGrid").FirstLoad = False
+        TPAllSettings.TPAppSettings.Load()
+        Using oGrid As New SyraTix.frmResponseGrid
+            oGrid.Show()
+            Assert.Equal(New Rectangle(100, 100, 600, 300), oGrid.Bounds)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub AMissingOrBrokenFileGivesTheDefaults()
         Dim oDefaults As New TPAllSettings
         File.WriteAllText(SettingsFile, "<settings><language>42</language><countdowntime>x</countdowntime></settings>")

@@ -5,10 +5,10 @@
 Public Class TPFormInfo
 
     ''' <summary>
-    ''' One shared entry per name for the whole process. FormData creates the list on first use, so
-    ''' FormList relies on FormData having been called at least once.
+    ''' One shared entry per name for the whole process. The list exists from the start, so FormList
+    ''' (saved by TPAllSettings.UpdateSettingsXML) is empty before FormData's first call.
     ''' </summary>
-    Private Shared oFormList As SortedList(Of String, TPFormInfo)
+    Private Shared oFormList As New SortedList(Of String, TPFormInfo)
 
     Private WithEvents oForm As System.Windows.Forms.Form
     Private bInitializing As Boolean
@@ -169,8 +169,8 @@ Public Class TPFormInfo
 
             oNode = oRootNode.SelectSingleNode("window")
             If (Not oNode Is Nothing) Then
-                If (oNode.HasAttribute("state") AndAlso oNode.Attributes.Item("state").Value <> "" AndAlso IsNumeric(oNode.Attributes.Item("state").Value)) Then
-                    eState = CInt(Val(oNode.Attributes.Item("state").Value))
+                If (oNode.HasAttribute("state") AndAlso oNode.Attributes("state").Value <> "" AndAlso IsNumeric(oNode.Attributes("state").Value)) Then
+                    eState = CInt(Val(oNode.Attributes("state").Value))
                 End If
             End If
             ' A docked window skips saved size and location entirely. Its position comes from
@@ -180,21 +180,21 @@ Public Class TPFormInfo
                 If (Not oNode Is Nothing) Then
                     ' frmMain stores only a width (see Update), so its height is never restored.
                     If (oForm.Name <> "frmMain") Then
-                        If (oNode.HasAttribute("width") AndAlso oNode.Attributes.Item("width").Value <> "" AndAlso IsNumeric(oNode.Attributes.Item("width").Value)) Then
-                            oForm.Width = CInt(Val(oNode.Attributes.Item("width").Value))
+                        If (oNode.HasAttribute("width") AndAlso oNode.Attributes("width").Value <> "" AndAlso IsNumeric(oNode.Attributes("width").Value)) Then
+                            oForm.Width = CInt(Val(oNode.Attributes("width").Value))
                         End If
-                        If (oNode.HasAttribute("height") AndAlso oNode.Attributes.Item("height").Value <> "" AndAlso IsNumeric(oNode.Attributes.Item("height").Value)) Then
-                            oForm.Height = CInt(Val(oNode.Attributes.Item("height").Value))
+                        If (oNode.HasAttribute("height") AndAlso oNode.Attributes("height").Value <> "" AndAlso IsNumeric(oNode.Attributes("height").Value)) Then
+                            oForm.Height = CInt(Val(oNode.Attributes("height").Value))
                         End If
                     Else
                         Dim frm As frmMain = CType(oForm, frmMain)
                         ' For frmMain the saved width is compared with the current one. If they
                         ' differ, ToggleShowbarInformation(False) is called instead of assigning
                         ' the width.
-                        If (oNode.HasAttribute("width") AndAlso oNode.Attributes.Item("width").Value <> "" AndAlso IsNumeric(oNode.Attributes.Item("width").Value) AndAlso Not frm.Width = Val(oNode.Attributes.Item("width").Value)) Then
+                        If (oNode.HasAttribute("width") AndAlso oNode.Attributes("width").Value <> "" AndAlso IsNumeric(oNode.Attributes("width").Value) AndAlso Not frm.Width = Val(oNode.Attributes("width").Value)) Then
                             frm.ToggleShowbarInformation(False)
                         Else
-                            frm.Width = CInt(Val(oNode.Attributes.Item("width").Value))
+                            frm.Width = CInt(Val(oNode.Attributes("width").Value))
                         End If
                     End If
                 Else
@@ -204,11 +204,11 @@ Public Class TPFormInfo
                 End If
                 oNode = oRootNode.SelectSingleNode("location")
                 If (Not oNode Is Nothing) Then
-                    If (oNode.HasAttribute("x") AndAlso oNode.Attributes.Item("x").Value <> "" AndAlso IsNumeric(oNode.Attributes.Item("x").Value)) Then
-                        oForm.Left = CInt(Val(oNode.Attributes.Item("x").Value))
+                    If (oNode.HasAttribute("x") AndAlso oNode.Attributes("x").Value <> "" AndAlso IsNumeric(oNode.Attributes("x").Value)) Then
+                        oForm.Left = CInt(Val(oNode.Attributes("x").Value))
                     End If
-                    If (oNode.HasAttribute("y") AndAlso oNode.Attributes.Item("y").Value <> "" AndAlso IsNumeric(oNode.Attributes.Item("y").Value)) Then
-                        oForm.Top = CInt(Val(oNode.Attributes.Item("y").Value))
+                    If (oNode.HasAttribute("y") AndAlso oNode.Attributes("y").Value <> "" AndAlso IsNumeric(oNode.Attributes("y").Value)) Then
+                        oForm.Top = CInt(Val(oNode.Attributes("y").Value))
                     End If
 
                 Else

@@ -52,6 +52,14 @@ Partial Public Class frmMain
     End Sub
 
     ''' <summary>
+    ''' The grid closed with its close box is no longer open, so neither grid menu item is checked.
+    ''' </summary>
+    Private Sub m_oGrid_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles m_oGrid.FormClosed
+        mnuResponseGrid.Checked = False
+        mnuNonResponseGrid.Checked = False
+    End Sub
+
+    ''' <summary>
     ''' Non response Grid
     ''' </summary>
     ''' <remarks></remarks>

@@ -3,7 +3,7 @@ Imports SyraTix.TPSessionLibrary
 
 Partial Public Class frmMain
 
-    Private m_oGrid As frmResponseGrid
+    Private WithEvents m_oGrid As frmResponseGrid
     Friend m_ofrmCountdown As frmCountdown
     ''' <summary>
     ''' The screenshots taken in this session.

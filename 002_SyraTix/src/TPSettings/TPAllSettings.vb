@@ -201,6 +201,9 @@ Public Class TPAllSettings
                 End Try
             End If
         Next
+        For Each oNode As XmlElement In oDoc.DocumentElement.SelectNodes("*[window]")
+            TPFormInfo.FormData(oNode.Name).SettingsNode = oNode
+        Next
         If ApplicationSettings.Language < TPApplicationSettings.LanguageType.English_US OrElse ApplicationSettings.Language > TPApplicationSettings.LanguageType.Russian_RU Then
             ApplicationSettings.Language = TPApplicationSettings.LanguageType.English_US
         End If
@@ -301,6 +304,14 @@ Public Class TPAllSettings
             Dim oNode As XmlElement = oDoc.DocumentElement.Item(oEntry.Key)
             If oNode Is Nothing Then oNode = oDoc.DocumentElement.AppendChild(oDoc.CreateElement(oEntry.Key))
             oNode.InnerText = oEntry.Value
+        Next
+        ' Each TPFormInfo window keeps its window, size and location nodes in an element named after
+        ' its form.
+        For Each oInfo As TPFormInfo In TPFormInfo.FormList
+            If oInfo.SettingsNode Is Nothing Then oInfo.SettingsNode = oDoc.CreateElement(oInfo.CurrentForm.Name) : oInfo.Update()
+            Dim oOld As XmlElement = oDoc.DocumentElement.Item(oInfo.SettingsNode.Name)
+            If oOld IsNot Nothing Then oDoc.DocumentElement.RemoveChild(oOld)
+            oDoc.DocumentElement.AppendChild(oDoc.ImportNode(oInfo.SettingsNode, True))
         Next
         XMLDocument = oDoc.OuterXml
         If bWritable Then
