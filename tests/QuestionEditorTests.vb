@@ -134,6 +134,35 @@ Public Class QuestionEditorTests
     End Sub
 
     <Fact>
+    Public Sub AChosenBuiltInStateGivesItsSubjectGradeAndTreeAndAStandardIsAttached()
+        Dim sStandards As String = TPSettings.TPApplicationSettings.STANDARDSPATH
+        If Directory.Exists(sStandards) Then Directory.Delete(sStandards, True)
+        Directory.CreateDirectory(sStandards)
+        Dim gId As Guid = Guid.NewGuid()
+        File.WriteAllText(sStandards & "\TX_science.xml", "<STANDARDS><TITLE>TEKS</TITLE><SUBJECT code=""SCI"">Science</SUBJECT><YEAR>2010</YEAR><STANDARD><GRADE code=""5"">Grade 5</GRADE>" &
+            "<TOPIC state_num=""5.9""><![CDATA[Organisms]]><TOPIC state_num=""5.9A"" linkable=""Y"" id=""" & gId.ToString() & """><![CDATA[Food webs]]></TOPIC>" &
+            "<TOPIC state_num=""5.9B"" linkable=""Y"" id=""" & Guid.NewGuid().ToString() & """><![CDATA[Ecosystems]]></TOPIC></TOPIC></STANDARD></STANDARDS>")
+        Dim oSession As New TPSession
+        oSession.AddSingleQuestion().Text = "Who eats whom?"
+        Dim oForm As New frmStandards(oSession, False)
+        Dim oBoxes() As String = Nothing, oTree() As String = Nothing
+        AddHandler oForm.Shown, Sub()
+                                    GetType(Form).GetMethod("OnActivated", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(oForm, {EventArgs.Empty})
+                                    CType(oForm.Controls.Find("cboState", True)(0), ComboBox).SelectedItem = "TX - Texas"
+                                    oBoxes = {"cboTopic", "cboSubject", "cboGrade"}.Select(Function(s) oForm.Controls.Find(s, True)(0).Text).ToArray()
+                                    Dim oView As TreeView = oForm.Controls.Find("tvwStans", True)(0)
+                                    oTree = oView.Nodes(0).Nodes(0).Nodes.Cast(Of TreeNode).Select(Function(n) n.Text).ToArray()
+                                    oView.SelectedNode = oView.Nodes(0).Nodes(0).Nodes(0)
+                                    GetType(Control).GetMethod("OnDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(oView, {EventArgs.Empty})
+                                    CType(oForm.Controls.Find("btnDone", True)(0), Button).PerformClick()
+                                End Sub
+        oForm.ShowWizard()
+        Assert.Equal({"TEKS", "SCI - Science 2010", "5 - Grade 5"}, oBoxes)
+        Assert.Equal({"5.9A - Food webs", "5.9B - Ecosystems"}, oTree)
+        Assert.Equal((gId, "5.9A - Food webs"), (oSession(0).Standards.Single().GUID, oSession(0).Standards.Single().Text))
+    End Sub
+
+    <Fact>
     Public Sub DeletingRenumbersTheRestAndReorderingMovesTheQuestionInTheSession()
         Dim oSession As New TPSession
         For Each s As String In {"A", "B", "C"}
@@ -258,6 +287,27 @@ Public Class QuestionEditorTests
             Answering(Folder & "/other.tpq", AddressOf oTools.Items("btnSave").PerformClick)
         End Using
         Assert.True(File.Exists(Folder & "/quiz.tpq"))
+    End Sub
+
+    <Fact>
+    Public Sub ANewListLeavesViewPresentationEnabled()
+        ControlModule.m_oSession = New TPSession
+        ControlModule.m_oTest = Nothing
+        ControlModule.m_sSessionsDirectory = Folder
+        Dim oShowbar As frmMain = ParticipantListTests.Shown(ControlModule.m_ofrmMain)
+        Dim oEditing As New Timer With {.Interval = 50}
+        AddHandler oEditing.Tick, Sub()
+                                      If ControlModule.m_ofrmQuestionEditor Is Nothing OrElse Not ControlModule.m_ofrmQuestionEditor.Visible Then Return
+                                      oEditing.Stop()
+                                      Dim oTools As ToolStrip = ControlModule.m_ofrmQuestionEditor.Controls.Find("tsEditor", True)(0)
+                                      CType(oTools.Items("btnAddQuestion"), ToolStripDropDownButton).DropDownItems("mnuAddMC").PerformClick()
+                                      Answering(Folder & "/new.tpq", AddressOf oTools.Items("btnSave").PerformClick)
+                                      oTools.Items("btnClose").PerformClick()
+                                  End Sub
+        oEditing.Start()
+        oShowbar.mnuCreateQuestionList.PerformClick()
+        Assert.True(File.Exists(Folder & "/new.tpq"))
+        Assert.True(oShowbar.mnuViewPresentation.Enabled)
     End Sub
 
     <Fact>

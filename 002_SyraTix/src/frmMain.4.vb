@@ -870,6 +870,7 @@ Partial Public Class frmMain
         mnuCloseQuestionList.Enabled = (m_oTest IsNot Nothing)
 
         mnuItemQuestionInfo.Enabled = (m_oTest IsNot Nothing)
+        mnuViewPresentation.Enabled = CanShowPresentation
     End Sub
 
 #End Region

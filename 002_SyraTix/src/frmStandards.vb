@@ -779,14 +779,14 @@ Public Class frmStandards
                     For iChild = 0 To oNode.ChildNodes.Count - 1
                         If oNode.ChildNodes.Item(iChild).Name.ToUpper.IndexOf("CDATA") >= 0 Then
                             Dim sGLevel As String = ""
-                            If Not oNode.Attributes.Item("state_num") Is Nothing Then
-                                sGLevel = oNode.Attributes.Item("state_num").Value & " - "
+                            If Not oNode.Attributes("state_num") Is Nothing Then
+                                sGLevel = oNode.Attributes("state_num").Value & " - "
                             Else
                                 sGLevel = ""
                             End If
                             ' Only topics with linkable="Y" have encrypted text. If decryption
                             ' throws, the raw CDATA text is shown instead.
-                            If (Not (oNode.Attributes.Item("linkable") Is Nothing)) AndAlso (oNode.Attributes.Item("linkable").Value.ToUpper = "Y") Then
+                            If (Not (oNode.Attributes("linkable") Is Nothing)) AndAlso (oNode.Attributes("linkable").Value.ToUpper = "Y") Then
                                 Try
                                     oNewNode = oTreeNode.Nodes.Add(sGLevel & DES.Decrypt(oNode.ChildNodes.Item(iChild).InnerText))
                                     Exit For
@@ -810,11 +810,11 @@ Public Class frmStandards
                     ' Linkable topics become standards (image 1) that can be attached to a
                     ' question. All other topics become categories (image 0). The id is decrypted
                     ' the same way as the text, falling back to the raw attribute value.
-                    If (Not (oNode.Attributes.Item("linkable") Is Nothing)) AndAlso (oNode.Attributes.Item("linkable").Value.ToUpper = "Y") Then
+                    If (Not (oNode.Attributes("linkable") Is Nothing)) AndAlso (oNode.Attributes("linkable").Value.ToUpper = "Y") Then
                         Try
-                            oNewNode.Tag = "Standard" & DES.Decrypt(oNode.Attributes.Item("id").Value).ToString
+                            oNewNode.Tag = "Standard" & DES.Decrypt(oNode.Attributes("id").Value).ToString
                         Catch ex As Exception
-                            oNewNode.Tag = "Standard" & oNode.Attributes.Item("id").Value.ToString
+                            oNewNode.Tag = "Standard" & oNode.Attributes("id").Value.ToString
                         End Try
                         oNewNode.ImageIndex = 1
                         oNewNode.SelectedImageIndex = 1
@@ -1619,7 +1619,7 @@ Public Class frmStandards
     ''' </summary>
     Public Function ExtractSubject(ByVal oNode As XmlNode) As String
         If oNode.Name.ToUpper = "SUBJECT" Then
-            Return oNode.Attributes.Item("code").Value & " - " & oNode.InnerText
+            Return oNode.Attributes("code").Value & " - " & oNode.InnerText
         ElseIf oNode.HasChildNodes Then
             Dim sRet As String
             Dim nodeTemp As XmlNode
@@ -1678,7 +1678,7 @@ Public Class frmStandards
                 For Each newNode As XmlNode In oNode.ChildNodes
                     If newNode.Name.ToUpper = "GRADE" Then
                         Dim oGL As New GradeLevel
-                        oGL.sGL = newNode.Attributes.Item("code").Value & " - " & newNode.InnerText
+                        oGL.sGL = newNode.Attributes("code").Value & " - " & newNode.InnerText
                         oGL.oNode = oNode
                         oGrades.Add(oGL)
                         Exit Sub
