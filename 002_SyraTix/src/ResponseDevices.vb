@@ -150,9 +150,8 @@ Public Module ResponseDevices
         ' A poll that took responses is scored and written to the backup, which the next start offers back.
         If bPolling AndAlso bFreshData Then
             m_oSession.CurrentQuestion.Score()
-            For Each oParticipant As TPParticipant In m_oSession.ParticipantList.Participants
-                oParticipant.CalculatePoints()
-            Next
+            ' Fix2006 rebuilds every participant's points from their responses.
+            m_oSession.ParticipantList.Fix2006()
             Call New TPFileHandler.TPSessionFile().SaveBackupData(m_oSession)
         End If
         bPolling = False
