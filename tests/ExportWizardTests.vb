@@ -120,17 +120,21 @@ Public Class ExportWizardTests
         Assert.True(oLoaded.GetType().GetField("SchemeLoaded").GetValue(oLoaded))
     End Sub
 
-    <Fact>
-    Public Sub TheBlackboardQuickExportWritesItsHeaderAndARowPerParticipant()
-        ' The current session, as polled: its participants' scores are those of the responses.
+    ' The saved session opened as the current one (its points come with it), exported at once with
+    ' a quick scheme.
+    Private Function QuickExport(ByVal sScheme As String) As String()
         ControlModule.m_oSession = New TPSessionFile().SilentOpenSession(Folder & "/Sessions/quiz.tpz", False)
-        ControlModule.m_oSession.ParticipantList.Participants.ToList.ForEach(Sub(p) p.CalculatePoints())
         CallForm("FillSessions")
         Ctl("optQuick").Checked = True
-        Ctl("cboSchemes").SelectedItem = "*Blackboard"
+        Ctl("cboSchemes").SelectedItem = sScheme
         Assert.True(CallForm("LoadExport"))
-        Assert.True(CallForm("SaveExport", Folder & "/bb.txt"))
-        Assert.Equal({"""Username"",""Current Session""", """bb7"",""4""", """bb8"",""2"""}, File.ReadAllLines(Folder & "/bb.txt"))
+        Assert.True(CallForm("SaveExport", Folder & "/quick.txt"))
+        Return File.ReadAllLines(Folder & "/quick.txt")
+    End Function
+
+    <Fact>
+    Public Sub TheBlackboardQuickExportWritesItsHeaderAndARowPerParticipant()
+        Assert.Equal({"""Username"",""Current Session""", """bb7"",""4""", """bb8"",""2"""}, QuickExport("*Blackboard"))
     End Sub
 
     <Fact>
@@ -167,14 +171,7 @@ Public Class ExportWizardTests
 
     <Fact>
     Public Sub TheSakaiQuickExportEndsEachRowWithTheMaximumOfTheCorrectAnswers()
-        ControlModule.m_oSession = New TPSessionFile().SilentOpenSession(Folder & "/Sessions/quiz.tpz", False)
-        ControlModule.m_oSession.ParticipantList.Participants.ToList.ForEach(Sub(p) p.CalculatePoints())
-        CallForm("FillSessions")
-        Ctl("optQuick").Checked = True
-        Ctl("cboSchemes").SelectedItem = "*Sakai"
-        Assert.True(CallForm("LoadExport"))
-        Assert.True(CallForm("SaveExport", Folder & "/sakai.txt"))
-        Assert.Equal({"000007,4,4", "000008,2,4"}, File.ReadAllLines(Folder & "/sakai.txt"))
+        Assert.Equal({"000007,4,4", "000008,2,4"}, QuickExport("*Sakai"))
     End Sub
 
     <Fact>

@@ -141,23 +141,24 @@ Public Class LMSAdapterTests
         Return shown
     End Function
 
-    <Fact>
-    Public Sub ASakaiRosterKeepsUserIdAndLoginIdApart()
+    ''' <summary>The roster of the stand-in's Sakai course, signed in as its teacher.</summary>
+    Private Function SakaiRoster() As TPParticipantList
         Dim sakai As LMSForm.LMSDescriptor = Nothing
         Dim service As ILMSServiceAdapter = Adapter(TPLanguage.SAKAINAME, "teach", "pw", sakai)
         Dim inst As ILMSInstitution = service.getInstitutions(sakai)(0)
         service.connect(sakai, inst)
-        Dim p As TPParticipant = service.getParticipantList(sakai, inst, service.getCourses(sakai, inst)(0)).Participants.Single()
+        Return service.getParticipantList(sakai, inst, service.getCourses(sakai, inst)(0))
+    End Function
+
+    <Fact>
+    Public Sub ASakaiRosterKeepsUserIdAndLoginIdApart()
+        Dim p As TPParticipant = SakaiRoster().Participants.Single()
         Assert.Equal({"u2", "ann"}, {p.Header("Sakai User ID"), p.Header("Sakai Login ID")})
     End Sub
 
     <Fact>
     Public Sub TheWizardUploadsTheCurrentSessionIntoAnExistingItem()
-        Dim sakai As LMSForm.LMSDescriptor = Nothing
-        Dim service As ILMSServiceAdapter = Adapter(TPLanguage.SAKAINAME, "teach", "pw", sakai)
-        Dim inst As ILMSInstitution = service.getInstitutions(sakai)(0)
-        service.connect(sakai, inst)
-        ControlModule.m_oSession = Answered(service.getParticipantList(sakai, inst, service.getCourses(sakai, inst)(0)))
+        ControlModule.m_oSession = Answered(SakaiRoster())
         Using f As LMSForm.frmLMS = SakaiWizard()
             f.rbExport.Checked = True
             f.btnNext.PerformClick()

@@ -135,17 +135,22 @@ Public Class ParticipantListTests
         End Using
     End Sub
 
+    ' The registration tool gives sDevice the row of sKey, and is closed with its claims kept.
+    Private Shared Sub Register(sDevice As String, sKey As String)
+        Using oTool As New frmRegistration
+            oTool.Show()
+            oTool.SetDevice(sDevice, sKey)
+            Using t As Timer = Answering()
+                oTool.Close()
+            End Using
+        End Using
+    End Sub
+
     <Fact>
     Public Sub RegistrationKeepsEachPersonOnceWithTheClaimedId()
         Using oMain As frmMain = Showbar(Folder)
             Choose(oMain, "mnuBrowse_Click", ListFile(Folder & "/class.tpl", "", "", "7"))
-            Using oTool As New frmRegistration
-                oTool.Show()
-                oTool.SetDevice("05", "2")
-                Using t As Timer = Answering()
-                    oTool.Close()
-                End Using
-            End Using
+            Register("05", "2")
             Dim oList As TPParticipantList = ControlModule.m_oSession.ParticipantList
             Assert.Equal({"", "5", "7"}, oList.Participants.Select(Function(p) p.DeviceID))
             Assert.Equal("P1", oList.Participants("5").FirstName)
@@ -164,13 +169,7 @@ Public Class ParticipantListTests
 
         Using oMain As frmMain = Showbar(Folder)
             Choose(oMain, "mnuContinueSession_Click", Folder & "/s.tpz")
-            Using oTool As New frmRegistration
-                oTool.Show()
-                oTool.SetDevice("5", "2")
-                Using t As Timer = Answering()
-                    oTool.Close()
-                End Using
-            End Using
+            Register("5", "2")
             Assert.Equal("P1", ControlModule.m_oSession.ParticipantList.Participants("5").FirstName)
         End Using
     End Sub
