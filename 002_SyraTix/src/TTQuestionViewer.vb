@@ -339,6 +339,7 @@ Public Class TTQuestionViewer
     Private Sub avAnswers_AnswerViewItemTextChanged(ByVal Index As Integer) Handles avAnswers.AnswerViewItemTextChanged
         If avAnswers.Items(Index).AnswerText <> "" Then
             oQuestion.Answers(Index).Text = avAnswers.Items(Index).AnswerText
+            oQuestion.Parent.MakeDirty()
         Else
             avAnswers.Items(Index).AnswerText = oQuestion.Answers(Index).Text
         End If
@@ -600,6 +601,7 @@ Public Class TTQuestionViewer
             oNumRespQuestion.MaximumValue = CDbl(txtMaxVal.Text)
 
         End If
+        oNumRespQuestion.Parent.MakeDirty()
     End Sub
     ''' <summary>
     ''' Leaving the maximum box keeps the minimum and the correct value at or below the new maximum.
@@ -660,6 +662,7 @@ Public Class TTQuestionViewer
             oNumRespQuestion.MaximumValue = 0
             oNumRespQuestion.ValueType = TPSessionLibrary.NumericResponseValueType.CorrectOnly
         End If
+        oNumRespQuestion.Parent.MakeDirty()
     End Sub
 
     ''' <summary>
@@ -719,6 +722,7 @@ Public Class TTQuestionViewer
             oNumRespQuestion.ValueType = TPSessionLibrary.NumericResponseValueType.CorrectOnly
         End If
 
+        oNumRespQuestion.Parent.MakeDirty()
     End Sub
 
 #End Region
@@ -742,6 +746,7 @@ Public Class TTQuestionViewer
         For Each oKeyword In ansKeyword
             oQuestion.AddAnswer(Trim(oKeyword), TPSessionLibrary.eValueType.NoValue, 0)
         Next
+        oQuestion.Parent.MakeDirty()
 
     End Sub
 

@@ -55,6 +55,14 @@ Public Class frmQuestionEditor
 
 #Region "Question List"
 
+    ''' <summary>
+    ''' The viewer takes what was typed when its box loses the focus, and the toolbar takes none, so
+    ''' the list takes it before the toolbar acts, while the viewer still shows the question typed in.
+    ''' </summary>
+    Private Sub LeaveViewer()
+        qlQuestions.Focus()
+    End Sub
+
     Private Sub qlQuestions_QuestionSelected(ByVal oQuestion As TPQuestion) Handles qlQuestions.QuestionSelected
         m_oSelected.Clear()
         If oQuestion IsNot Nothing Then m_oSelected.Add(oQuestion)
@@ -81,6 +89,7 @@ Public Class frmQuestionEditor
     ''' </summary>
     Private Sub mnuAdd_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuAddMC.Click, mnuAddNumeric.Click, mnuAddFIB.Click
         Dim oQuestion As TPQuestion
+        LeaveViewer()
         If sender Is mnuAddNumeric Then
             oQuestion = m_oEditSession.AddNumericResponseQuestion()
         ElseIf sender Is mnuAddFIB Then
@@ -99,12 +108,14 @@ Public Class frmQuestionEditor
     End Sub
 
     Private Sub btnDeleteQuestion_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnDeleteQuestion.Click
+        LeaveViewer()
         If m_oSelected.Count = 0 Then Exit Sub
         qlQuestions.DeleteQuestions(New List(Of TPQuestion)(m_oSelected))
         m_oEditSession.MakeDirty()
     End Sub
 
     Private Sub btnStandards_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnStandards.Click
+        LeaveViewer()
         Dim oStandards As New frmStandards(m_oEditSession, False)
         oStandards.ShowWizard()
         m_oEditSession.MakeDirty()
@@ -115,6 +126,7 @@ Public Class frmQuestionEditor
 #Region "Save"
 
     Private Sub btnSave_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSave.Click, btnSaveAs.Click
+        LeaveViewer()
         SaveQuestionList(sender Is btnSaveAs OrElse m_oEditSession.FileName = "")
     End Sub
 
@@ -146,6 +158,7 @@ Public Class frmQuestionEditor
     End Sub
 
     Private Sub frmQuestionEditor_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+        LeaveViewer()
         If m_oEditSession.IsDirty AndAlso m_oEditSession.QuestionCount > 0 Then
             If MessageBox.Show(TPLanguage.DISPLAYTEXT("ExitQListMsg"), Me.Text, MessageBoxButtons.YesNo) = DialogResult.No Then e.Cancel = True
         End If
