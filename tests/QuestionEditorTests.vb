@@ -30,6 +30,14 @@ Public Class QuestionEditorTests
         Return Enumerable.Range(0, oView.Items.Count).Select(Function(i) oView.Items(i).AnswerText).ToArray()
     End Function
 
+    ''' <summary>Types text into a box that keeps the focus, as a user would before clicking the toolbar.</summary>
+    Private Shared Sub Type(oBox As TextBox, sText As String)
+        Assert.True(oBox.Focus())
+        oBox.Text = sText
+        oBox.Modified = True
+    End Sub
+
+    ' Each text is typed and not left before the toolbar is clicked: it reaches its own question.
     <Fact>
     Public Sub AListBuiltInTheEditorSavesAsTpqAndLoadsBack()
         Dim oSession As New TPSession With {.FileName = Folder & "\quiz.tpq"}
@@ -38,12 +46,16 @@ Public Class QuestionEditorTests
             Dim oTools As ToolStrip = oEditor.Controls.Find("tsEditor", True)(0)
             Dim oAdd As ToolStripDropDownButton = oTools.Items("btnAddQuestion")
             oAdd.DropDownItems("mnuAddMC").PerformClick()
-            Enter(oEditor, "txtQuestion", "Capital of France?")
+            Type(oEditor.Controls.Find("txtQuestion", True)(0), "Capital of France?")
+            Dim oAnswers As AnswerView = oEditor.Controls.Find("pnlMultiChoice", True)(0).Controls.Find("avAnswers", True)(0)
+            Type(oAnswers.Items(1).Controls.OfType(Of TextBox).Single(), "Lyon")
             oAdd.DropDownItems("mnuAddNumeric").PerformClick()
-            Enter(oEditor, "txtQuestion", "2 + 2?")
-            Enter(oEditor, "txtAcceptableVal", "4")
+            Type(oEditor.Controls.Find("txtQuestion", True)(0), "2 + 2?")
+            Type(oEditor.Controls.Find("txtAcceptableVal", True)(0), "4")
             oTools.Items("btnSave").PerformClick()
             Assert.False(oSession.IsDirty)
+            Type(oEditor.Controls.Find("txtAcceptableVal", True)(0), "5")
+            Assert.Equal({oEditor.Text}, Answering("", AddressOf oTools.Items("btnClose").PerformClick))
         End Using
 
         Dim oDoc As New XmlDocument
@@ -51,38 +63,8 @@ Public Class QuestionEditorTests
         Dim oLoaded As TPSession = TPSession.LoadQuestionList(oDoc)
         Assert.Equal({"Capital of France?", "2 + 2?"}, oLoaded.Questions.Select(Function(q) q.Text))
         Assert.Equal(2, oLoaded(0).AnswerCount)
-        Assert.Equal(4.0, CType(oLoaded(1), NumericResponseQuestion).CorrectValue)
-    End Sub
-
-    ''' <summary>Types text into a box that keeps the focus, as a user would before clicking the toolbar.</summary>
-    Private Shared Sub Type(oBox As TextBox, sText As String)
-        Assert.True(oBox.Focus())
-        oBox.Text = sText
-        oBox.Modified = True
-    End Sub
-
-    <Fact>
-    Public Sub TextTypedAndNotYetLeftReachesTheSavedListAndStaysOnItsQuestion()
-        Dim oSession As New TPSession With {.FileName = Folder & "\typed.tpq"}
-        Using oEditor As New frmQuestionEditor(oSession)
-            oEditor.Show()
-            Dim oTools As ToolStrip = oEditor.Controls.Find("tsEditor", True)(0)
-            Dim oAdd As ToolStripDropDownButton = oTools.Items("btnAddQuestion")
-            oAdd.DropDownItems("mnuAddMC").PerformClick()
-            Dim oAnswers As AnswerView = oEditor.Controls.Find("pnlMultiChoice", True)(0).Controls.Find("avAnswers", True)(0)
-            Type(oAnswers.Items(1).Controls.OfType(Of TextBox).Single(), "Lyon")
-            oAdd.DropDownItems("mnuAddNumeric").PerformClick()
-            Type(oEditor.Controls.Find("txtQuestion", True)(0), "2 + 2?")
-            oTools.Items("btnSave").PerformClick()
-            Type(oEditor.Controls.Find("txtAcceptableVal", True)(0), "4")
-            Assert.Equal({oEditor.Text}, Answering("", AddressOf oTools.Items("btnClose").PerformClick))
-        End Using
-
-        Dim oDoc As New XmlDocument
-        oDoc.Load(Folder & "\typed.tpq")
-        Dim oLoaded As TPSession = TPSession.LoadQuestionList(oDoc)
         Assert.Equal("Lyon", oLoaded(0).Answers(1).Text)
-        Assert.Equal("2 + 2?", oLoaded(1).Text)
+        Assert.Equal(4.0, CType(oLoaded(1), NumericResponseQuestion).CorrectValue)
     End Sub
 
     <Fact>
