@@ -85,9 +85,11 @@ Public Class Form1
 
                 Try ' the new CHM is in ProgramHelppath, but it should be called TPAW.chm.  If this move fails, then it's installing anyway. We're done.
                     'Copy the correct chm file from the help (name in the help folder has the format TPAW_??.chm) to TPAW.chm 
-                    If File.Exists(ProgramChmpath) Then File.Delete(ProgramChmpath)
+                    Dim tempChmpath As String = ProgramChmpath & ".tmp"
                     ' A failed copy is ignored, so settings are still written.
-                    File.Copy(ProgramHelppath, ProgramChmpath, True)   ' (by default replaces file if it exists)
+                    File.Copy(ProgramHelppath, tempChmpath, True)   ' (by default replaces file if it exists)
+                    If File.Exists(ProgramChmpath) Then File.Delete(ProgramChmpath)
+                    File.Move(tempChmpath, ProgramChmpath)
                 Catch ex As Exception
                     'no file to copy!
                 End Try
