@@ -104,6 +104,7 @@ Public Class GridPanel
         ' gray at the bottom.
         Dim oBrush As Brush = New Drawing2D.LinearGradientBrush(Me.ClientRectangle, oTransparentColor, bottomColor, Drawing2D.LinearGradientMode.Vertical)
         DrawRoundRect(pevent.Graphics, oBrush)
+        oBrush.Dispose()
     End Sub
 
 #End Region
@@ -215,6 +216,7 @@ Public Class GridButton
     ''' <param name="oGraphics">Graphics area to draw the arrow on.</param>
     Private Sub DrawArrow(ByRef oGraphics As Graphics)
         Dim gpBody As New Drawing2D.GraphicsPath
+        Dim oArrowBrush As New SolidBrush(Me.ForeColor)
 
         If Me.eImageType = ImageType.LeftArrow Then
             ' The body runs from 0.5 * Width - 2 to 0.75 * Width, reaching 2 pixels under the
@@ -223,8 +225,9 @@ Public Class GridButton
             Dim rcBody As New Rectangle(0.5 * Width - 2, 0.375 * Height, 0.25 * Width + 2, 0.25 * Height)
             gpBody.AddRectangle(rcBody)
 
-            oGraphics.FillPath(New SolidBrush(Me.ForeColor), gpBody)
+            oGraphics.FillPath(oArrowBrush, gpBody)
 
+            gpBody.Dispose()
             gpBody = New Drawing2D.GraphicsPath
             ' The head's tip is one eighth in from the left, and its base is the vertical line
             ' at half width, from one quarter to three quarters of the height.
@@ -234,15 +237,16 @@ Public Class GridButton
             Dim ptsArrow() As PointF = {ptTail, ptTop, ptBottom}
             gpBody.AddPolygon(ptsArrow)
 
-            oGraphics.FillPath(New SolidBrush(Me.ForeColor), gpBody)
+            oGraphics.FillPath(oArrowBrush, gpBody)
         ElseIf Me.eImageType = ImageType.RightArrow Then
             ' Mirror of the left arrow: the body ends at 0.5 * Width + 2, just past the head's
             ' base at half width.
             Dim rcBody As New Rectangle(0.25 * Width, 0.375 * Height, 0.25 * Width + 2, 0.25 * Height)
             gpBody.AddRectangle(rcBody)
 
-            oGraphics.FillPath(New SolidBrush(Me.ForeColor), gpBody)
+            oGraphics.FillPath(oArrowBrush, gpBody)
 
+            gpBody.Dispose()
             gpBody = New Drawing2D.GraphicsPath
             Dim ptTail As New PointF(0.875 * Width, 0.5 * Height)
             Dim ptTop As New PointF(0.5 * Width, 0.75 * Height)
@@ -250,8 +254,10 @@ Public Class GridButton
             Dim ptsArrow() As PointF = {ptTail, ptTop, ptBottom}
             gpBody.AddPolygon(ptsArrow)
 
-            oGraphics.FillPath(New SolidBrush(Me.ForeColor), gpBody)
+            oGraphics.FillPath(oArrowBrush, gpBody)
         End If
+        oArrowBrush.Dispose()
+        gpBody.Dispose()
     End Sub
 
 #End Region
