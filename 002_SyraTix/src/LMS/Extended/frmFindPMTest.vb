@@ -8,6 +8,7 @@ Public Class frmFindPMTest
     Private oSelectedTest As PMLMSGradebookDescriptor
     Private oLMS As LMS.API.ILMSDescriptor
     Private oPMService As PMServiceAdapter
+    Private bTestChosen As Boolean = False
 
     Public Sub New(ByVal lms As LMS.API.ILMSDescriptor)
         oLMS = lms
@@ -31,7 +32,16 @@ Public Class frmFindPMTest
     End Sub
 
     Private Sub btnSelectTest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelectTest.Click
+        bTestChosen = True
         Me.Close()
+    End Sub
+
+    Private Sub frmFindPMTest_FormClosing(ByVal sender As System.Object, ByVal e As FormClosingEventArgs) Handles MyBase.FormClosing
+        ' Any close other than btnSelectTest leaves no test chosen.
+        If Not bTestChosen Then
+            oSelectedTest = Nothing
+        End If
+        bTestChosen = False
     End Sub
 
     Private Sub cboSubject_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboSubject.SelectedIndexChanged
