@@ -3,6 +3,7 @@ Imports SyraTix.LMS.Common
 Imports System.Xml
 Imports System.Net
 Imports System.Net.Security
+Imports System.Security
 Imports System.Net.Sockets
 Imports System.Security.Cryptography.X509Certificates
 Imports System.Xml.Serialization
@@ -160,9 +161,9 @@ Namespace LMS.Services.Blackboard
 
             'host, instit-name, course-name, course-id, maxvalue, gradebookName, SCORE of each student, BB_USER_ID 
             Dim soapMessage As String = "<DraleZa_BB>" & vbCrLf _
-                    & "<BB_Server>" & host & "</BB_Server>" & vbCrLf _
-                    & "<BB_Institution>" & lmsInstitution.Name & "</BB_Institution>" & vbCrLf _
-                    & "<BB_Course batch_uid=""" & lmsCourse.Id & """>" & lmsCourse.Name & "</BB_Course>" & vbCrLf _
+                    & "<BB_Server>" & SecurityElement.Escape(host) & "</BB_Server>" & vbCrLf _
+                    & "<BB_Institution>" & SecurityElement.Escape(lmsInstitution.Name) & "</BB_Institution>" & vbCrLf _
+                    & "<BB_Course batch_uid=""" & SecurityElement.Escape(lmsCourse.Id) & """>" & SecurityElement.Escape(lmsCourse.Name) & "</BB_Course>" & vbCrLf _
                     & "<BB_Users>" & vbCrLf
 
             ' convertToStudentList throws unless the participant list has a "Blackboard User ID"
@@ -194,7 +195,7 @@ Namespace LMS.Services.Blackboard
                         soapMessage += "<Score>" & student.Score & "</Score>" & vbCrLf
                     End If
 
-                    soapMessage += "<Gradebook_Header>" & gradebook & "</Gradebook_Header>" & vbCrLf
+                    soapMessage += "<Gradebook_Header>" & SecurityElement.Escape(gradebook) & "</Gradebook_Header>" & vbCrLf
                     soapMessage += "<Max_Value>" & maxValue & "</Max_Value>" & vbCrLf
                     ' addGrades and emailGrades post the same document shape to exportGrades. Here
                     ' the score fields are filled and the Email fields left empty; emailGrades
@@ -256,9 +257,9 @@ Namespace LMS.Services.Blackboard
 
             'host, institution, course, course-id, studentId, email
             Dim soapMessage As String = "<DraleZa_BB>" & vbCrLf _
-                    & "<BB_Server>" & host & "</BB_Server>" & vbCrLf _
-                    & "<BB_Institution>" & lmsInstitution.Name & "</BB_Institution>" & vbCrLf _
-                    & "<BB_Course batch_uid=""" & lmsCourse.Id & """>" & lmsCourse.Name & "</BB_Course>" & vbCrLf _
+                    & "<BB_Server>" & SecurityElement.Escape(host) & "</BB_Server>" & vbCrLf _
+                    & "<BB_Institution>" & SecurityElement.Escape(lmsInstitution.Name) & "</BB_Institution>" & vbCrLf _
+                    & "<BB_Course batch_uid=""" & SecurityElement.Escape(lmsCourse.Id) & """>" & SecurityElement.Escape(lmsCourse.Name) & "</BB_Course>" & vbCrLf _
                     & "<BB_Users>" & vbCrLf
             Dim students As List(Of ILMSStudent) = convertToStudentList(session.ParticipantList, ignoreNonResponders)
 
@@ -278,7 +279,7 @@ Namespace LMS.Services.Blackboard
                     ' The subject reads "<reportBody> Report for First Last in <course> for <short
                     ' date>", with the date in the current culture's short format. The content is
                     ' the header, a blank line, the report, then the footer.
-                    soapMessage += "<Email>" + vbCrLf + "<Subject>" + reportBody + " Report for " + student.FirstName + " " + student.LastName + " in " + lmsCourse.Name + " for " + currentDateTime.ToShortDateString() + "</Subject>" + vbCrLf + "<From>" + from + "</From>" + vbCrLf + "<Content>" + header + vbCrLf + vbCrLf + content + vbCrLf + footer + "</Content>" + vbCrLf + "</Email>" + vbCrLf
+                    soapMessage += "<Email>" + vbCrLf + "<Subject>" + SecurityElement.Escape(reportBody + " Report for " + student.FirstName + " " + student.LastName + " in " + lmsCourse.Name + " for " + currentDateTime.ToShortDateString()) + "</Subject>" + vbCrLf + "<From>" + SecurityElement.Escape(from) + "</From>" + vbCrLf + "<Content>" + SecurityElement.Escape(header + vbCrLf + vbCrLf + content + vbCrLf + footer) + "</Content>" + vbCrLf + "</Email>" + vbCrLf
                     soapMessage += "</BB_User>" & vbCrLf
                 End If
             Next
