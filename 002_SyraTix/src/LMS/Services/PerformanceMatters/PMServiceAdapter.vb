@@ -360,6 +360,7 @@ Namespace LMS.Services.PerformanceMatters
             Dim participants As Object = session.ParticipantList.Participants
             Dim participant As TPParticipant
             For Each participant In participants
+                If ignoreNonResponders AndAlso participant.AnswerCount = 0 Then Continue For
                 Dim studentCode As String = participant.Header("Performance Matters SIS ID")
                 If (Not studentCode Is Nothing) Then
                     ' Participants without a non-empty SIS ID header are left out of both the
