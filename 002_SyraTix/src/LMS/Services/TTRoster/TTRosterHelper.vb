@@ -17,7 +17,7 @@ Public Class TTRosterHelper
 
         'Create header items
         xe = xdoc.CreateElement("headeritems")
-        xe.SetAttribute("count", 5)
+        xe.SetAttribute("count", 4)
 
         'Header item for Last Name
         Dim xHeader As XmlElement
