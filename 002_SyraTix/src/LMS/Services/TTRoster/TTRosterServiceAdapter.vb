@@ -183,6 +183,9 @@ Namespace LMS.Services.TTRoster
             End If
 
             Dim rosterList As String() = Split(studentData, SEPARATOR)
+            If rosterList.Length < 4 Then
+                Return Nothing
+            End If
             Dim roster As TTRosterStudent = New TTRosterStudent(rosterList(3), rosterList(0), rosterList(1), rosterList(2))
             Return roster
         End Function
@@ -196,6 +199,9 @@ Namespace LMS.Services.TTRoster
             End If
 
             Dim rosterList As String() = Split(courseData, SEPARATOR)
+            If rosterList.Length < 2 Then
+                Return Nothing
+            End If
             Dim roster As TTRosterCourse = New TTRosterCourse(rosterList(0), rosterList(1))
             Return roster
         End Function
