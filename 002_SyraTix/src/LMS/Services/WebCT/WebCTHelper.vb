@@ -100,8 +100,8 @@ Public Class WebCTHelper
             req.ContentLength = byteArray.Length
             req.GetRequestStream.Write(byteArray, 0, byteArray.Length)
             req.GetRequestStream.Close()
-            Dim response As WebResponse = req.GetResponse()
-            Dim reader As New StreamReader(response.GetResponseStream)
+            Using response As WebResponse = req.GetResponse()
+            Using reader As New StreamReader(response.GetResponseStream)
             Dim line As String = reader.ReadLine
             Dim values() As String
             While Not line Is Nothing AndAlso line.Length > 0
@@ -109,6 +109,8 @@ Public Class WebCTHelper
                 deviceIDs.Add(values(0), values(1)) 'userID, DeviceID
                 line = reader.ReadLine
             End While
+            End Using
+            End Using
         Catch ex As Exception
             If Not deviceIDs Is Nothing Then
                 deviceIDs.Clear()
