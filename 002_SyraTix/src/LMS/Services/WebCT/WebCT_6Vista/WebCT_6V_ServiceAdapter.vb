@@ -82,9 +82,8 @@ Namespace LMS.Services.WebCT.WebCT_6Vista
 						cal = getCalendarService().getEntriesForUser(getSession(), student.personID)
 					Catch ex As Exception
 						cal = Nothing
-						Continue For
 					End Try
-					If (cal Is Nothing) Then Continue For
+					If (cal Is Nothing) Then cal = New CalendarEntryVO() {}
 					For Each entry In cal
 						If entry.summary IsNot Nothing AndAlso entry.summary.StartsWith("SyraTix06") Then
 							lmsStudent.DeviceId = entry.detail
@@ -287,7 +286,7 @@ Namespace LMS.Services.WebCT.WebCT_6Vista
                 Try
                     Me.getMailService().deliverMail(Me.getSession(), lmsCourse.Id, msgData.receipt.receiptId)
                 Catch ex As Exception
-
+                    Throw New LMSException(Messages.getMessage("LMSServices-UnableEmailGrades"), ex, LMSException.Type.LMSEmailError)
                 End Try
             Next 'Get the next student for this course
 
@@ -325,7 +324,7 @@ Namespace LMS.Services.WebCT.WebCT_6Vista
                     Try
                         roles = Me.getContextService().getRoleIDs(Me.getSession(), courseIDs(autostore))
                     Catch ex As Exception
-
+                        roles = Nothing
                     End Try
                     If roles Is Nothing Then Continue For
                     If Array.IndexOf(roles, "SINS") > -1 OrElse Array.IndexOf(roles, "STEA") > -1 Then
