@@ -123,7 +123,7 @@ Namespace Parser
 
                 ' More than one correct choice is unsupported. The question just added is removed
                 ' again and counted as a skipped MultipleResponse.
-                If iNumCorrectChoices > 1 Then
+                If iNumCorrectChoices > 1 AndAlso ques IsNot Nothing Then
                     qCount = TPSessionLibrary.QuestionCounts.MultipleResponse
                     TPParser.AddQuestionCount(TPSessionLibrary.QuestionCounts.MultipleResponse)
                     TPParser.iSkipped = TPParser.iSkipped + 1
