@@ -34,8 +34,12 @@ Module ParticipantMethods
             For iDeviceCount = 0 To GridView.Rows.Count - 1 'Rows - 1
                 ' This writes the trimmed value back into the grid cell, so it changes the data as
                 ' well as checking it.
-                GridView.Item(DeviceIDColumnName, iDeviceCount).Value = Trim(GridView.Item(DeviceIDColumnName, iDeviceCount).Value)
-                sCurrentDeviceID = GridView.Item(DeviceIDColumnName, iDeviceCount).Value
+                If IsDBNull(GridView.Item(DeviceIDColumnName, iDeviceCount).Value) Then
+                    sCurrentDeviceID = Nothing
+                Else
+                    GridView.Item(DeviceIDColumnName, iDeviceCount).Value = Trim(GridView.Item(DeviceIDColumnName, iDeviceCount).Value)
+                    sCurrentDeviceID = GridView.Item(DeviceIDColumnName, iDeviceCount).Value
+                End If
                 If (sCurrentDeviceID IsNot Nothing) Then sCurrentDeviceID = sCurrentDeviceID.Replace(" ", "")
                 If Not sCurrentDeviceID Is Nothing Then
                     ' IDs are normalized before comparing. For example, " 00 a1 " becomes "00a1",
