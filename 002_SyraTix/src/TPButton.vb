@@ -420,7 +420,6 @@ Public Class TPButton
                 End If
             Else
                 If ShowFocus AndAlso (Me.ButtonState = CustomButtonState.Hot Or Me.ButtonState = CustomButtonState.Pressed) Then
-                    borderBrush = New Drawing2D.LinearGradientBrush(rect, bgColor1, bgColor2, Drawing2D.LinearGradientMode.Vertical)
                     pevent.Graphics.DrawPath(borderPen, outerRound)
                     borderPen.Dispose()
                     borderBrush.Dispose()
@@ -428,6 +427,9 @@ Public Class TPButton
 
             End If
         End If
+
+        borderPen.Dispose()
+        borderBrush.Dispose()
 
 #End Region
 
@@ -443,6 +445,7 @@ Public Class TPButton
 
         'Set the content rectangle of button
         Me.contentRect = rect
+        outerRound.Dispose()
 
 #End Region
 
@@ -553,6 +556,8 @@ Public Class TPButton
         Else
             ControlPaint.DrawStringDisabled(g, Me.Text, Me.Font, Me.BackColor, txRect, stringFormat)
         End If
+        txBrush.Dispose()
+        stringFormat.Dispose()
     End Sub
 
     Private Sub DrawFocus(ByVal g As System.Drawing.Graphics)
