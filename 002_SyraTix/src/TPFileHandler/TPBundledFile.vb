@@ -133,7 +133,11 @@ Public Class TPBundledFile
         oSave.FileName = sFileName
         bDR = oSave.ShowDialog()
 
-        Return bDR <> Windows.Forms.DialogResult.Cancel AndAlso (oSave.FileName IsNot Nothing AndAlso oSave.FileName <> "" AndAlso ZipFile(oSave.FileName, bIsCurrentSession))
+        Dim bSaved As Boolean = bDR <> Windows.Forms.DialogResult.Cancel AndAlso (oSave.FileName IsNot Nothing AndAlso oSave.FileName <> "" AndAlso ZipFile(oSave.FileName, bIsCurrentSession))
+        If bSaved Then
+            sFullPath = oSave.FileName
+        End If
+        Return bSaved
     End Function
 
     Public Function ZipFile(ByVal sFileName As String, Optional ByVal bCurrentSession As Boolean = False) As Boolean
@@ -179,7 +183,7 @@ Public Class TPBundledFile
                 If sDir = sTPSessionPath + "\Screenshots" AndAlso Not Directory.Exists(sTPSessionPath + "\TPTempDir\Screenshots") AndAlso Not File.Exists(sTPSessionPath + "\TPTempDir\Screenshots") Then
                     My.Computer.FileSystem.CopyDirectory(sTPSessionPath + "\Screenshots", sTPSessionPath + "\TPTempDir\Screenshots")
                 ElseIf sDir = sTPSessionPath + "\Images" Then
-                    My.Computer.FileSystem.CopyDirectory(sTPSessionPath + "\Images", sTPSessionPath + "\TPTempDir\Screenshots")
+                    My.Computer.FileSystem.CopyDirectory(sTPSessionPath + "\Images", sTPSessionPath + "\TPTempDir\Images")
                 End If
             Next
 
@@ -189,7 +193,7 @@ Public Class TPBundledFile
                 oZip.AppendFiles(sTPSessionPath & "\TPTempDir", True)
                 oZip.WriteZipAndClose()
 
-                File.Copy(sTPSessionPath & "\TPTemp.zip", sFileName)
+                File.Copy(sTPSessionPath & "\TPTemp.zip", sFileName, True)
                 File.Delete(sTPSessionPath & "\TPTemp.zip")
 
                 oZip.CloseZip()
@@ -258,7 +262,7 @@ Public Class TPBundledFile
             If sFileName <> "TPSession.xml" AndAlso Not oFiles.Contains(WorkingDirectory + "\Current Session\" + sFileName) Then
                 oFiles.Add(WorkingDirectory & "\Current Session\" & sFileName)
             End If
-            File.Copy(sFileToAdd, WorkingDirectory + "\" + sFileName)
+            File.Copy(sFileToAdd, WorkingDirectory + "\Current Session\" + sFileName)
             Return True
         Else
             Return False
@@ -288,7 +292,7 @@ Public Class TPBundledFile
                     Return False
                 End If
             End If
-            If sFileName <> "TPSession.xml" AndAlso Not oFiles.Contains(WorkingDirectory + "\" + sFileName) Then
+            If sFileName <> "TPSession.xml" AndAlso Not oFiles.Contains(WorkingDirectory + "\Current Session\Screenshots\" + sFileName) Then
                 oFiles.Add(WorkingDirectory + "\Current Session\Screenshots\" + sFileName)
             End If
             Try
@@ -311,7 +315,7 @@ Public Class TPBundledFile
                         Return False
                     End If
                 End If
-                If sFileName <> "TPSession.xml" AndAlso Not oFiles.Contains(WorkingDirectory + "\" + sFileName) Then
+                If sFileName <> "TPSession.xml" AndAlso Not oFiles.Contains(WorkingDirectory + "\Current Session\" + sFileName) Then
                     oFiles.Add(WorkingDirectory + "\Current Session\" + sFileName)
                 End If
                 oDoc.Save(WorkingDirectory + "\Current Session\" + sFileName)
