@@ -17,9 +17,9 @@ Public Module TPFileCheck
     End Enum
     Public Function CheckFolderReadOnly(ByVal sFolder As String) As PathMsg
         Try
-            Dim oStream As New StreamWriter(sFolder & "\testwrite.txt")
-            oStream.WriteLine("test")
-            oStream.Close()
+            Using oStream As New StreamWriter(sFolder & "\testwrite.txt")
+                oStream.WriteLine("test")
+            End Using
             File.Delete(sFolder & "\testwrite.txt")
             Return PathMsg.PathOK
         Catch ex As Exception
