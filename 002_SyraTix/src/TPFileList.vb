@@ -19,7 +19,7 @@ Public Class TPFileList
             Try
                 oXmlDoc.Load(m_sWorkingDirectory & "\" & "recent.xml")
             Catch ex As Exception
-
+                Exit Sub
             End Try
             If Not oXmlDoc Is Nothing Then
                 oXmlElement = CType(oXmlDoc.SelectSingleNode("files"), XmlElement)
