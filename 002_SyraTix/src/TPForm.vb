@@ -82,7 +82,7 @@ Public Class TPForm
     ''' <summary>
     ''' Get/Set if the gradient fill is darkened
     ''' </summary>
-    <Category("Appearance"), Description("Draw the gradient fill"), DefaultValue(False)> _
+    <Category("Appearance"), Description("Draw the gradient fill"), DefaultValue(True)> _
     Public Property DrawDarkGradient() As Boolean
         Get
             Return m_darkGradient
@@ -190,6 +190,7 @@ Public Class TPForm
             pevent.Graphics.FillPath(gradientBrushLightTop, pathOuterBounds)
             pevent.Graphics.FillPath(gradientBrushTopHalf, pathTopHalf)
         Else
+            gradientBrushBrush.Dispose()
             ' The dark look pairs colorB with colorC and the light look pairs colorA with colorC;
             ' Invert swaps which colour sits at the top.
             If Me.DrawDarkGradient Then
@@ -206,7 +207,9 @@ Public Class TPForm
                 End If
             End If
 
-            pevent.Graphics.FillPath(gradientBrushBrush, Me.RoundRectangle(Me.ClientRectangle, 0, TPFormCorners.All))
+            Using pathClientFill As GraphicsPath = Me.RoundRectangle(Me.ClientRectangle, 0, TPFormCorners.All)
+                pevent.Graphics.FillPath(gradientBrushBrush, pathClientFill)
+            End Using
         End If
 
         gradientBrushTopHalf.Dispose()
@@ -221,7 +224,9 @@ Public Class TPForm
         CurvePen.Blend = blend
         Dim pen As New Pen(CurvePen)
         pen.Width = 1.0F
-        pevent.Graphics.DrawPath(pen, Me.RoundRectangle(Me.ClientRectangle, 0, TPFormCorners.All))
+        Using pathClientOutline As GraphicsPath = Me.RoundRectangle(Me.ClientRectangle, 0, TPFormCorners.All)
+            pevent.Graphics.DrawPath(pen, pathClientOutline)
+        End Using
         pen.Dispose()
         CurvePen.Dispose()
 
@@ -238,6 +243,10 @@ Public Class TPForm
             drawingComplete = (If(pathOuterBounds.IsVisible(rectBase.Left, rectBase.Top), 1, 0) And If(pathOuterBounds.IsVisible(rectBase.Right, rectBase.Top), 1, 0) And If(pathOuterBounds.IsVisible(rectBase.Left, rectBase.Bottom), 1, 0) And If(pathOuterBounds.IsVisible(rectBase.Right, rectBase.Bottom), 1, 0)) = 1
             rectBase.Inflate(-1, -1)
         Loop
+
+        pathOuterBounds.Dispose()
+        pathTopHalf.Dispose()
+        pathInnerBounds.Dispose()
 
     End Sub
 
