@@ -932,4 +932,9 @@ Public Class TPButton
 
 #End Region
 
+    Private Sub handleDisposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Disposed
+        ' Clearing the WithEvents field detaches this button from the shared style.
+        currentStyle = Nothing
+    End Sub
+
 End Class

@@ -388,4 +388,9 @@ Public Class TPForm
     End Sub
 
 
+    Private Sub handleDisposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Disposed
+        ' Clearing the WithEvents field detaches this form from the shared style.
+        m_tpStyle = Nothing
+    End Sub
+
 End Class

@@ -30,5 +30,10 @@ Public Class TPLabel
         If labelColor <> newColor Then Me.ForeColor = labelColor
     End Sub
 
+    Private Sub handleDisposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Disposed
+        ' Clearing the WithEvents field detaches this label from the shared style.
+        m_tpStyle = Nothing
+    End Sub
+
 
 End Class

@@ -514,5 +514,10 @@ Public Class TPPanel
 
         Me.updateControlStyle()
     End Sub
+    Private Sub handleDisposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Disposed
+        ' Clearing the WithEvents field detaches this panel from the shared style.
+        m_tpStyle = Nothing
+    End Sub
+
 End Class
 #End Region ' TP Panel

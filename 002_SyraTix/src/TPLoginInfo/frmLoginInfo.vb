@@ -635,5 +635,10 @@ Public Class frmLoginInfo
         Me.Invalidate()
 
     End Sub
+    Private Sub handleDisposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Disposed
+        ' Clearing the WithEvents field detaches this form from the shared style.
+        oStyle = Nothing
+    End Sub
+
 End Class
 End Namespace
