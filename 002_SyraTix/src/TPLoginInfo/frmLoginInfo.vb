@@ -416,12 +416,16 @@ Public Class frmLoginInfo
         ' The font grows, then shrinks, 1 px at a time until the text fills 80–90% of the form
         ' width.
         Do While oSize.Width / Me.Width < 0.8
+            Dim oOldFont As System.Drawing.Font = oFont
             oFont = New System.Drawing.Font(oFont.FontFamily, oFont.Size + 1, oFont.Style, GraphicsUnit.Pixel)
+            oOldFont.Dispose()
             oSize = e.Graphics.MeasureString(sFormText, oFont, New SizeF(1000, 1000))
         Loop
 
-        Do While oSize.Width / Me.Width > 0.9
+        Do While oSize.Width / Me.Width > 0.9 AndAlso oFont.Size > 1
+            Dim oOldFont As System.Drawing.Font = oFont
             oFont = New System.Drawing.Font(oFont.FontFamily, oFont.Size - 1, oFont.Style, GraphicsUnit.Pixel)
+            oOldFont.Dispose()
             oSize = e.Graphics.MeasureString(sFormText, oFont, New SizeF(1000, 1000))
         Loop
         e.Graphics.DrawString(sFormText, oFont, fontBrush, CInt(Me.Width / 2 - 5), CInt(Me.Height / 2), fmt)
@@ -525,12 +529,14 @@ Public Class frmLoginInfo
         Me.Height = frmMain.Width * aspect_ratio
         Me.Left = m_ofrmMain.Left
         Me.Top = m_ofrmMain.Top + m_ofrmMain.Height
-        bDocked = True
         ' The free-floating limits are saved before being locked to the docked size, so Undock can
         ' restore them.
-        oMin = Me.MinimumSize
-        oMax = Me.MaximumSize
-        oRevert = Me.Size
+        If Not bDocked Then
+            oMin = Me.MinimumSize
+            oMax = Me.MaximumSize
+            oRevert = Me.Size
+        End If
+        bDocked = True
         Me.MaximumSize = Me.Size
         Me.MinimumSize = Me.Size
         Me.TopMost = True
