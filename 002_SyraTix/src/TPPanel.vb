@@ -72,7 +72,7 @@ Public Class TPPanel
 
     <Category("Appearance"), _
     Description("Defines thw height of the PillBox.")> _
-    <System.ComponentModel.DefaultValue(50)> _
+    <System.ComponentModel.DefaultValue(8)> _
     Public Property PillHeight() As Integer
         Get
             Return Me.m_PillHeight
@@ -251,7 +251,7 @@ Public Class TPPanel
     ''' Set/Get the alignment of the text in the face of the control.
     ''' </summary>
     <Category("Appearance"), _
-    System.ComponentModel.DefaultValue(GetType(ContentAlignment), "MiddleCenter"), _
+    System.ComponentModel.DefaultValue(GetType(ContentAlignment), "MiddleRight"), _
     Description("The alignment of the text that will be displayed in the face of the control.")> _
     Public Property TextAlign() As ContentAlignment
         Get
@@ -308,10 +308,11 @@ Public Class TPPanel
             Dim pillHalfBox As GraphicsPath = Me.RoundRectangle(b, 0, TPFormCorners.All)
             Dim outlinePath As GraphicsPath
             'draw Pill outline
-            If Me.FillArea Then Me.m_PillHeight = Me.ClientRectangle.Height - (2 * Me.PillInset)
+            Dim drawHeight As Integer = Me.m_PillHeight
+            If Me.FillArea Then drawHeight = Me.ClientRectangle.Height - (2 * Me.PillInset)
             ' Inset on the left, top and right only; the height comes from the pill height.
             ' For a 202 wide b2 with inset 15 this gives x = 14 and width = 172.
-            Dim c As Rectangle = New Rectangle(b2.X + Me.PillInset, b2.Y + Me.PillInset, b2.Width - (Me.PillInset * 2), Me.m_PillHeight)
+            Dim c As Rectangle = New Rectangle(b2.X + Me.PillInset, b2.Y + Me.PillInset, b2.Width - (Me.PillInset * 2), drawHeight)
 
             outlinePath = Me.RoundRectangle(c, m_CornerRadius, TPFormCorners.All)
             'declare gradient fill
@@ -344,9 +345,12 @@ Public Class TPPanel
 
                 ' pillBox is larger than the client area, so the next fill covers everything
                 ' this one painted.
-                pevent.Graphics.FillPath(brush2, Me.RoundRectangle(Me.ClientRectangle, 0, TPFormCorners.All))
+                Using clientPath As GraphicsPath = Me.RoundRectangle(Me.ClientRectangle, 0, TPFormCorners.All)
+                    pevent.Graphics.FillPath(brush2, clientPath)
+                End Using
                 pevent.Graphics.FillPath(PillGradientBrush, pillBox)
             Else
+                brush2.Dispose()
                 If Me.DrawDarkGradient Then
                     If Me.InvertDrawGradientFill Then
                         ' Invert swaps the start and end colours of the vertical gradient.
@@ -364,7 +368,9 @@ Public Class TPPanel
                 End If
                 ' Painted before brush2, so the brush2 gradient is the one left visible.
                 pevent.Graphics.FillPath(PillGradientBrush, pillBox)
-                pevent.Graphics.FillPath(brush2, Me.RoundRectangle(b2, 0, TPFormCorners.All))
+                Using b2Path As GraphicsPath = Me.RoundRectangle(b2, 0, TPFormCorners.All)
+                    pevent.Graphics.FillPath(brush2, b2Path)
+                End Using
 
             End If
 
@@ -379,6 +385,10 @@ Public Class TPPanel
             brush2.Dispose()
             PillGradientBrush.Dispose()
             brush3.Dispose()
+            pillFillBrush.Dispose()
+            pillBox.Dispose()
+            pillHalfBox.Dispose()
+            outlinePath.Dispose()
         End If
     End Sub
     Protected Overrides Sub OnPaint(ByVal e As System.Windows.Forms.PaintEventArgs)
@@ -395,8 +405,8 @@ Public Class TPPanel
     ''' </summary>
     Private Sub tpstyleChanged() Handles m_tpStyle.StyleChanged
         'gradient colors
-        Me.DrawGlossGradient = m_tpStyle.FlatStyle
-        Me.InvertDrawGradientFill = m_tpStyle.FlatStyle
+        Me.DrawGlossGradient = Not m_tpStyle.FlatStyle
+        Me.InvertDrawGradientFill = Not m_tpStyle.FlatStyle
         Me.DrawDarkGradient = m_tpStyle.FlatStyle
     End Sub
     Private Sub updateControlStyle()
