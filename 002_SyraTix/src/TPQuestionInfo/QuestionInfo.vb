@@ -39,7 +39,7 @@ Namespace TPQuestionInfo
 
         Public ReadOnly Property CurrentQuestion() As String
             Get
-                If (m_Questions Is Nothing) Then
+                If (m_Questions Is Nothing) OrElse m_Index < 0 Then
                     Return ""
                 Else
                     Return m_Questions.Item(m_Index).Text
@@ -113,7 +113,7 @@ Namespace TPQuestionInfo
 
         Public Sub ResetQuestionInfo()
             If (Not m_oTest Is Nothing) Then
-                If (Count > 0) Then
+                If (m_oTest.Questions.Count > 0) Then
                     m_Index = 0
                     m_CurrentQuestion = m_oTest.Item(0).Text
                     RefreshQuestions()
