@@ -95,6 +95,8 @@ Public Class TPChannelManager
                 TPSettings.TPAllSettings.TPAppSettings.ResponseDeviceSettings(Index) = CStr(Value)
                 RaiseEventDevicesChanged()
             Catch ex As Exception
+                ' A failed write is reported like a refused value, so listeners show the values kept.
+                RaiseEventDevicesChanged()
             End Try
         End Set
     End Property
@@ -149,6 +151,10 @@ Public Class TPChannelManager
         Do While idx <= 9
             If oInfo.Channel = iaPreferredChannels(idx) Then
                 iaPreferredChannels(idx) = iaPreferredChannels(oInfo.iSlot)
+                TPSettings.TPAllSettings.TPAppSettings.ResponseDeviceSettings(idx) = CStr(iaPreferredChannels(oInfo.iSlot))
+                If idx < RFReceivers.Count Then
+                    RFReceivers.Item(idx).Receiver.Channel = Format(iaPreferredChannels(idx), "000")
+                End If
                 Exit Do
             End If
             idx = idx + 1
