@@ -54,6 +54,7 @@ Public Class TPReceiverInfo
             End If
         Next
         oCM.WriteRIChannel(Me, iChannel)
+        Return True
     End Function
 
     Public ReadOnly Property Type() As String
