@@ -48,12 +48,12 @@ Public Class M2MQuestion
         ' after StartTime with Period 1000 gives period 2.
         Dim nPeriod As Integer = (DateAndTime.Now - StartTime).TotalMilliseconds \ Period
         ' Too lates, results already sent to participants
-        If nPeriod > MaxPeriods Then Return Nothing
+        If nPeriod >= MaxPeriods Then Return Nothing
         Dim oResponse As TPResponse
         If oResponses.ContainsKey(DeviceID) Then
             oResponse = oResponses(DeviceID)
             ' A later rating in the same period overwrites the earlier one.
-            Mid(oResponse.Response, nPeriod, 1) = Response
+            Mid(oResponse.Response, nPeriod + 1, 1) = Response
             oResponse.Time = TimeStamp
             Return oResponse
         End If
@@ -65,7 +65,7 @@ Public Class M2MQuestion
         oResponse.Question = Me
         ' Pre-filled with MaxPeriods spaces so every period slot exists. Val of a space is 0.
         oResponse.Response = Space(MaxPeriods)
-        Mid(oResponse.Response, nPeriod, 1) = Response
+        Mid(oResponse.Response, nPeriod + 1, 1) = Response
         oResponse.Participant.oResponses.Add(Key, oResponse)
         oResponse.Time = TimeStamp
         oResponses.Add(DeviceID, oResponse)
@@ -81,8 +81,9 @@ Public Class M2MQuestion
         ' Adds one average per whole period between StartTime and EndTime. Periods already in
         ' Results are kept.
         While Results.Count < (EndTime - StartTime).TotalMilliseconds \ Period
+            nPeriod = Results.Count
             For Each oResponse As TPResponse In oResponses.Values
-                If oResponse.Response.Length > Results.Count Then
+                If oResponse.Response.Length > nPeriod AndAlso oResponse.Response.Chars(nPeriod) <> " "c Then
                     If oLastResponses.ContainsKey(oResponse.Participant.DeviceID) Then
                         oLastResponses(oResponse.Participant.DeviceID) = Val(oResponse.Response.Chars(nPeriod))
                     Else
@@ -96,7 +97,11 @@ Public Class M2MQuestion
             Next
             ' Shifts the 1 to 5 scale to -2 to +2. Example: latest ratings 4 and 5 give 4.5 - 3 =
             ' 1.5.
-            Results.Add(Math.Round((nTotal / oLastResponses.Count) - 3, 2, MidpointRounding.AwayFromZero))
+            If oLastResponses.Count = 0 Then
+                Results.Add(0)
+            Else
+                Results.Add(Math.Round((nTotal / oLastResponses.Count) - 3, 2, MidpointRounding.AwayFromZero))
+            End If
         End While
     End Sub
 
