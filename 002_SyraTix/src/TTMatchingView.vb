@@ -114,8 +114,8 @@ Public Class TTMatchingView
 
         If oQuestion IsNot Nothing Then
             For answer = 0 To oQuestion.AnswerCount - 1
-                ' MatchIndex is 1-based; subtracting 1 gives the row in the match list.
-                index = oQuestion(answer).MatchIndex - 1
+                ' MatchIndex is 0-based, the row in the match list.
+                index = oQuestion(answer).MatchIndex
 
                 ' Row centre plus the top margin, then rounded; row 0 gives 24.5, which rounds to
                 ' 24, and row 1 gives 65.5, which rounds to 66.

@@ -184,13 +184,15 @@ Namespace TPSessionLibrary
             If Index < 1 Then Exit Sub
             If Index > oMatches.Count Then Exit Sub
             oMatches(Index - 1) = sText
-            If Not oAnswer Is Nothing Then oAnswer.MatchIndex = Index
+            If Not oAnswer Is Nothing Then oAnswer.MatchIndex = Index - 1
         End Sub
 
         Public Sub ClearMatches()
             Dim oAnswer As TPAnswer
             ' -1 is the "no match" value, the same one Load uses for an empty keyword.
-            oMatches.Clear()
+            For iMatch As Integer = 0 To oMatches.Count - 1
+                oMatches(iMatch) = ""
+            Next iMatch
             For Each oAnswer In oAnswers
                 oAnswer.MatchIndex = -1
             Next oAnswer
@@ -203,6 +205,7 @@ Namespace TPSessionLibrary
 
         Public Overrides Sub ClearAnswers()
             oAnswers.Clear()
+            oMatches.Clear()
         End Sub
 
 
@@ -234,9 +237,11 @@ Namespace TPSessionLibrary
         Public Overrides Sub SetAnswers(ByVal saAnswers() As String)
             Dim sAnswer As String
             oAnswers.Clear()
+            oMatches.Clear()
             If Not saAnswers Is Nothing Then
                 For Each sAnswer In saAnswers
                     oAnswers.Add(New TPAnswer(Me, sAnswer))
+                    oMatches.Add("")
                 Next sAnswer
             End If
         End Sub
@@ -246,13 +251,15 @@ Namespace TPSessionLibrary
             Dim oAnswer As TPAnswer
             Dim oMatchQuestion As MatchingQuestion = CType(oSource, MatchingQuestion)
             Dim sMatch As String
+            Dim iMatch As Integer = oMatches.Count
             For Each oAnswer In oSource.Answers
                 AddAnswer(oAnswer.Text, oAnswer.ValueType, oAnswer.Points)
                 ' AddAnswer does not copy MatchIndex, so it is set here on the answer just added.
                 oAnswers(oAnswers.Count - 1).MatchIndex = oAnswer.MatchIndex
             Next oAnswer
             For Each sMatch In oMatchQuestion.Matches
-                oMatches.Add(sMatch)
+                If iMatch < oMatches.Count Then oMatches(iMatch) = sMatch
+                iMatch += 1
             Next sMatch
         End Sub
 
@@ -378,7 +385,7 @@ Namespace TPSessionLibrary
                             dPoints += 0
                         Case eValueType.Value
                             dPoints += oAnswers(ResponseIndex).Points
-                            If (Response.Points <= 0) Then
+                            If (oAnswers(ResponseIndex).Points <= 0) Then
                                 eValueType = eValueType.Incorrect
                             Else
                                 If eValueType = eValueType.NoValue Then eValueType = eValueType.Correct
@@ -396,7 +403,7 @@ Namespace TPSessionLibrary
             Response.Points = dPoints
             Response.State = eValueType
             Response.GoodMatches = GoodMatches
-            Return dMaxScore
+            Return dPoints
         End Function
 
         Private Function GetMultipleResults() As TPResults
