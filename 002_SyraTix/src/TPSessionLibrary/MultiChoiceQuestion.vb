@@ -91,10 +91,10 @@ Public Class MultiChoiceQuestion
             AttributeString(sbData, "value", Answer.Value)
             sbData.AppendLine(">")
             sbData.Append("<text>")
-            sbData.Append(Answer.Text)
+            sbData.Append(System.Security.SecurityElement.Escape(Answer.Text))
             sbData.AppendLine("</text>")
             sbData.Append("<alias>")
-            sbData.Append(Answer.TextAlias)
+            sbData.Append(System.Security.SecurityElement.Escape(Answer.TextAlias))
             sbData.AppendLine("</alias>")
             sbData.AppendLine("</answer>")
         Next
@@ -490,6 +490,7 @@ Public Class MultiChoiceQuestion
                 response.Points = 0.0R
                 response.State = eValueType.NoValue
             End If
+            Return response.Points
         End Try
 
         If BulletStyle <> eBulletStyle.Zero Then
@@ -652,13 +653,18 @@ Public Class MultiChoiceQuestion
 
         oResults.Title = Text
 
-        For Each oResponse In oResponses.Values
-            For i = 0 To oResponse.Response.Length - 1
-                col = CInt(Val(oResponse.Response.Chars(i)))
-                Value(col) += 1
-                TotalValues += 1
+        oResponseLock.WaitOne()
+        Try
+            For Each oResponse In oResponses.Values
+                For i = 0 To oResponse.Response.Length - 1
+                    col = CInt(Val(oResponse.Response.Chars(i)))
+                    Value(col) += 1
+                    TotalValues += 1
+                Next
             Next
-        Next
+        Finally
+            oResponseLock.Release()
+        End Try
 
         iHighestResponse = -1
         For i = 0 To Valid.Length - 1
