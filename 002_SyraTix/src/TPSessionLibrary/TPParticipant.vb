@@ -236,7 +236,7 @@ Namespace TPSessionLibrary
         ''' </summary>
         ''' <remarks></remarks>
         Public Sub ClearOverridePoints()
-            bOverridePoints = True
+            bOverridePoints = False
             dOverridePoints = 0
         End Sub
 
@@ -246,7 +246,7 @@ Namespace TPSessionLibrary
         ''' <remarks></remarks>
         Property OverridePoints() As Double
             Get
-                Return bOverridePoints
+                Return dOverridePoints
             End Get
             Set(ByVal value As Double)
                 bOverridePoints = True
@@ -494,7 +494,7 @@ Namespace TPSessionLibrary
                             sbData.Append("<custom")
                             AttributeString(sbData, "name", Header.Name)
                             sbData.Append(">")
-                            sbData.Append(Me.Header(Header.Name))
+                            sbData.Append(System.Security.SecurityElement.Escape(Me.Header(Header.Name)))
                             sbData.AppendLine("</custom>")
                         Else
                             ' The same rule as Save: only groups whose value is "TRUE" in any case
@@ -511,7 +511,7 @@ Namespace TPSessionLibrary
                         sbData.Append("<")
                         sbData.Append(GetFieldName(tpField))
                         sbData.Append(">")
-                        sbData.Append(Me.Header(Header.Name))
+                        sbData.Append(System.Security.SecurityElement.Escape(Me.Header(Header.Name)))
                         sbData.Append("</")
                         sbData.Append(GetFieldName(tpField))
                         sbData.AppendLine(">")
