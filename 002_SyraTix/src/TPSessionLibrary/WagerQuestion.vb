@@ -149,11 +149,13 @@ Public Class WagerQuestion
 				' Participants who did not answer stake nothing.
 				oParticipant.Wager = 0
 			Else
-				' Only zero-based keypads set a wager; with other bullet styles the value stays 0,
-				' so every wager is 0. Key 1 becomes 2 and stakes 0.25; keys 1-4 stake 0.25 to 1.
+				' The value is the answer position plus one, mapped as in AnswerLookup. On zero-based
+				' keypads key 1 becomes 2 and stakes 0.25; keys 1-4 stake 0.25 to 1.
 				ResponseValue = 0
 				If Me.BulletStyle = eBulletStyle.Zero Then
 					ResponseValue = CInt(oResponse.Response) + 1
+				Else
+					ResponseValue = (CInt(oResponse.Response) + 9) Mod 10 + 1
 				End If
 				Select Case ResponseValue
 					Case 2 : oParticipant.Wager = 0.25
