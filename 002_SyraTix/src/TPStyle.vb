@@ -289,7 +289,7 @@ Public Class TPStyle
                 oBitmap.SetPixel(i, jjs, Color.FromArgb(oPixel.A, rPixel, gPixel, bPixel))
             Next jjs
         Next i
-        Return New Bitmap(oBitmap)
+        Return oBitmap
     End Function
     ''' <summary>
     ''' FormBackColor has to be set first because the control background is derived from it: 18
