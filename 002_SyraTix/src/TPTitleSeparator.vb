@@ -76,6 +76,7 @@ Public Class TPTitleSeparator
             pn.Width = _LineThickness
             e.Graphics.DrawLine(pn, AnchorPoint, OffsetFromText)
             pn.Dispose()
+            linGrBrush.Dispose()
         End If
 
     End Sub
