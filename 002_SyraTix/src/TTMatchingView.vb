@@ -72,6 +72,7 @@ Public Class TTMatchingView
 
         ' Check for valid input. 
         If avAnswers.Items(Index).cboAnsValue.Text.ToUpper <> Globalization.TPLanguage.DISPLAYTEXT("Correct").ToUpper And _
+            avAnswers.Items(Index).cboAnsValue.Text.ToUpper <> Globalization.TPLanguage.DISPLAYTEXT("No Value").ToUpper And _
             avAnswers.Items(Index).cboAnsValue.Text.ToUpper <> Globalization.TPLanguage.DISPLAYTEXT("Incorrect").ToUpper _
             AndAlso Not IsNumeric(avAnswers.Items(Index).cboAnsValue.Text) Then
             ' Reset the point value
@@ -128,6 +129,7 @@ Public Class TTMatchingView
                 e.Graphics.DrawLine(modfLinkTracker, 3, viFromYCoord, pnlLinks.Width - 3, viToYCoord)
             Next
         End If
+        modfLinkTracker.Dispose()
     End Sub
 
 
