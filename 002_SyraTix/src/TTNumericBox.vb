@@ -78,6 +78,7 @@ Public Class TTPercentBox
             Me.SelectionStart = 0
             Me.SelectionLength = 0
             Me.SelectedText = "-"
+            e.SuppressKeyPress = True
         ElseIf e.KeyCode = Keys.Add Then
             ' The plus key makes the value positive by removing a leading minus, unless the
             ' range is wholly negative.
@@ -93,7 +94,7 @@ Public Class TTPercentBox
             SelectAll()
             Exit Sub
 
-        ElseIf e.KeyCode = Keys.Back Then
+        ElseIf e.KeyCode = Keys.PageUp Then
 
             Me.Text = Val(Me.Text) + 10
             SelectAll()
@@ -122,7 +123,7 @@ Public Class TTPercentBox
             Exit Sub
 
         ElseIf e.KeyCode = Keys.Left Then
-            Me.Text = Val(Me.Text) + 10
+            Me.Text = Val(Me.Text) - 10
             SelectAll()
             Exit Sub
         ElseIf e.KeyCode = Keys.Right Then
@@ -307,6 +308,7 @@ Public Class TTNumericBox
             ' "-" or blank becomes "0".
             Me.Text = Val(Me.Text)
         End If
+        bIgnoreChange = False
         MyBase.OnLostFocus(e)
     End Sub
 
@@ -540,6 +542,7 @@ Public Class TTNumericCombo
             ' Only numeric text is normalised. Text such as "abc" is left as entered.
             Me.Text = Val(Me.Text)
         End If
+        bIgnoreChange = False
         MyBase.OnLostFocus(e)
     End Sub
     ''' <summary>
