@@ -53,8 +53,9 @@ Public Class TTNumericTextBox
                         txtBox.Text = "0" & e.KeyChar
                         nPos += 1
                     ElseIf sSelection.Length = 0 Then
+                        If nPos = 0 AndAlso txtBox.Text.StartsWith("-") Then nPos = 1
                         txtBox.Text = txtBox.Text.Insert(nPos, e.KeyChar)
-                        If nPos = 0 Then
+                        If nPos = 0 OrElse txtBox.Text(nPos - 1) = "-"c Then
                             txtBox.Text = txtBox.Text.Insert(nPos, "0")
                             nPos += 1
                         End If
@@ -80,6 +81,7 @@ Public Class TTNumericTextBox
             Case "0"c To "9"c
                 nPos = txtBox.SelectionStart
                 If sSelection.Length = 0 Then
+                    If nPos = 0 AndAlso txtBox.Text.StartsWith("-") Then nPos = 1
                     txtBox.Text = txtBox.Text.Insert(nPos, e.KeyChar)
                 Else
                     txtBox.Text = txtBox.Text.Remove(nPos, sSelection.Length).Insert(nPos, e.KeyChar)
