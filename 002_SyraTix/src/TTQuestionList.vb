@@ -240,8 +240,8 @@ Public Class TTQuestionList
     End Sub
     Public Sub UpdateQuestion(ByVal oQuestion As TPSessionLibrary.TPQuestion)
         If m_oSession.oQuestions.Contains(oQuestion) Then
-            If lstViewQuestions.SelectedItems.Count > 0 Then
-                If lstViewQuestions.SelectedItems(0).Tag Is oQuestion Then
+            If lstViewQuestions.Items.Count > 0 Then
+                If lstViewQuestions.SelectedItems.Count > 0 AndAlso lstViewQuestions.SelectedItems(0).Tag Is oQuestion Then
                     lstViewQuestions.SelectedItems(0).SubItems(1).Text = ReplaceSpecialChars(oQuestion.Text)
                     ' The question is rescored first, so the percent shown reflects its current
                     ' answers.
@@ -274,7 +274,7 @@ Public Class TTQuestionList
                 Dim iLastSelection As Integer
                 ' After removal, iLastSelection holds the index the deleted row had. It is used to
                 ' pick the next selection.
-                If lstViewQuestions.SelectedItems(0).Tag Is oQuestion Then
+                If lstViewQuestions.SelectedItems.Count > 0 AndAlso lstViewQuestions.SelectedItems(0).Tag Is oQuestion Then
                     iLastSelection = lstViewQuestions.SelectedItems(0).Index
                     lstViewQuestions.SelectedItems(0).Remove()
                 Else
