@@ -74,12 +74,20 @@ Public Class TTQuestionSettings
         SetUseCountdownTimer(chkCountDown.Checked)
     End Sub
     Private Sub txtIncorrectValue_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtIncorrectValue.LostFocus
-        ' Val reads only the leading number, so "12abc" gives 12 and text with no digits gives 0.
-        If txtIncorrectValue.Text <> kNUMERIC_INDETERMINITE Then SetIncorrect(Val(txtIncorrectValue.Text))
+        ' The box turns its text into the current culture when it loses the focus, so the text is
+        ' read in that culture. Text that does not parse, such as the point-decimal text that
+        ' UpdateDisplay writes, falls back to Val, which reads only the leading number, so "12abc"
+        ' gives 12 and text with no digits gives 0.
+        If txtIncorrectValue.Text <> kNUMERIC_INDETERMINITE Then SetIncorrect(ReadNumber(txtIncorrectValue.Text))
     End Sub
     Private Sub txtCorrectValue_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtCorrectValue.LostFocus
-        If txtCorrectValue.Text <> kNUMERIC_INDETERMINITE Then SetCorrect(Val(txtCorrectValue.Text))
+        If txtCorrectValue.Text <> kNUMERIC_INDETERMINITE Then SetCorrect(ReadNumber(txtCorrectValue.Text))
     End Sub
+    Private Function ReadNumber(ByVal sText As String) As Double
+        Dim dValue As Double
+        If Double.TryParse(sText, System.Globalization.NumberStyles.Float, Nothing, dValue) Then Return dValue
+        Return Val(sText)
+    End Function
 
     Private Sub txtSeconds_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtSeconds.LostFocus
         ' CInt rounds half to even, so "2.5" stores 2 and "3.5" stores 4.
@@ -174,8 +182,8 @@ Public Class TTQuestionSettings
             ' Anonymity can only be edited when IsQuestionList is set.
             chkAnonymous.Enabled = IsQuestionList
 
-            txtCorrectValue.Text = oQuestion.ScoringInfo.Correct
-            txtIncorrectValue.Text = oQuestion.ScoringInfo.Incorrect
+            txtCorrectValue.Text = oQuestion.ScoringInfo.Correct.ToString(System.Globalization.CultureInfo.InvariantCulture)
+            txtIncorrectValue.Text = oQuestion.ScoringInfo.Incorrect.ToString(System.Globalization.CultureInfo.InvariantCulture)
 
             If oQuestion.TPQuestionType = eQuestionType.SingleResponse OrElse oQuestion.TPQuestionType = eQuestionType.MultiResponse Then
                 chkUseCAIndicator.Enabled = True
@@ -205,7 +213,7 @@ Public Class TTQuestionSettings
                     If txtCorrectValue.Value <> oQuestion.ScoringInfo.Correct Then txtCorrectValue.Text = kNUMERIC_INDETERMINITE
                 End If
                 If txtIncorrectValue.Text <> kNUMERIC_INDETERMINITE Then
-                    If CDbl(txtIncorrectValue.Text) <> oQuestion.ScoringInfo.Incorrect Then txtIncorrectValue.Text = kNUMERIC_INDETERMINITE
+                    If txtIncorrectValue.Value <> oQuestion.ScoringInfo.Incorrect Then txtIncorrectValue.Text = kNUMERIC_INDETERMINITE
                 End If
 
                 ' The indicator is compared only for single- and multi-response questions. Other
@@ -220,7 +228,7 @@ Public Class TTQuestionSettings
 
                 End If
                 If chkCountDown.CheckState <> CheckState.Indeterminate Then
-                    If chkCountDown.Checked <> oQuestion.CountdownTime > 0 Then chkCountDown.CheckState = CheckState.Indeterminate
+                    If chkCountDown.Checked <> (oQuestion.CountdownTime > 0) Then chkCountDown.CheckState = CheckState.Indeterminate
                 End If
 
                 If txtSeconds.Text <> kNUMERIC_INDETERMINITE Then
