@@ -88,6 +88,8 @@ Public Class TTMatchingView
         ' An empty answer text is refused by putting back the model's text.
         If avAnswers.Items(Index).AnswerText <> "" Then
             oQuestion(Index).Text = avAnswers.Items(Index).AnswerText
+            oQuestion.Parent.MakeDirty()
+            RaiseEvent DataChanged(oQuestion)
         Else
             avAnswers.Items(Index).AnswerText = oQuestion(Index).Text
         End If

@@ -281,8 +281,6 @@ Public Class TTQuestionViewer
 
     Private Sub avAnswers_AnswerViewItemButtonClick(ByVal Index As Integer) Handles avAnswers.AnswerViewItemButtonClick
         RemoveAnsChoice(Index)
-        oQuestion.Parent.MakeDirty()
-        RaiseEvent DataChanged(oQuestion)
     End Sub
 
     Private Sub avAnswers_AnswerViewItemsSwitched(ByVal Index1 As Integer, ByVal Index2 As Integer) Handles avAnswers.AnswerViewItemsSwitched
@@ -340,6 +338,7 @@ Public Class TTQuestionViewer
         If avAnswers.Items(Index).AnswerText <> "" Then
             oQuestion.Answers(Index).Text = avAnswers.Items(Index).AnswerText
             oQuestion.Parent.MakeDirty()
+            RaiseEvent DataChanged(oQuestion)
         Else
             avAnswers.Items(Index).AnswerText = oQuestion.Answers(Index).Text
         End If
@@ -371,10 +370,10 @@ Public Class TTQuestionViewer
             ' Value otherwise, matching the rule in UpdateAnswerValue.
             If oQuestion.HasCorrectAnswer(-1) Then
                 oQuestion.AddAnswer(String.Format(Globalization.TPLanguage.DISPLAYTEXT("EnterAnsText"), oQuestion.AnswerCount + 1), TPSessionLibrary.eValueType.Incorrect, 0)
-                avAnswers.AddItem(Globalization.TPLanguage.DISPLAYTEXT("EnterAnsText"), Globalization.TPLanguage.DISPLAYTEXT("Incorrect"))
+                avAnswers.AddItem(String.Format(Globalization.TPLanguage.DISPLAYTEXT("EnterAnsText"), oQuestion.AnswerCount), Globalization.TPLanguage.DISPLAYTEXT("Incorrect"))
             Else
                 oQuestion.AddAnswer(String.Format(Globalization.TPLanguage.DISPLAYTEXT("EnterAnsText"), oQuestion.AnswerCount + 1), TPSessionLibrary.eValueType.NoValue, 0)
-                avAnswers.AddItem(Globalization.TPLanguage.DISPLAYTEXT("EnterAnsText"), Globalization.TPLanguage.DISPLAYTEXT("No Value"))
+                avAnswers.AddItem(String.Format(Globalization.TPLanguage.DISPLAYTEXT("EnterAnsText"), oQuestion.AnswerCount), Globalization.TPLanguage.DISPLAYTEXT("No Value"))
             End If
             avAnswers.SelectLastEntry()
             oQuestion.Parent.MakeDirty()
