@@ -262,7 +262,7 @@ Public Class frmCharts
         End If
 
         'kick out if there's nothing to show
-        If imax < 1 Then Exit Sub
+        If imax < 1 Then MyPath.Dispose() : Exit Sub
 
         'if the chart is too small then make it as small as possible
         If dWidth < 100 Then dWidth = 100
@@ -544,12 +544,16 @@ Public Class frmCharts
                 Dim MyPen As New Pen(System.Drawing.Color.Black, 2)
                 'filling the rear and the sides of the y-axis
                 e.Graphics.DrawPath(MyPen, MyPath)
-                e.Graphics.FillPath(New SolidBrush(Color.LightGray), MyPath)
+                MyPen.Dispose()
+                Using oRearBrush As New SolidBrush(Color.LightGray)
+                    e.Graphics.FillPath(oRearBrush, MyPath)
+                End Using
 
             Else
                 MyPath.AddLine(oOrigin, New Point(oOrigin.X + iTotalBarWidth, oOrigin.Y))
                 Dim MyPen As New Pen(System.Drawing.Color.Black, 2)
                 e.Graphics.DrawPath(MyPen, MyPath)
+                MyPen.Dispose()
             End If
 
         End If
@@ -660,6 +664,8 @@ Public Class frmCharts
 
         Next i
 
+        MyPath.Dispose()
+
         Application.DoEvents()
 
     End Sub
@@ -728,6 +734,7 @@ Public Class frmCharts
                 oRctSeg.AddLines(pTemp)
                 Dim MyPen As New Pen(oColor, 2)
                 e.Graphics.DrawPath(MyPen, oRctSeg)
+                MyPen.Dispose()
 
             Else
 
@@ -746,6 +753,8 @@ Public Class frmCharts
                 Dim MyPen As New Pen(System.Drawing.Color.Black, 2)
                 e.Graphics.DrawPath(MyPen, oRctSeg)
                 e.Graphics.FillPath(oMyBrush, oRctSeg)
+                MyPen.Dispose()
+                oMyBrush.Dispose()
 
             End If
 
@@ -790,6 +799,8 @@ Public Class frmCharts
             oRctSeg.AddLine(oFrontRight, oBackRight)
             oRctSeg.AddLine(oBackRight, oEndingBackRight)
             e.Graphics.DrawPath(MyPen, oRctSeg)
+            MyPen.Dispose()
+            MyBrush.Dispose()
 
             'this bar top will allow other overlying  bars (in other series) to have barcolor of the rectangle to be drawn inside a rectangle of 'barcolor+depth' so other series bar won't clip other prior
             oRctBarTop = New Rectangle(oOrigin.X, 0, CInt(dWidth + (oActualStartingPoint.X - oOrigin.X)), oOrigin.Y)
@@ -799,6 +810,7 @@ Public Class frmCharts
         ' The hit rectangle runs from the top of the form down to the bar's baseline across the
         ' bar's width, plus its depth shift in 3D. A right-click anywhere in that column selects
         ' the bar, even when the bar is short or has no height.
+        oRctSeg.Dispose()
         Return oRctBarTop
 
     End Function
