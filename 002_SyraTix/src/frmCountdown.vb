@@ -236,7 +236,7 @@ Public Class frmCountdown
                 Else
                     oNewFont = New Font(lblTime.Font.FontFamily, 64, lblTime.Font.Style)
                 End If
-            Case 3
+            Case Else
                 If bMenuVisible Then
                     oNewFont = New Font(lblTime.Font.FontFamily, 38, lblTime.Font.Style)
                 Else
@@ -336,8 +336,8 @@ Public Class TPCountdownTimer
         ' becoming -0.5.
         If dTimeLeft <= dMinTime Then
             'Stop the timer and cause the polling process to end immediately.
-            StopTimer()
             dTimeLeft = dMinTime
+            StopTimer()
         End If
         ' Raised on every tick, including the final one.
         RaiseEvent TimeChanged()
