@@ -93,13 +93,13 @@ Partial Public Class frmCustomQuestion
                     If n = 10 Then Exit For
                 End If
             Next
-            _Body = s.Substring(2)
+            If s Is Nothing Then _Body = "" Else _Body = s.Substring(2)
         End If
     End Sub
 
 #End Region
 
     Private Sub txtTitle_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtTitle.GotFocus
-        If txtBody.Text = TPLanguage.DISPLAYTEXT("EntQuesTxt") Then txtBody.Clear()
+        If txtTitle.Text = TPLanguage.DISPLAYTEXT("EntQuesTxt") Then txtTitle.Clear()
     End Sub
 End Class
