@@ -141,7 +141,7 @@ Public Class frmExport
 
         Dim File As New SaveFileDialog
         File.Title = "DraleZa AnyWhere" & " - " & Globalization.TPLanguage.DISPLAYTEXT("SaveCSVFile")
-        File.DefaultExt = ".tpz"
+        File.DefaultExt = ".txt"
         File.OverwritePrompt = True
         File.ValidateNames = True
         File.CheckPathExists = True
@@ -331,6 +331,7 @@ Public Class frmExport
 
         Dim Files As String() = FileDialog.FileNames
 
+        Try
         ' UBound is 0 when exactly one file was chosen.
         If UBound(Files) = 0 Then      'One File Selected
 
@@ -363,6 +364,10 @@ Public Class frmExport
                 End If
             Next
         End If
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, "DraleZa AnyWhere")
+            If sel_Session Is Nothing Then sel_Session = ""
+        End Try
 
 
         FillSessions()
