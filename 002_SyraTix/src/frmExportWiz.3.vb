@@ -613,7 +613,7 @@ Partial Friend Class frmExportWiz
 
     ''' <summary>
     ''' Copies each chosen .tpz file into the sessions directory under the same file name. File.Copy
-    ''' does not overwrite, so it throws IOException if that name already exists.
+    ''' does not overwrite, so a file whose name already exists there is skipped.
     ''' </summary>
     Private Sub mnuImport_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuImport.Click
         Dim oOpenDlg As New OpenFileDialog
@@ -626,7 +626,7 @@ Partial Friend Class frmExportWiz
                 ' The last piece after splitting on "\" is the file name, so "C:\x\a.tpz" gives
                 ' "a.tpz".
                 fName = Split(oOpenDlg.FileNames(intcount).Replace("/", "\"), "\")
-                File.Copy(oOpenDlg.FileNames(intcount), m_sSessionsDirectory & "\" & fName(UBound(fName)))
+                If Not File.Exists(m_sSessionsDirectory & "\" & fName(UBound(fName))) Then File.Copy(oOpenDlg.FileNames(intcount), m_sSessionsDirectory & "\" & fName(UBound(fName)))
             Next
 
             FillSessions()
@@ -646,7 +646,7 @@ Partial Friend Class frmExportWiz
     Private Sub numDel_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles numDel.ValueChanged
         ' The count only changes the result for Space and Fixed. Comma, Semicolon and Tab return
         ' the same single character at any count.
-        m_oExport.Format.Delimiter = m_oExport.Format.ReturnJoinDelimiterStr(m_oExport.Format.DelimType, numDel.Value)
+        m_oExport.Format.Delimiter = IIf(m_oExport.Format.DelimType = frmExportWiz.DelimType.UserDefined, txtDel.Text, m_oExport.Format.ReturnJoinDelimiterStr(m_oExport.Format.DelimType, numDel.Value))
         If m_oExport.SessionData IsNot Nothing Then
             If m_oExport.SessionData.QuestionCount > 0 Then
                 BuildExport(True)
