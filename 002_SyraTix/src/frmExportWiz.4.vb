@@ -221,7 +221,7 @@ Partial Friend Class frmExportWiz
                     Case Else
                         invalidScheme = True
                 End Select
-                If IsNumeric(y.GetAttribute("alow") & y.GetAttribute("blow") & y.GetAttribute("clow") & y.GetAttribute("dlow") & y.GetAttribute("max")) Then
+                If IsNumeric(y.GetAttribute("alow")) And IsNumeric(y.GetAttribute("blow")) And IsNumeric(y.GetAttribute("clow")) And IsNumeric(y.GetAttribute("dlow")) And IsNumeric(y.GetAttribute("max")) Then
                     Scale.ALow = y.GetAttribute("alow")
                     Scale.BLow = y.GetAttribute("blow")
                     Scale.CLow = y.GetAttribute("clow")
@@ -240,6 +240,7 @@ Partial Friend Class frmExportWiz
             Catch ex As Exception
                 ' Is2003Scheme records that the text format was used.
                 reader = File.OpenText(path)
+                Try
                 Is2003Scheme = True
 
                 For i = 1 To 19
@@ -395,7 +396,7 @@ Partial Friend Class frmExportWiz
                             ' Record 8 holds the grading scale as five fields: A, B, C and D lower
                             ' bounds, then the maximum.
                             If UBound(keys) = 4 Then
-                                If IsNumeric(keys(0) & keys(1) & keys(2) & keys(3) & keys(4)) Then
+                                If IsNumeric(keys(0)) And IsNumeric(keys(1)) And IsNumeric(keys(2)) And IsNumeric(keys(3)) And IsNumeric(keys(4)) Then
                                     Scale.ALow = keys(0)
                                     Scale.BLow = keys(1)
                                     Scale.CLow = keys(2)
@@ -410,7 +411,7 @@ Partial Friend Class frmExportWiz
                                 Exit Do
                             End If
                         Case 9
-                            If IsNumeric(keys(0) & keys(1)) Then
+                            If UBound(keys) >= 1 AndAlso IsNumeric(keys(0) & keys(1)) Then
                                 Select Case Val(keys(0))
                                     Case CalculationType.UseCI
                                         Format.CalcType = CalculationType.UseCI
@@ -439,8 +440,14 @@ Partial Friend Class frmExportWiz
                     ' ignored.
                     records += 1
                 Loop While str IsNot Nothing
+                Finally
                 reader.Close()
-                SchemeLoaded = True
+                End Try
+                If invalidScheme Then
+                    MsgBox(TPLanguage.DISPLAYTEXT("InvalidScheme"), MsgBoxStyle.Exclamation, "DraleZa AnyWhere")
+                Else
+                    SchemeLoaded = True
+                End If
             End Try
         End Sub
 
