@@ -75,9 +75,14 @@ Public Class frmExtractImages
                             ' Files copied so far and the new folder stay behind, so a rerun
                             ' reports that the folder exists.
                             If Not sFileName Is Nothing AndAlso sFileName <> "" AndAlso IsInFolder(sFolderName, sDestPath) Then
-                                ' Without overwrite, two questions with the same text make this
-                                ' throw. Question text with characters invalid in a file name also
-                                ' fails. Both cases land in the catch below.
+                                ' Two questions with the same text get a numbered name instead of
+                                ' an overwrite. Characters invalid in a file name are replaced in
+                                ' GetQuesName.
+                                Dim iCopy As Integer = 1
+                                While File.Exists(sDestPath)
+                                    iCopy += 1
+                                    sDestPath = sFolderName & "\" & sFileName.Remove(sFileName.LastIndexOf(".")) & " (" & iCopy & ").jpg"
+                                End While
                                 File.Copy(s, sDestPath)
                             Else
                                 MessageBox.Show(Globalization.TPLanguage.DISPLAYTEXT("ErrorExtractAll"), "DraleZa AnyWhere")
@@ -105,6 +110,14 @@ Public Class frmExtractImages
         Return Path.GetFullPath(sPath).StartsWith(sBase, StringComparison.OrdinalIgnoreCase)
     End Function
 
+    Private Function CleanFileName(ByVal sName As String) As String
+        If sName Is Nothing Then Return sName
+        For Each c As Char In Path.GetInvalidFileNameChars()
+            sName = sName.Replace(c, "_"c)
+        Next
+        Return sName
+    End Function
+
     Private Function GetQuesName(ByVal sGUID As String) As String
         Dim sFileName As String = ""
         If oSession IsNot Nothing AndAlso oSession.QuestionCount > 0 Then
@@ -113,12 +126,12 @@ Public Class frmExtractImages
                 ' The match is case-sensitive. Slide IDs are searched across all questions before
                 ' question GUIDs are tried.
                 If oQuestion.SlideID.ToString.ToUpper.Replace("-", "") = sGUID Then
-                    Return oQuestion.Text & ".jpg"
+                    Return CleanFileName(oQuestion.Text) & ".jpg"
                 End If
             Next
             For Each oQuestion As TPSessionLibrary.TPQuestion In oSession.oQuestions
                 If oQuestion.GUID.ToString.ToUpper.Replace("-", "") = sGUID Then
-                    Return oQuestion.Text & ".jpg"
+                    Return CleanFileName(oQuestion.Text) & ".jpg"
                 End If
             Next
         End If
