@@ -648,6 +648,7 @@ Partial Public Class frmMain
         ' negative when a monitor sits left of or above the primary one, and it lands at 0,0 of
         ' the bitmap.
         screenShotGraph.CopyFromScreen(startLeft, startTop, 0, 0, bounds, CopyPixelOperation.SourceCopy)
+        screenShotGraph.Dispose()
         Return screenShotBmp
     End Function
 
