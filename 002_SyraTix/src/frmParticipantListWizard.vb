@@ -309,13 +309,20 @@ Friend Class frmParticipantListWizard
 
     Private Sub mnuDelAll_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuDelAll.Click
         lvFieldsAdded.Items.Clear()
+        m_bModified = True
     End Sub
 
     Private Sub lvFieldsAdded_AfterLabelEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.LabelEditEventArgs) Handles lvFieldsAdded.AfterLabelEdit
         If Not e.Label Is Nothing Then
             ' The item key must follow the renamed text, or duplicate checks would still match the
             ' old name. e.Label is Nothing when the edit is cancelled.
-            lvFieldsAdded.Items(e.Item).Name = e.Label.ToUpper
+            If lvFieldsAdded.Items.ContainsKey(e.Label.ToUpper) AndAlso lvFieldsAdded.Items.IndexOfKey(e.Label.ToUpper) <> e.Item Then
+                e.CancelEdit = True
+                MessageBox.Show(String.Format(Globalization.TPLanguage.DISPLAYTEXT("plwiz-MsgFieldUsed"), e.Label), m_sProductName, MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Else
+                lvFieldsAdded.Items(e.Item).Name = e.Label.ToUpper
+                m_bModified = True
+            End If
         End If
         ' Turning sorting off keeps the user's manual order for later inserts.
         lvFieldsAdded.Sorting = SortOrder.None
@@ -323,6 +330,7 @@ Friend Class frmParticipantListWizard
 
     Private Sub lvFieldsAdded_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles lvFieldsAdded.DoubleClick
         lvFieldsAdded.Items.Remove(lvFieldsAdded.SelectedItems.Item(0))
+        m_bModified = True
     End Sub
 
     Private Sub lvFields_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles lvFields.DoubleClick
@@ -331,6 +339,7 @@ Friend Class frmParticipantListWizard
             If Not lvFieldsAdded.Items.ContainsKey(lvFields.SelectedItems.Item(0).Text.ToUpper) Then
                 lvFieldsAdded.Items.Add(lvFields.SelectedItems.Item(0).Text.ToUpper, _
                     lvFields.SelectedItems.Item(0).Text, "")
+                m_bModified = True
             End If
         End If
     End Sub
@@ -514,6 +523,7 @@ Friend Class frmParticipantListWizard
         ' blocks leaving step 1.
         OpenFileDialog.ShowDialog()
         txtCustom.Text = OpenFileDialog.FileName
+        m_bRefill = True
     End Sub
 
     Private Sub btnRemove_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRemove.Click
@@ -601,6 +611,7 @@ Getout:
         If lvFieldsAdded.Focused Then
             For ii As Integer = 0 To lvFieldsAdded.SelectedItems.Count - 1
                 lvFieldsAdded.Items.RemoveAt(lvFieldsAdded.SelectedItems.Item(lvFieldsAdded.SelectedItems.Count - 1).Index)
+                m_bModified = True
             Next
         End If
     End Sub
@@ -637,6 +648,7 @@ Getout:
                 For i = 0 To lvFields.SelectedItems.Count - 1
                     If Not lvFieldsAdded.Items.ContainsKey(lvFields.SelectedItems(i).Text.ToUpper) Then
                         lvFieldsAdded.Items.Add(lvFields.SelectedItems(i).Text.ToUpper, lvFields.SelectedItems(i).Text, "")
+                        m_bModified = True
                     End If
                 Next
                 Exit Sub
@@ -672,7 +684,10 @@ Getout:
 
                 ' If the item being dragged is from the drop list, then the 
                 ' insertion location may need to be adjusted.
-                If dragItem.Index = insertLocation Then
+                If dragItem.ListView IsNot lvFieldsAdded Then
+                    ' Fields from the available list go in at the target, in selection order.
+                    InsertionPoint += 1
+                ElseIf dragItem.Index = insertLocation Then
                     Exit Sub
                 ElseIf dragItem.Index < insertLocation Then
                     ' Inserting after the target allows for the index shift when the original is
@@ -689,6 +704,7 @@ Getout:
                 Dim dragCopy As ListViewItem = dragItem.Clone()
                 dragCopy.Name = dragItem.Name
                 lvFieldsAdded.Items.Insert(insertLocation, dragCopy)
+                m_bModified = True
 
                 ' Remove the item if it was moved within the ListView.
                 lvFieldsAdded.Items.Remove(dragItem)
