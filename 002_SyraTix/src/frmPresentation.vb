@@ -85,7 +85,7 @@ Public Class frmPresentation
     ''' </summary>
     Public Shared Sub MakeHidden()
         If Not (oForm Is Nothing OrElse oForm.IsDisposed) Then
-            TPSettings.TPAllSettings.TPAppSettings.PresentationSettings.PresentationLoc = oForm.Location
+            If oForm.FormBorderStyle <> Windows.Forms.FormBorderStyle.None Then TPSettings.TPAllSettings.TPAppSettings.PresentationSettings.PresentationLoc = oForm.Location
             oForm.Visible = False
             oForm.oMenuForm.Visible = False
         End If
@@ -176,7 +176,7 @@ Public Class frmPresentation
             oHTML.AppendLine("}")
             oHTML.AppendLine(".TPQuestion  {")
             oHTML.AppendLine("font-family:  " & fontQuestion.Name & ";")
-            oHTML.AppendLine("font-size:  " & fontQuestion.Size & "pt;")
+            oHTML.AppendLine("font-size:  " & fontQuestion.Size.ToString(System.Globalization.CultureInfo.InvariantCulture) & "pt;")
             If fontQuestion.Bold = True Then oHTML.AppendLine("font-weight:  bold;")
             If fontQuestion.Italic = True Then oHTML.AppendLine("font-style:  italic;")
             If fontQuestion.Underline = True Then oHTML.AppendLine("text-decoration:  underline;")
@@ -193,7 +193,7 @@ Public Class frmPresentation
             oHTML.AppendLine(".TPAnswer {")
             oHTML.AppendLine("padding-left: 2%;")
             oHTML.AppendLine("font-family:  " & fontAnswer.Name & ";")
-            oHTML.AppendLine("font-size:  " & fontAnswer.Size & "pt;")
+            oHTML.AppendLine("font-size:  " & fontAnswer.Size.ToString(System.Globalization.CultureInfo.InvariantCulture) & "pt;")
             If fontAnswer.Bold = True Then oHTML.AppendLine("font-weight:  bold;")
             If fontAnswer.Italic = True Then oHTML.AppendLine("font-style:  italic;")
             If fontAnswer.Underline = True Then oHTML.AppendLine("text-decoration:  underline;")
@@ -204,7 +204,7 @@ Public Class frmPresentation
             ' steady when no mark is shown.
             oHTML.AppendLine(".TPCorrectAnswerIndicator {")
             oHTML.AppendLine("font-family:  " & fontAnswer.Name & ";")
-            oHTML.AppendLine("font-size:  " & fontAnswer.Size & "pt;")
+            oHTML.AppendLine("font-size:  " & fontAnswer.Size.ToString(System.Globalization.CultureInfo.InvariantCulture) & "pt;")
             oHTML.AppendLine("font-weight: normal;")
             oHTML.AppendLine("font-style: normal;")
             oHTML.AppendLine("text-decoration: none;")
@@ -402,11 +402,13 @@ Public Class frmPresentation
     End Sub
 
     ''' <summary>
-    ''' Always cancelled: any close becomes a hide, which saves the location and keeps the form for
+    ''' A user close is cancelled and becomes a hide, which saves the location and keeps the form for
     ''' reuse.
     ''' </summary>
     Private Sub frmPresentation_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        MakeHidden()
-        e.Cancel = True
+        If e.CloseReason = CloseReason.UserClosing Then
+            MakeHidden()
+            e.Cancel = True
+        End If
     End Sub
 End Class
