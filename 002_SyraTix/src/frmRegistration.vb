@@ -49,6 +49,9 @@ Public Class frmRegistration
     ''' arrives while the dialog is open.
     ''' </summary>
     Private Sub frmRegistration_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+        Dim bWasPolling As Boolean = IsPolling
+        Dim bWasCycling As Boolean = bIsCycling
+
         If IsPolling Then
             EndPolling()
         End If
@@ -59,6 +62,12 @@ Public Class frmRegistration
 
         If Not CheckDirty() Then
             e.Cancel = True
+            If bWasPolling Then
+                StartPolling(Me)
+            End If
+            If bWasCycling Then
+                ChangeTimerStatus()
+            End If
         ElseIf IO.File.Exists(m_sWorkingDirectory & "\RegistrationPList.tpl") Then
             IO.File.Delete(m_sWorkingDirectory & "\RegistrationPList.tpl")
         End If
@@ -205,7 +214,11 @@ Public Class frmRegistration
             bCurrentSessionList = True
         Else
             Dim oPListFile As New TPPListFile
-            oPartList = oPListFile.Open(True)
+            Dim oNewList As TPParticipantList = oPListFile.Open(True)
+            If oNewList Is Nothing Then
+                Exit Sub
+            End If
+            oPartList = oNewList
             bCurrentSessionList = False
         End If
 
@@ -259,25 +272,31 @@ Public Class frmRegistration
     Private Sub SaveParticipantList()
         If oPartList IsNot Nothing Then
             Dim oPListFile As New TPFileHandler.TPPListFile()
-            oPListFile.Save(Me.oPartList, "")
-            bIsDirty = False
+            If oPListFile.Save(Me.oPartList, "") Then bIsDirty = False
         End If
     End Sub
 
     ''' <summary>
-    ''' Returns False only when the user picks Cancel, and the form then stays open. Yes writes the
-    ''' list to the session list's LongName and merges it into the session. No closes without
-    ''' saving. Anonymous sessions and auto lists get no prompt.
+    ''' Returns False only when the user picks Cancel, and the form then stays open. With a session
+    ''' list, Yes writes the list to its LongName and merges it into the session; without one, Yes
+    ''' saves the list to a file. No closes without
+    ''' saving. Anonymous sessions and auto lists get no prompt, nor, without a session list, a list
+    ''' saved since its last change.
     ''' </summary>
     Private Function CheckDirty() As Boolean
-        If m_oSession IsNot Nothing Then
-            If m_oSession.Anonymous = False AndAlso m_oSession.ParticipantList.IsAutoList = False Then
-                Dim ResponseCode As DialogResult
+        If Not bIsDirty AndAlso (m_oSession Is Nothing OrElse m_oSession.ParticipantList Is Nothing) Then
+            Return True
+        End If
+        If m_oSession Is Nothing OrElse (m_oSession.Anonymous = False AndAlso (m_oSession.ParticipantList Is Nothing OrElse m_oSession.ParticipantList.IsAutoList = False)) Then
+            Dim ResponseCode As DialogResult
 
-                ResponseCode = MessageBox.Show(TPLanguage.DISPLAYTEXT("SavePListPrompt"), "DraleZa AnyWhere", MessageBoxButtons.YesNoCancel)
-                If ResponseCode = DialogResult.Cancel Then
-                    Return False
-                ElseIf ResponseCode = DialogResult.Yes Then
+            ResponseCode = MessageBox.Show(TPLanguage.DISPLAYTEXT("SavePListPrompt"), "DraleZa AnyWhere", MessageBoxButtons.YesNoCancel)
+            If ResponseCode = DialogResult.Cancel Then
+                Return False
+            ElseIf ResponseCode = DialogResult.Yes Then
+                If m_oSession Is Nothing OrElse m_oSession.ParticipantList Is Nothing Then
+                    SaveParticipantList()
+                Else
                     Dim oPListFile As New TPFileHandler.TPPListFile
                     If oPartList IsNot Nothing AndAlso m_oSession.ParticipantList.LongName IsNot Nothing Then
                         oPListFile.SilentSave(oPartList, m_oSession.ParticipantList.LongName)
@@ -319,6 +338,7 @@ Public Class frmRegistration
                     ' participant starts a new page.
                     iNumInCurrentPage = -1
                     oPagesList.Add(oTempList)
+                    oTempList = Nothing
                 End If
                 iNumInCurrentPage += 1
             End If
@@ -550,7 +570,7 @@ Public Class frmRegistration
                 iIndex = 9
             End If
 
-            If dgvRegistration.Rows(iIndex).Cells(1).Value IsNot Nothing AndAlso dgvRegistration.Rows(iIndex).Cells(1).Value <> "" Then
+            If iIndex >= 0 AndAlso iIndex <= 9 AndAlso dgvRegistration.Rows(iIndex).Cells(1).Value IsNot Nothing AndAlso dgvRegistration.Rows(iIndex).Cells(1).Value <> "" Then
                 ' If this keypad already belongs to someone, that claim is removed and the old row
                 ' is cleared. Only a keypad's first claim adds to iPartsMatchedCount.
                 If Me.oPartList.Participants(ParticipantMethods.LTrimZeros(DeviceID)) IsNot Nothing Then
