@@ -193,8 +193,10 @@ Public Class frmResponseGrid
         ' Every cell shares one size, measured from the template text for the current display
         ' type. Longer names are clipped because oFormat uses NoWrap.
         oFont = New Font("Tahoma", iSize, FontStyle.Bold)
-        oGraphics = Me.CreateGraphics()
-        Dim oSize As SizeF = oGraphics.MeasureString(sTemplateMessage, oFont, New PointF(0, 0), oFormat)
+        Dim oSize As SizeF
+        Using oMeasure As Graphics = Me.CreateGraphics()
+            oSize = oMeasure.MeasureString(sTemplateMessage, oFont, New PointF(0, 0), oFormat)
+        End Using
         iCellWidth = oSize.Width + 1
         iCellHeight = oSize.Height + 1
 
@@ -365,6 +367,8 @@ Public Class frmResponseGrid
             oGraphics.FillRectangle(oFill, iX, iY, iCellWidth, iCellHeight)
             oGraphics.DrawString(GetDisplay(oData.Participant), oFont, oText, New RectangleF(iX, iY, iCellWidth, iCellHeight), oFormat)
             oGraphics.DrawRectangle(oCell, iX - 1, iY - 1, iCellWidth + 2, iCellHeight + 2)
+            oText.Dispose()
+            oCell.Dispose()
         Else
             If oData.State = 0 Then
                 Dim oFill As Brush
@@ -376,11 +380,14 @@ Public Class frmResponseGrid
                 oGraphics.FillRectangle(oFill, iX, iY, iCellWidth, iCellHeight)
                 oGraphics.DrawString(GetDisplay(oData.Participant), oFont, oText, New RectangleF(iX, iY, iCellWidth, iCellHeight), oFormat)
                 oGraphics.DrawRectangle(oCell, iX - 1, iY - 1, iCellWidth + 2, iCellHeight + 2)
+                oText.Dispose()
+                oCell.Dispose()
             Else
                 ' In non-response mode an answered cell is filled with the same DarkGray as the
                 ' cleared background, so only unanswered cells stand out.
                 Dim oBrush As Brush = New SolidBrush(Color.DarkGray)
                 oGraphics.FillRectangle(oBrush, iX - 1, iY - 1, iCellWidth + 2, iCellHeight + 2)
+                oBrush.Dispose()
             End If
         End If
     End Sub
@@ -415,7 +422,7 @@ Public Class frmResponseGrid
         ' because the page bounds are not yet final.
         If bHasChanged AndAlso bResizing Then
             iStart = 0
-            iEnd = iStart + iColumns * iRows
+            iEnd = iStart + iColumns * iRows - 1
             For iPos As Integer = 0 To iColumns * iRows - 1
                 DrawBlankCell(iPos)
             Next
