@@ -31,6 +31,10 @@ Public Class frmStandards
     ''' </summary>
     Private oldNodeIndex As Integer = -1
     ''' <summary>
+    ''' The last hovered node. Nothing so the first hovered node always sets the tooltip.
+    ''' </summary>
+    Private oldNode As TreeNode = Nothing
+    ''' <summary>
     ''' Set by Done so the Closing handler skips its prompt and write-back.
     ''' </summary>
     Private bClosing As Boolean = False
@@ -432,13 +436,13 @@ Public Class frmStandards
 
     ''' <summary>
     ''' If the last save failed (m_bBadStandardFilename), nothing is loaded and the tree keeps its
-    ''' old content. The flag is only reset by the next WriteToXml call.
+    ''' old content. The flag is reset by the next WriteToXml call and when a list is chosen in the
+    ''' file combo.
     ''' </summary>
     Private Sub LoadTreeViewFromXmlFile(ByVal file_name As String, ByVal trv As TreeView)
         If Not m_bBadStandardFilename Then
             ' OpenOrCreate creates an empty file when the name does not exist. Load then fails in
-            ' the Try, and because Nodes.Clear comes after Load, a file that does not parse leaves
-            ' the tree unchanged.
+            ' the Try, and a file that does not parse leaves the tree empty.
             Dim file_stream As New System.IO.FileStream(file_name, IO.FileMode.OpenOrCreate, IO.FileAccess.Read, IO.FileShare.Read)
 
             Dim xml_doc As New System.Xml.XmlDocument()
@@ -457,6 +461,7 @@ Public Class frmStandards
                 xml_doc = Nothing
 
             Catch ex As System.Exception
+                trv.Nodes.Clear()
             Finally
                 file_stream.Close()
             End Try
@@ -577,6 +582,7 @@ Public Class frmStandards
             End If
             If Not cbxFilLst.SelectedItem Is Nothing Then
                 tvwStans.BeginUpdate()
+                m_bBadStandardFilename = False
                 LoadTreeViewFromXmlFile(sFilePath & "\\" & cbxFilLst.SelectedItem, tvwStans)
                 EnableFormButtonsAndMenuItems(True)
                 tvwStans.EndUpdate()
@@ -592,6 +598,12 @@ Public Class frmStandards
             End Try
 
         Else
+            If bModified And (Not curFile = "") Then
+                If MessageBox.Show(TPLanguage.DISPLAYTEXT("Standards-mnuStandard") & " " & curFile & " " & TPLanguage.DISPLAYTEXT("Standards-MsgModified"), "DraleZa AnyWhere - " & TPLanguage.DISPLAYTEXT("Standards-Standards"), MessageBoxButtons.YesNo) = DialogResult.Yes Then
+                    Me.WriteToXml(tvwStans, sFilePath & "\" & curFile)
+                End If
+                bModified = False
+            End If
             tvwStans.Nodes.Clear()
             EnableFormButtonsAndMenuItems(False)
             lblDisplay.Text = ""
@@ -707,11 +719,8 @@ Public Class frmStandards
             newElm = xmlDoc.CreateElement("StandardsList")
             xmlDoc.AppendChild(newElm)
             xmlDoc.DocumentElement.AppendChild(Me.RecurseTree(trv.Nodes(0), xmlDoc))
-            ' The existing file is deleted before the new one is written, so a failure after this
-            ' line leaves no file under that name.
-            If System.IO.File.Exists(outfile) Then
-                System.IO.File.Delete(outfile)
-            End If
+            ' The writer replaces an existing file only once it has opened it, so a failure before
+            ' that leaves the old file in place.
             ' 248 and 260 are the .NET limits for the directory part and the full path. When the
             ' directory part is 248 characters or longer, nothing is written and no message is
             ' shown.
@@ -1268,7 +1277,7 @@ Public Class frmStandards
     ''' the result is inverted.
     ''' </summary>
     Private Function CheckContains(ByVal sT As String) As Boolean
-        Return Not (chkNode(tvwStans.TopNode, sT))
+        Return Not (chkNode(tvwStans.Nodes(0), sT))
     End Function
     ''' <summary>
     ''' Compares names case-insensitively. "math" matches a node named "Math" at any depth, and a
@@ -1821,9 +1830,10 @@ Public Class frmStandards
 
         ' The tooltip is only reset when the hovered node changes. Toggling Active forces the new
         ' text to show.
-        If Not oldNodeIndex = currentNode.Index Then
+        If Not oldNode Is currentNode Then
 
             oldNodeIndex = currentNode.Index
+            oldNode = currentNode
 
             If Not ttStandard Is Nothing And ttStandard.Active Then
                 ttStandard.Active = False
