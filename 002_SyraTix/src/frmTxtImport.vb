@@ -231,6 +231,7 @@ End Sub
                 i = 0
                 sArrOut = Split(sArrOR(j), Chr(9))
                 For k As Integer = 0 To sArrOut.Length - 1
+                    If i >= PVGridView.ColumnCount Then PVGridView.ColumnCount = i + 1
                     ' Strips the Lf left after a Cr split, and any stray Cr.
                     PVGridView.Rows(ii).Cells(i).Value = Replace(Replace(sArrOut(k), ControlChars.Cr, ""), ControlChars.Lf, "")
                     i += 1
