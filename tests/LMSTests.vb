@@ -66,6 +66,11 @@ Public Class LMSTests
         Assert.Equal({"Quiz 1", "3", "10"}, {grade.GetAttribute("header"), grade.GetAttribute("score"), grade.GetAttribute("max")})
         ' Bob never responded and non-responders were left out.
         Assert.Null(saved.SelectSingleNode("//member[@user='bob']/grade"))
+
+        ' A gradebook name with an ampersand reaches the server as written.
+        adapter.addGrades(bb, inst, course, session, New LMSGradebookDescriptor("Q&A", "10", Nothing), False, True)
+        saved.Load(Path.Combine(Data, "blackboard", "blackboard.xml"))
+        Assert.NotNull(saved.SelectSingleNode("//member[@user='ann']/grade[@header='Q&A']"))
     End Sub
 
     <Fact>
