@@ -233,6 +233,8 @@ Public Class SessionTests
             q.Score(r)
             Assert.Equal((CDbl(oCase.Item2), oCase.Item2, oCase.Item3), (r.Points, r.GoodMatches, r.State))
         Next
+        q.SetMatch("M0", 1, q(2))
+        Assert.Equal(3.0, q.Score(q.AddResponse("231", "231", T)))
     End Sub
 
     <Fact>
