@@ -88,6 +88,13 @@ Public Class ParticipantListTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub TheImportDialogTakesALineOfMoreThanFiftyFields()
+        Using oImport As New frmTxtImport(String.Join(vbTab, Enumerable.Range(1, 51)) & vbCrLf, Folder & "/class.txt")
+            Assert.Equal("51", oImport.PVGridView.Rows(0).Cells(50).Value.ToString)
+        End Using
+    End Sub
+
     ' A list file of one participant, P0, P1..., for each ID.
     Private Shared Function ListFile(sFile As String, ParamArray ids() As String) As String
         File.WriteAllText(sFile, "<participantlist><headeritems><item type=""field"">Device ID</item><item type=""field"">First Name</item></headeritems><participants>" &

@@ -86,6 +86,7 @@ Public Class PollingTests
             ResponseDevices.EndPolling()
             Assert.Equal("R9", oTool.dgvRegistration.Rows(9).Cells(2).Value)
             Assert.Equal("P10", oTool.dgvRegistration.Rows(9).Cells(1).Value.ToString.Trim)
+            Assert.False(oTool.btnForward.Enabled)
             oTool.Hide()
         End Using
     End Sub
