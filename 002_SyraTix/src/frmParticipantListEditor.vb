@@ -104,9 +104,9 @@ Public Class frmParticipantListEditor
             oList.AddHeader(oCol.Name.Substring(4), CBool(oCol.Tag))
         Next
         For Each oRow As DataGridViewRow In dgvList.Rows
-            Dim oPart As TPSessionLibrary.TPParticipant = oList.InternalAddParticipant(CStr(oRow.Cells("fld-Device ID").Value) & "")
+            Dim oPart As TPSessionLibrary.TPParticipant = oList.InternalAddParticipant(Convert.ToString(oRow.Cells("fld-Device ID").Value))
             For Each oCol As DataGridViewColumn In dgvList.Columns
-                If oCol.Name <> "fld-Device ID" Then oPart.Header(oCol.Name.Substring(4)) = CStr(oRow.Cells(oCol.Index).Value) & ""
+                If oCol.Name <> "fld-Device ID" Then oPart.Header(oCol.Name.Substring(4)) = Convert.ToString(oRow.Cells(oCol.Index).Value)
             Next
         Next
         Return oList
