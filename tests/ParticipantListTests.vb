@@ -208,6 +208,8 @@ Public Class ParticipantListTests
 
         Using oEditor As New frmParticipantListEditor(oList, "", frmParticipantListEditor.TTProducts.None)
             oEditor.Show()
+            ' A cleared cell holds a database null.
+            oEditor.dgvList.Rows.Add(DBNull.Value)
             oEditor.dgvList.Rows.Add("12")
             oEditor.dgvList.Rows.Add("012")
             Using t As Timer = Answering()
@@ -216,10 +218,10 @@ Public Class ParticipantListTests
             Assert.False(File.Exists(Folder & "\dup.tpl"))
             Assert.False(oEditor.Edited)
 
-            oEditor.dgvList.Rows(1).Cells(0).Value = "13"
+            oEditor.dgvList.Rows(2).Cells(0).Value = "13"
             Assert.True(oEditor.SaveList(False))
             Assert.True(oEditor.Edited)
-            Assert.Equal(2, New TPPListFile().SilentOpen(Folder & "\dup.tpl").GetElementsByTagName("participant").Count)
+            Assert.Equal(3, New TPPListFile().SilentOpen(Folder & "\dup.tpl").GetElementsByTagName("participant").Count)
         End Using
     End Sub
 
