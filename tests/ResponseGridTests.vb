@@ -42,6 +42,33 @@ Public Class ResponseGridTests
         End Using
     End Sub
 
+    ' A drag that shrinks the grid to one cell and ends there: Forward shows the second
+    ' participant, not the first again.
+    <Fact>
+    Public Sub ForwardAfterADragResizeShowsTheNextParticipant()
+        Dim oSession As New TPSession
+        oSession.AddParticipant("A1")
+        oSession.AddParticipant("B2")
+        Dim iAnswered As Integer = Color.FromArgb(255, TPSettings.TPAllSettings.TPAppSettings.ApplicationSettings.GridCellColor1).ToArgb
+        Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        Using oGrid As New frmResponseGrid
+            oGrid.Show()
+            oGrid.LoadParticipants(oSession.ParticipantList)
+            oGrid.Toggle("B2", "1")
+            Dim oSize As Size = oGrid.Size
+            GetType(Form).GetMethod("OnResizeBegin", flags).Invoke(oGrid, {EventArgs.Empty})
+            oGrid.Size = oGrid.MinimumSize
+            Colours(oGrid)
+            GetType(Form).GetMethod("OnResizeEnd", flags).Invoke(oGrid, {EventArgs.Empty})
+            GetType(Control).GetMethod("OnClick", flags).Invoke(oGrid.btnForward, {EventArgs.Empty})
+            Assert.Contains(iAnswered, Colours(oGrid))
+            ' The drag's end saved the one-cell size for the grids of later tests.
+            oGrid.Size = oSize
+            TPFormInfo.FormData(oGrid.Name).Update()
+            oGrid.Hide()
+        End Using
+    End Sub
+
     <Fact>
     Public Sub APollsStartShowsOnlyItsOwnResponders()
         ControlModule.m_oSession = New TPSession
