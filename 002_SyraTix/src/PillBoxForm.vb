@@ -174,8 +174,9 @@ Public Class PillBoxForm
         b.Height = b.Height / 2 + Me.PillGradientOffset
         If b.Height < 1 Then b.Height = 1
         Dim pillBox As GraphicsPath = Me.RoundRectangle(b2, 0, Corners.All)
-        If Me.FillArea Then m_PillHeight = Me.ClientRectangle.Height - (2 * Me.PillInset)
-        Dim c As Rectangle = New Rectangle(b2.X + Me.PillInset, b2.Y + Me.PillInset, b2.Width - (Me.PillInset * 2), m_PillHeight)
+        Dim drawHeight As Integer = m_PillHeight
+        If Me.FillArea Then drawHeight = Me.ClientRectangle.Height - (2 * Me.PillInset)
+        Dim c As Rectangle = New Rectangle(b2.X + Me.PillInset, b2.Y + Me.PillInset, b2.Width - (Me.PillInset * 2), drawHeight)
 
         Dim brush2 As LinearGradientBrush = New LinearGradientBrush(Me.ClientRectangle, Me.BackColor, gradientOutsideColor, LinearGradientMode.Vertical)
         Dim PillGradientBrush As LinearGradientBrush = New LinearGradientBrush(b2, gradientOutsideColor, gradientInsideColor, LinearGradientMode.Vertical)
@@ -193,13 +194,18 @@ Public Class PillBoxForm
                 .Factors = New Single() {0.0F, 0.9F, 0.9F, 0.1F, 0.1F, 1.0F}
             End With
             brush2.Blend = gloss
-            g.FillPath(brush2, Me.RoundRectangle(Me.ClientRectangle, 0, Corners.All))
+            Using clientPath As GraphicsPath = Me.RoundRectangle(Me.ClientRectangle, 0, Corners.All)
+                g.FillPath(brush2, clientPath)
+            End Using
             g.FillPath(PillGradientBrush, pillBox)
             ' As on TPForm, the gloss has a lighter top part; PillGradientOffset moves its edge.
             Dim topBrush As New LinearGradientBrush(b2, gradientOutsideColor, gradientInsideColor, LinearGradientMode.Vertical)
-            g.FillPath(topBrush, Me.RoundRectangle(b, 0, Corners.All))
+            Using topPath As GraphicsPath = Me.RoundRectangle(b, 0, Corners.All)
+                g.FillPath(topBrush, topPath)
+            End Using
             topBrush.Dispose()
         Else
+            brush2.Dispose()
             If Me.DrawDarkGradient Then
                 If Me.InvertDrawGradientFill Then
                     brush2 = New LinearGradientBrush(Me.ClientRectangle, gradientInsideColor, insideColor, LinearGradientMode.Vertical)
@@ -214,19 +220,24 @@ Public Class PillBoxForm
                 End If
             End If
             g.FillPath(PillGradientBrush, pillBox)
-            g.FillPath(brush2, Me.RoundRectangle(b2, 0, Corners.All))
+            Using b2Path As GraphicsPath = Me.RoundRectangle(b2, 0, Corners.All)
+                g.FillPath(brush2, b2Path)
+            End Using
         End If
 
         If Me.DrawPill AndAlso c.Width > 0 AndAlso c.Height > 0 Then
             Dim pillFillBrush As LinearGradientBrush = New LinearGradientBrush(c, outsideColor, gradientOutsideColor, LinearGradientMode.Vertical)
             Dim pen2 As New Pen(pillFillBrush)
             pen2.Alignment = PenAlignment.Inset
-            g.DrawPath(pen2, Me.RoundRectangle(c, m_CornerRadius, Corners.All))
+            Using pillPath As GraphicsPath = Me.RoundRectangle(c, m_CornerRadius, Corners.All)
+                g.DrawPath(pen2, pillPath)
+            End Using
             pen2.Dispose()
             pillFillBrush.Dispose()
         End If
         brush2.Dispose()
         PillGradientBrush.Dispose()
+        pillBox.Dispose()
 
         If borderless Then
             ' The rounded outline, white at the top to the dark shade at the bottom, as TPForm's.
@@ -245,6 +256,7 @@ Public Class PillBoxForm
             End If
         End If
         g.ResetClip()
+        outline.Dispose()
     End Sub
 
     Protected Overrides Sub OnMouseDown(ByVal e As System.Windows.Forms.MouseEventArgs)
