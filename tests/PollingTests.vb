@@ -58,6 +58,18 @@ Public Class PollingTests
         Assert.Equal(eValueType.Correct, q.Responses("K1").State)
     End Sub
 
+    ' A custom question whose answer box holds only empty lines closes with no answers to poll.
+    <Fact>
+    Public Sub ACustomQuestionWithOnlyEmptyAnswerLinesClosesWithNoAnswers()
+        Using oForm As New frmCustomQuestion
+            oForm.Show()
+            oForm.Controls.Find("txtTitle", True)(0).Text = "Capital?"
+            oForm.Controls.Find("txtBody", True)(0).Text = vbCrLf & vbCrLf
+            CType(oForm.Controls.Find("btnInsert", True)(0), Button).PerformClick()
+            Assert.Equal("", oForm.Body)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub APollingObjectTakesThePressesAndFeedbackInsteadOfTheSession()
         ResponseDevices.StartPolling(Me)

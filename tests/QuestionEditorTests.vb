@@ -224,6 +224,27 @@ Public Class QuestionEditorTests
         End Using
     End Sub
 
+    ' Tabbing through a score field keeps its fraction where the culture writes a comma.
+    <Fact>
+    Public Sub AFractionalScoreKeepsItsFractionWhenItsFieldIsLeftInACommaCulture()
+        Dim oCulture As System.Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New System.Globalization.CultureInfo("de-DE")
+        Try
+            Dim q As TPQuestion = New TPSession().AddSingleQuestion()
+            q.ScoringInfo.Correct = 1.5
+            Using oForm As New Form
+                Dim oSettings As New TTQuestionSettings
+                oForm.Controls.Add(oSettings)
+                oForm.Show()
+                oSettings.SetQuestion(q)
+                Enter(oSettings, "txtCorrectValue", oSettings.Controls.Find("txtCorrectValue", True)(0).Text)
+                Assert.Equal(1.5, q.ScoringInfo.Correct)
+            End Using
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = oCulture
+        End Try
+    End Sub
+
     <Fact>
     Public Sub MatchingShowsEachAnswerBesideItsMatchAndStoresTheValuesTyped()
         Dim q As New MatchingQuestion(New TPSession)
