@@ -72,6 +72,7 @@ Public Class TTMatchingView
 
         ' Check for valid input. 
         If avAnswers.Items(Index).cboAnsValue.Text.ToUpper <> Globalization.TPLanguage.DISPLAYTEXT("Correct").ToUpper And _
+            avAnswers.Items(Index).cboAnsValue.Text.ToUpper <> Globalization.TPLanguage.DISPLAYTEXT("No Value").ToUpper And _
             avAnswers.Items(Index).cboAnsValue.Text.ToUpper <> Globalization.TPLanguage.DISPLAYTEXT("Incorrect").ToUpper _
             AndAlso Not IsNumeric(avAnswers.Items(Index).cboAnsValue.Text) Then
             ' Reset the point value
@@ -87,6 +88,8 @@ Public Class TTMatchingView
         ' An empty answer text is refused by putting back the model's text.
         If avAnswers.Items(Index).AnswerText <> "" Then
             oQuestion(Index).Text = avAnswers.Items(Index).AnswerText
+            oQuestion.Parent.MakeDirty()
+            RaiseEvent DataChanged(oQuestion)
         Else
             avAnswers.Items(Index).AnswerText = oQuestion(Index).Text
         End If
@@ -114,8 +117,8 @@ Public Class TTMatchingView
 
         If oQuestion IsNot Nothing Then
             For answer = 0 To oQuestion.AnswerCount - 1
-                ' MatchIndex is 1-based; subtracting 1 gives the row in the match list.
-                index = oQuestion(answer).MatchIndex - 1
+                ' MatchIndex is 0-based, the row in the match list.
+                index = oQuestion(answer).MatchIndex
 
                 ' Row centre plus the top margin, then rounded; row 0 gives 24.5, which rounds to
                 ' 24, and row 1 gives 65.5, which rounds to 66.
@@ -128,6 +131,7 @@ Public Class TTMatchingView
                 e.Graphics.DrawLine(modfLinkTracker, 3, viFromYCoord, pnlLinks.Width - 3, viToYCoord)
             Next
         End If
+        modfLinkTracker.Dispose()
     End Sub
 
 
