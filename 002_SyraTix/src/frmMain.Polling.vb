@@ -22,7 +22,7 @@ Imports Microsoft.Win32
 Partial Public Class frmMain
     Inherits PillBoxForm
 
-#Region "3.2 Public Methods - SubRoutines / Functions"
+#Region "Public Methods - SubRoutines / Functions"
 
     ''' <summary>
     ''' If the response Grid is not created, then creates a new instance of response grid
