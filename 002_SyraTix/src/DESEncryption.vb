@@ -3,8 +3,9 @@ Imports System.IO
 Imports System.Text
 
 ''' <summary>
-''' Decrypts the DES-encrypted topic text and ids of the built-in standards data files. The text is
-''' Base64 of the encrypted UTF-8 bytes, the same string handling as AESEncryption.
+''' Decrypts the DES-encrypted topic text and ids of the built-in standards data files, and
+''' encrypts the WebCT service-account login. The text is Base64 of the encrypted UTF-8 bytes, the
+''' same string handling as AESEncryption.
 ''' </summary>
 Public Class DESEncryption
     Private m_DES As DESCryptoServiceProvider
@@ -25,6 +26,11 @@ Public Class DESEncryption
         Dim input As Byte() = Convert.FromBase64String(text)
         Dim output As Byte() = Me.Transform(input, Me.m_DES.CreateDecryptor(Me.m_key, Me.m_iv))
         Return Me.m_utf8.GetString(output, 0, output.Length)
+    End Function
+
+    Public Function Encrypt(ByVal text As String) As String
+        Dim input As Byte() = Me.m_utf8.GetBytes(text)
+        Return Convert.ToBase64String(Me.Transform(input, Me.m_DES.CreateEncryptor(Me.m_key, Me.m_iv)))
     End Function
 
     Private Function Transform(ByVal input As Byte(), ByVal CryptoTransform As ICryptoTransform) As Byte()

@@ -1,6 +1,4 @@
 Imports System.Net
-Imports System.Security.Cryptography
-Imports System.IO
 Imports System.Text
 Imports SyraTix.TPSessionLibrary
 Imports SyraTix.Globalization
@@ -62,32 +60,6 @@ Namespace LMS.Common
                 Return q.Answers(CInt(sResponse) - 1).Text
             End If
             Return sResponse
-        End Function
-    End Class
-
-    ''' <summary>
-    ''' DES encryption of a text with the given key and IV, as Base64 of the encrypted UTF-8
-    ''' bytes (the string handling of DESEncryption).
-    ''' </summary>
-    Public Class KPAE
-        Private m_DES As New DESCryptoServiceProvider
-        Private m_key As Byte()
-        Private m_iv As Byte()
-
-        Public Sub New(ByVal key As Byte(), ByVal iv As Byte())
-            m_key = key
-            m_iv = iv
-        End Sub
-
-        Public Function Encrypt(ByVal s As String) As String
-            Dim input As Byte() = Encoding.UTF8.GetBytes(s)
-            Using memStream As New MemoryStream
-                Using cryptStream As New CryptoStream(memStream, m_DES.CreateEncryptor(m_key, m_iv), CryptoStreamMode.Write)
-                    cryptStream.Write(input, 0, input.Length)
-                    cryptStream.FlushFinalBlock()
-                    Return Convert.ToBase64String(memStream.ToArray())
-                End Using
-            End Using
         End Function
     End Class
 

@@ -23,7 +23,7 @@ Namespace LMS.Services.WebCT.WebCT_6Vista
 		Private gradeReportHelper As New Common.ReportHelper
 		Private ReadOnly bKey() As Byte = {0, 0, 0, 0, 0, 0, 0, 0}
 		Private ReadOnly bIV() As Byte = {0, 0, 0, 0, 0, 0, 0, 0}
-		Private dE As New Common.KPAE(bKey, bIV)
+		Private oDES As New DESEncryption(bKey, bIV)
 #End Region
 
 #Region "Methods"
@@ -454,7 +454,7 @@ Namespace LMS.Services.WebCT.WebCT_6Vista
 													New SettingVO() With {.name = "clear", _
 																		  .value = username}, _
 													New SettingVO() With {.name = "pword", _
-																		  .value = Me.dE.Encrypt(username)}})
+																		  .value = Me.oDES.Encrypt(username)}})
 				Return s.subject.firstName & s.subject.lastName
 			Catch ex As Exception
 				Return Nothing
