@@ -305,7 +305,7 @@ Namespace TPSessionLibrary
             Me.ClearResponses()
             Parent.oParticipants.Remove(Me)
             Parent.oParticipantLookup.Remove(Me.sDeviceID)
-            Dim Following As TPParticipant
+            Dim oOther As TPParticipant
             ' The count tracks how many participants share this DeviceID. At 0 the key is dropped.
             ' At 1 the one remaining holder is marked valid again and takes over the lookup entry.
             If Parent.oExistingDeviceIDCounts.ContainsKey(sDeviceID) Then
@@ -317,10 +317,10 @@ Namespace TPSessionLibrary
                         Case 1
                             'Check to see if only one participant is left with the resetting ID
                             'If so - set the bValid flag to true
-                            For Each Following In Parent.oParticipants
-                                If Following.DeviceID = Me.sDeviceID Then
-                                    Following.bValid = True
-                                    Parent.oParticipantLookup.Add(LTrimZeros(Me.sDeviceID), Following)
+                            For Each oOther In Parent.oParticipants
+                                If oOther.DeviceID = Me.sDeviceID Then
+                                    oOther.bValid = True
+                                    Parent.oParticipantLookup.Add(LTrimZeros(Me.sDeviceID), oOther)
                                     Exit Sub
                                 End If
                             Next

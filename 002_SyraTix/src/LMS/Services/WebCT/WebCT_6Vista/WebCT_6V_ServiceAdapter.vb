@@ -138,7 +138,7 @@ Namespace LMS.Services.WebCT.WebCT_6Vista
 
 
 			Dim mavdto As MemberAttrValueVO
-			Dim scolvos As List(Of MemberAttrValueVO)
+			Dim memberValues As List(Of MemberAttrValueVO)
 
 			Dim columnInfo As New SectionColumnVO
 			'New Section Column to add
@@ -184,7 +184,7 @@ Namespace LMS.Services.WebCT.WebCT_6Vista
 
 			If studentDescriptors Is Nothing Then Throw New LMSException(Messages.getMessage("LMSServices-UnableExportGrades"), LMSException.Type.LMSGradebookError)
 
-			scolvos = New List(Of MemberAttrValueVO)
+			memberValues = New List(Of MemberAttrValueVO)
 
 
 
@@ -207,13 +207,13 @@ Namespace LMS.Services.WebCT.WebCT_6Vista
 						mavdto.sectionColumnId = columnInfo.id
 						mavdto.updateDate = Nothing
 						mavdto.value = CStr(CDbl(student.Score))
-						scolvos.Add(mavdto)
+						memberValues.Add(mavdto)
 					End If
 				Next
 			Next
 
 			Try
-				Me.getGradeBookService().setMemberValues(Me.getSession(), lmsCourse.Id, scolvos.ToArray)
+				Me.getGradeBookService().setMemberValues(Me.getSession(), lmsCourse.Id, memberValues.ToArray)
 			Catch ex As Exception
 				Throw New LMSException(Messages.getMessage("LMSServices-UnableExportGrades"), ex, LMSException.Type.LMSGradebookError)
 			End Try
@@ -303,7 +303,7 @@ Namespace LMS.Services.WebCT.WebCT_6Vista
 			connect(lmsType, institution)
 
 			Dim lct As LearningCtxtVO
-			Dim autostore As Integer 'counter
+			Dim iCourse As Integer 'counter
 			'courseIDs is list of long integers
 			Dim courseIDs() As Long = Nothing
 			Try
@@ -318,17 +318,17 @@ Namespace LMS.Services.WebCT.WebCT_6Vista
 			Dim courses As New List(Of LMS.API.ILMSCourse)
 
 			Dim roles() As String = Nothing
-			For autostore = 0 To courseIDs.Length - 1
-                lct = Me.getContextService().getLearningContext(Me.getSession(), courseIDs(autostore))
+			For iCourse = 0 To courseIDs.Length - 1
+                lct = Me.getContextService().getLearningContext(Me.getSession(), courseIDs(iCourse))
                 If lct.label = "Section" Then
                     Try
-                        roles = Me.getContextService().getRoleIDs(Me.getSession(), courseIDs(autostore))
+                        roles = Me.getContextService().getRoleIDs(Me.getSession(), courseIDs(iCourse))
                     Catch ex As Exception
                         roles = Nothing
                     End Try
                     If roles Is Nothing Then Continue For
                     If Array.IndexOf(roles, "SINS") > -1 OrElse Array.IndexOf(roles, "STEA") > -1 Then
-                        Dim course As LMS.API.ILMSCourse = New WebCTLMSCourse(CStr(courseIDs(autostore)), lct.name)
+                        Dim course As LMS.API.ILMSCourse = New WebCTLMSCourse(CStr(courseIDs(iCourse)), lct.name)
                         courses.Add(course)
                     End If
                 End If
