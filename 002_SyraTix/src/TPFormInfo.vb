@@ -369,10 +369,10 @@ Public Class TPFormInfo
             If oScreen.Bounds.Y < iMinY Then iMinY = oScreen.Bounds.Y
             If oScreen.Bounds.Y + oScreen.Bounds.Height > iMaxY Then iMaxY = oScreen.Bounds.Y + oScreen.Bounds.Height
         Next
-        If oLocation.X + CInt(oSize.Width) >= iMinX AndAlso _
+        If oLocation.X + oSize.Width >= iMinX AndAlso _
             oLocation.X <= iMaxX AndAlso _
             oLocation.Y >= iMinY AndAlso _
-            oLocation.Y + CInt(oSize.Height) <= iMaxY Then
+            oLocation.Y + oSize.Height <= iMaxY Then
             Return True
         End If
         Return False

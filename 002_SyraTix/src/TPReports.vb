@@ -80,8 +80,7 @@ Public Class TPReports
                 Dim oStandards As List(Of TPStandard) = GetStandards(oSession)
                 oOut.Row(PartHeaders.Concat(oStandards.Select(Function(s) s.Text)).ToArray)
                 For Each oPart As TPParticipant In oParts
-                    Dim oThisPart As TPParticipant = oPart
-                    oOut.Row(PartCells(oPart).Concat(oStandards.Select(Function(s) StandardCell(oSession, s, {oThisPart}))).ToArray)
+                    oOut.Row(PartCells(oPart).Concat(oStandards.Select(Function(s) StandardCell(oSession, s, {oPart}))).ToArray)
                 Next
             Case eReport.OverallStandards
                 oOut.Row(TPLanguage.DISPLAYTEXT("Standards-mnuStandard"), TPLanguage.DISPLAYTEXT("Percent-Paren"))

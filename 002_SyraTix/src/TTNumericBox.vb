@@ -554,11 +554,11 @@ Public Class TTNumericCombo
             Dim lPos As Int32
             If Val(Me.Text) > dMax Then
                 Me.Text = dMax
-                lPos = Me.Text.ToString.Length
+                lPos = Me.Text.Length
                 Me.SelectionStart = lPos
             ElseIf Val(Me.Text) < dMin Then
                 Me.Text = dMin
-                lPos = Me.Text.ToString.Length
+                lPos = Me.Text.Length
                 Me.SelectionStart = lPos
             End If
 

@@ -693,7 +693,7 @@ Public Class frmCharts
         ' depth too small to move a whole pixel after rounding also takes the flat branch.
         If dAngle <> 0 Or dDepth <> 0 Then
 
-            oActualStartingPoint = TranslatePoint(oOrigin, CType(dAngle, Single), CDbl(dDepth))
+            oActualStartingPoint = TranslatePoint(oOrigin, CType(dAngle, Single), dDepth)
 
         End If
 

@@ -521,7 +521,7 @@ Partial Friend Class frmExportWiz
     ''' </summary>
     Private Sub mnuJoin_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuJoin.Click
         If lvExportFields.SelectedItems.Count = 0 Then
-            MessageBox.Show(TPLanguage.DISPLAYTEXT("SelectItem2Join").ToString, "DraleZa AnyWhere".ToString)
+            MessageBox.Show(TPLanguage.DISPLAYTEXT("SelectItem2Join"), "DraleZa AnyWhere")
             Return
         End If
         If Not lvExportFields.SelectedItems Is Nothing Then

@@ -94,20 +94,7 @@ Partial Public Class frmMain
     ''' <returns></returns>
     ''' <remarks></remarks>
     Public Function GetUserName() As String
-        Dim sBuff As String
-        Dim lSize As Integer
-        Dim lR As Integer
-
-        'Set up buffer space & parameter
-        sBuff = New String(CChar(" "), 50)
-        ' lSize tells the API the buffer length, so it must match the 50 characters allocated
-        ' above.
-        lSize = 50
-
-        'Call the Win API function
-        sBuff = Environment.UserName & Chr(0)
-        'Strip away unused buffer and show what's left
-        GetUserName = sBuff.Substring(0, sBuff.IndexOf(Chr(0)))
+        Return Environment.UserName
     End Function
 
     Private Sub SetBalloonText(ByVal bPollingOpen As Boolean)

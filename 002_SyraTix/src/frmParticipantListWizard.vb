@@ -553,7 +553,7 @@ Friend Class frmParticipantListWizard
 
         ' Device ID is refused under both its localized and English names, since it is always
         ' added when the list is built.
-        If sField <> "" AndAlso sField.Replace(" ", "") <> "" AndAlso sField.ToUpper <> Globalization.TPLanguage.DISPLAYTEXT("FieldDevID").ToString.ToUpper AndAlso sField.ToUpper <> "DEVICE ID" Then
+        If sField <> "" AndAlso sField.Replace(" ", "") <> "" AndAlso sField.ToUpper <> Globalization.TPLanguage.DISPLAYTEXT("FieldDevID").ToUpper AndAlso sField.ToUpper <> "DEVICE ID" Then
             ' 2.6
             If sField.Length > 50 Then sField = sField.Substring(0, 50)
 
@@ -571,7 +571,7 @@ Friend Class frmParticipantListWizard
             ' Empty input, including a cancelled InputBox, is ignored silently.
             If sField = "" Then GoTo Getout
 
-            If sField.ToUpper = Globalization.TPLanguage.DISPLAYTEXT("FieldDevID").ToString.ToUpper OrElse sField.ToUpper = "DEVICE ID" Then
+            If sField.ToUpper = Globalization.TPLanguage.DISPLAYTEXT("FieldDevID").ToUpper OrElse sField.ToUpper = "DEVICE ID" Then
                 MsgBox(String.Format(Globalization.TPLanguage.DISPLAYTEXT("plwiz-MsgTurningFieldUsed"), sField, m_sProductName), MsgBoxStyle.Information, m_sProductName)
                 Exit Sub
             End If

@@ -20,8 +20,7 @@ Namespace Animation.[Property]
         Inherits AnimatedProperty
 
         Public Overrides Sub SetValue(ByVal startValue As Object, ByVal endValue As Object, ByVal progress As Double)
-            Dim value As Integer = CInt(startValue + (endValue - startValue) * progress)
-            CallByName(targetObject, propertyName, CallType.Let, value)
+            CallByName(targetObject, propertyName, CallType.Let, CInt(startValue + (endValue - startValue) * progress))
         End Sub
     End Class
 

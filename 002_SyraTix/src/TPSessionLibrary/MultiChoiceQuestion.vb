@@ -696,9 +696,9 @@ Public Class MultiChoiceQuestion
         If ByResponses Then
             oResults.Denominator = TotalValues
         ElseIf Not IncludeNonResponders Then
-            oResults.Denominator = CInt(oResponses.Count)
+            oResults.Denominator = oResponses.Count
         Else
-            oResults.Denominator = CInt(Parent.ParticipantList.Count)
+            oResults.Denominator = Parent.ParticipantList.Count
         End If
 
         Return oResults

@@ -32,8 +32,7 @@ Namespace LMS.Services.TTRoster
                 Throw New LMSException("Unable to connect to server.", LMSException.Type.LMSGeneral)
             End If
 
-            Dim url As String = Nothing
-            Return url
+            Return Nothing
         End Function
 
         Public Function getLogoutURL(ByVal lmsType As ILMSDescriptor) As String Implements ILMSServiceAdapter.getLogoutURL
@@ -41,8 +40,7 @@ Namespace LMS.Services.TTRoster
                 Throw New LMSException("Unable to connect to server.", LMSException.Type.LMSGeneral)
             End If
 
-            Dim url As String = Nothing
-            Return url
+            Return Nothing
         End Function
 
         ''' <summary>
@@ -186,8 +184,7 @@ Namespace LMS.Services.TTRoster
             If rosterList.Length < 4 Then
                 Return Nothing
             End If
-            Dim roster As TTRosterStudent = New TTRosterStudent(rosterList(3), rosterList(0), rosterList(1), rosterList(2))
-            Return roster
+            Return New TTRosterStudent(rosterList(3), rosterList(0), rosterList(1), rosterList(2))
         End Function
 
         ''' <summary>
@@ -202,8 +199,7 @@ Namespace LMS.Services.TTRoster
             If rosterList.Length < 2 Then
                 Return Nothing
             End If
-            Dim roster As TTRosterCourse = New TTRosterCourse(rosterList(0), rosterList(1))
-            Return roster
+            Return New TTRosterCourse(rosterList(0), rosterList(1))
         End Function
 
         Private Function getAuthenticationBlock(ByVal lmsType As ILMSDescriptor) As String
