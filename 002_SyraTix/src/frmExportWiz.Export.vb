@@ -108,11 +108,11 @@ Partial Friend Class frmExportWiz
     ''' </summary>
     Private Sub InitComboBoxes()
         cboTextQual.Items.Add(TPLanguage.DISPLAYTEXT("NoneParen"))
-        cboTextQual.SelectedIndex = 0
+        cboTextQual.SelectedIndex = QualifierType.Quote
         cboAnswers.Items.AddRange(New Object() {TPLanguage.DISPLAYTEXT("ShowAllAns"), TPLanguage.DISPLAYTEXT("ShowCAns"), TPLanguage.DISPLAYTEXT("ShowNoAns")})
-        cboAnswers.SelectedIndex = 0
+        cboAnswers.SelectedIndex = AnswerDisplayType.ShowAll
         cboShowRes.Items.AddRange(New Object() {TPLanguage.DISPLAYTEXT("ShowHorizResults"), TPLanguage.DISPLAYTEXT("ShowVertResults")})
-        cboShowRes.SelectedIndex = 0
+        cboShowRes.SelectedIndex = ResponsesDisplayType.Horizontal
         cboCalc.Items.AddRange(New Object() {TPLanguage.DISPLAYTEXT("UseCI"), TPLanguage.DISPLAYTEXT("UsePoints")})
         cboCalc.SelectedIndex = 0
     End Sub

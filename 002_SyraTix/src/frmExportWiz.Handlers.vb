@@ -367,7 +367,7 @@ Partial Friend Class frmExportWiz
 
     Private Sub cboShowRes_SelectionChangeCommitted(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboShowRes.SelectionChangeCommitted
         ' Index 0 means horizontal results and any other index means vertical.
-        m_oExport.Format.HorizontalResults = Not cboShowRes.SelectedIndex <> 0
+        m_oExport.Format.HorizontalResults = Not cboShowRes.SelectedIndex <> ResponsesDisplayType.Horizontal
         Me.FillResponses(m_oExport.Format.HorizontalResults)
     End Sub
 
