@@ -260,15 +260,15 @@ Public Class TPStyle
 
     Private Shared Function BitmapToHue(ByVal oBitmap As Bitmap, ByVal oHue As Color) As System.Drawing.Bitmap
         For i As Integer = 0 To oBitmap.Width - 1
-            For jjs As Integer = 0 To oBitmap.Height - 1
-                Dim oPixel As Color = oBitmap.GetPixel(i, jjs)
+            For y As Integer = 0 To oBitmap.Height - 1
+                Dim oPixel As Color = oBitmap.GetPixel(i, y)
                 Dim nPixel As Double = (CInt(oPixel.R) + oPixel.R + oPixel.G) / 3
                 Dim fPixel As Double = nPixel / 255.0
                 Dim rPixel As Byte = CByte((oHue.R * fPixel))
                 Dim gPixel As Byte = CByte((oHue.G * fPixel))
                 Dim bPixel As Byte = CByte((oHue.B * fPixel))
-                oBitmap.SetPixel(i, jjs, Color.FromArgb(oPixel.A, rPixel, gPixel, bPixel))
-            Next jjs
+                oBitmap.SetPixel(i, y, Color.FromArgb(oPixel.A, rPixel, gPixel, bPixel))
+            Next y
         Next i
         Return New Bitmap(oBitmap)
     End Function
@@ -279,15 +279,15 @@ Public Class TPStyle
     ''' </summary>
     Private Shared Function BitmapToHue2(ByVal oBitmap As Bitmap, ByVal oHue As Color) As System.Drawing.Bitmap
         For i As Integer = 0 To oBitmap.Width - 1
-            For jjs As Integer = 0 To oBitmap.Height - 1
-                Dim oPixel As Color = oBitmap.GetPixel(i, jjs)
+            For y As Integer = 0 To oBitmap.Height - 1
+                Dim oPixel As Color = oBitmap.GetPixel(i, y)
                 Dim nPixel As Double = (CInt(oPixel.R) + oPixel.R + oPixel.G) / 3
                 Dim fPixel As Double = nPixel / 255.0
                 Dim rPixel As Byte = oHue.R
                 Dim gPixel As Byte = oHue.G
                 Dim bPixel As Byte = oHue.B
-                oBitmap.SetPixel(i, jjs, Color.FromArgb(oPixel.A, rPixel, gPixel, bPixel))
-            Next jjs
+                oBitmap.SetPixel(i, y, Color.FromArgb(oPixel.A, rPixel, gPixel, bPixel))
+            Next y
         Next i
         Return oBitmap
     End Function

@@ -652,7 +652,7 @@ Public Class TPLanguage
 
     Private Sub LoadLanguageXML(ByVal xml As XmlDocument)
 
-        Dim Stringx As TPLanguageEntry
+        Dim oEntry As TPLanguageEntry
 
         Dim root As XmlElement = xml.DocumentElement
         Dim sLangAttribute As String
@@ -698,14 +698,14 @@ Public Class TPLanguage
             ' attributes, or reading Value throws.
             For Each Node In root.ChildNodes
 
-                Stringx = New TPLanguageEntry
-                Stringx.Text = Node.InnerText
-                Stringx.Comment = Node.Attributes("comment").Value
+                oEntry = New TPLanguageEntry
+                oEntry.Text = Node.InnerText
+                oEntry.Comment = Node.Attributes("comment").Value
                 ' Assigning through Item adds new keys and replaces existing ones. A file can
                 ' therefore also bring keys the code never registered. Example: <String
                 ' Key="Cancel" comment="Button">translated text</String> replaces the English
                 ' "Cancel".
-                LanguageDictionary.Item(Node.Attributes("Key").Value) = Stringx
+                LanguageDictionary.Item(Node.Attributes("Key").Value) = oEntry
             Next
         End If
 
@@ -796,16 +796,16 @@ Public Class TPLanguage
                 Exit For
             End If
         Next
-        Dim Stringer As New TPLanguageEntry
-        Stringer.Text = text
-        Stringer.Comment = comment
+        Dim oEntry As New TPLanguageEntry
+        oEntry.Text = text
+        oEntry.Comment = comment
         If [override] Then
-            LanguageDictionary.Item(key) = Stringer
+            LanguageDictionary.Item(key) = oEntry
         Else
             ' An existing key makes Add throw; the empty Catch keeps the earlier text and comment
             ' unchanged.
             Try
-                LanguageDictionary.Add(key, Stringer)
+                LanguageDictionary.Add(key, oEntry)
             Catch ex As Exception
             End Try
         End If
@@ -884,24 +884,24 @@ Public Class TPLanguage
     ''' </summary>
     Public Sub CreateLanguageFile(ByVal ProductName As String)
 
-        Dim Documentx As XmlDocument
+        Dim oDoc As XmlDocument
         Dim oHandler As New TPSingleFile
 
-        Documentx = oHandler.SilentOpen(TPApplicationSettings.EXECPATH & "\" & "TPAW2.2.xml")
+        oDoc = oHandler.SilentOpen(TPApplicationSettings.EXECPATH & "\" & "TPAW2.2.xml")
 
-        If Documentx IsNot Nothing Then Documentx = Nothing
+        If oDoc IsNot Nothing Then oDoc = Nothing
 
-        Documentx = New XmlDocument()
-        Documentx.PreserveWhitespace = True
+        oDoc = New XmlDocument()
+        oDoc.PreserveWhitespace = True
         Dim oLangElement As XmlElement
         Dim oStringElement As XmlElement
 
         ' The root Type is always "English-US". LoadLanguageXML ignores the texts of a file with
         ' that Type, so a template only takes effect once its Type is changed to one of the listed
         ' languages.
-        oLangElement = Documentx.CreateElement("Language")
+        oLangElement = oDoc.CreateElement("Language")
         oLangElement.SetAttribute("Type", "English-US")
-        Documentx.AppendChild(oLangElement)
+        oDoc.AppendChild(oLangElement)
 
         Dim sKey As String
         Dim oTemp As New ArrayList
@@ -915,7 +915,7 @@ Public Class TPLanguage
         oTemp.Sort()
 
         For Each sKey In oTemp
-            oStringElement = Documentx.CreateElement("String")
+            oStringElement = oDoc.CreateElement("String")
             oStringElement.SetAttribute("Key", sKey)
             ' Writes to the same "Key" and "comment" attributes that LoadLanguageXML reads, so a
             ' saved template can be loaded back without changes to its structure.
@@ -924,7 +924,7 @@ Public Class TPLanguage
             oLangElement.AppendChild(oStringElement)
         Next
 
-        oHandler.SilentSave(Documentx)
+        oHandler.SilentSave(oDoc)
 
     End Sub
 

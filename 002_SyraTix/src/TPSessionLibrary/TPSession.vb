@@ -267,14 +267,14 @@ Public Class TPSession
             oParent = oDoc.CreateElement("userfeedback")
             oParent.SetAttribute("count", Me.UserFeedBack.Count)
             oMain.AppendChild(oParent)
-            Dim H As TPUserFeedback
-            For Each H In Me.UserFeedBack
+            Dim oFeedback As TPUserFeedback
+            For Each oFeedback In Me.UserFeedBack
                 oNode = oDoc.CreateElement("feedback")
-                oNode.SetAttribute("id", H.ID)
+                oNode.SetAttribute("id", oFeedback.ID)
                 ' Only the time of day is written, in the current culture's long time format, so a
                 ' reloaded Time has no date part. SaveBackup writes the same form.
-                oNode.SetAttribute("time", H.Time.ToLongTimeString)
-                oNode.InnerText = H.Message
+                oNode.SetAttribute("time", oFeedback.Time.ToLongTimeString)
+                oNode.InnerText = oFeedback.Message
                 oParent.AppendChild(oNode)
             Next
         End If
@@ -322,12 +322,12 @@ Public Class TPSession
             oSB.Append("<userfeedback")
             AttributeString(oSB, "count", Me.UserFeedBack.Count)
             oSB.AppendLine(">")
-            For Each H As TPUserFeedback In Me.UserFeedBack
+            For Each oFeedback As TPUserFeedback In Me.UserFeedBack
                 oSB.Append("<feedback")
-                AttributeString(oSB, "id", H.ID)
-                AttributeString(oSB, "time", H.Time.ToLongTimeString)
+                AttributeString(oSB, "id", oFeedback.ID)
+                AttributeString(oSB, "time", oFeedback.Time.ToLongTimeString)
                 oSB.Append(">")
-                oSB.Append(System.Security.SecurityElement.Escape(H.Message))
+                oSB.Append(System.Security.SecurityElement.Escape(oFeedback.Message))
                 oSB.AppendLine("</feedback>")
             Next
             oSB.AppendLine("</userfeedback>")
@@ -1042,10 +1042,10 @@ Public Class TPSession
                         ParticipantList.MergeParticipantList(oTestList)
 
                     Case "userfeedback"
-                        For Each H As XmlElement In oNode.ChildNodes
+                        For Each oFeedbackNode As XmlElement In oNode.ChildNodes
                             ' CDate parses with the current culture, so the stored time must be in
                             ' a form that culture accepts.
-                            AddFeedback(H.GetAttribute("id"), H.InnerText, CDate(H.GetAttribute("time")))
+                            AddFeedback(oFeedbackNode.GetAttribute("id"), oFeedbackNode.InnerText, CDate(oFeedbackNode.GetAttribute("time")))
                         Next
 
                     Case "ranking"
@@ -1115,8 +1115,8 @@ Public Class TPSession
         ' After an anonymous load, every participant present is also put in oUnassignedAnonymous.
         ' The 2006 path returns before reaching this.
         If Anonymous Then
-            For Each H As TPParticipant In ParticipantList.oParticipants
-                ParticipantList.oUnassignedAnonymous.Add(H)
+            For Each oParticipant As TPParticipant In ParticipantList.oParticipants
+                ParticipantList.oUnassignedAnonymous.Add(oParticipant)
             Next
         End If
         ' Participants were read before their responses, so their points are rebuilt as after a 2006 load.
