@@ -110,14 +110,6 @@ Public Class frmExtractImages
         Return Path.GetFullPath(sPath).StartsWith(sBase, StringComparison.OrdinalIgnoreCase)
     End Function
 
-    Private Function CleanFileName(ByVal sName As String) As String
-        If sName Is Nothing Then Return sName
-        For Each c As Char In Path.GetInvalidFileNameChars()
-            sName = sName.Replace(c, "_"c)
-        Next
-        Return sName
-    End Function
-
     Private Function GetQuesName(ByVal sGUID As String) As String
         Dim sFileName As String = ""
         If oSession IsNot Nothing AndAlso oSession.QuestionCount > 0 Then
@@ -126,12 +118,12 @@ Public Class frmExtractImages
                 ' The match is case-sensitive. Slide IDs are searched across all questions before
                 ' question GUIDs are tried.
                 If oQuestion.SlideID.ToString.ToUpper.Replace("-", "") = sGUID Then
-                    Return CleanFileName(oQuestion.Text) & ".jpg"
+                    Return New TPFileHandler.TPSingleFile().ReplaceInvalidFileChars(oQuestion.Text & ".jpg", "_")
                 End If
             Next
             For Each oQuestion As TPSessionLibrary.TPQuestion In oSession.oQuestions
                 If oQuestion.GUID.ToString.ToUpper.Replace("-", "") = sGUID Then
-                    Return CleanFileName(oQuestion.Text) & ".jpg"
+                    Return New TPFileHandler.TPSingleFile().ReplaceInvalidFileChars(oQuestion.Text & ".jpg", "_")
                 End If
             Next
         End If
