@@ -27,10 +27,6 @@ Public Class frmStandards
     Private iSSlide As Integer
     Private bModified As Boolean = False
     ''' <summary>
-    ''' -1 so the first hovered node always sets the tooltip.
-    ''' </summary>
-    Private oldNodeIndex As Integer = -1
-    ''' <summary>
     ''' The last hovered node. Nothing so the first hovered node always sets the tooltip.
     ''' </summary>
     Private oldNode As TreeNode = Nothing
@@ -572,14 +568,14 @@ Public Class frmStandards
     ''' </summary>
     Private Sub cbxFilLst_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbxFilLst.SelectedIndexChanged
 
+        If bModified And (Not curFile = "") Then
+            If MessageBox.Show(TPLanguage.DISPLAYTEXT("Standards-mnuStandard") & " " & curFile & " " & TPLanguage.DISPLAYTEXT("Standards-MsgModified"), "DraleZa AnyWhere - " & TPLanguage.DISPLAYTEXT("Standards-Standards"), MessageBoxButtons.YesNo) = DialogResult.Yes Then
+                Me.WriteToXml(tvwStans, sFilePath & "\" & curFile)
+            End If
+            bModified = False
+        End If
         If (Not cbxFilLst.SelectedItem Is Nothing) AndAlso (Not cbxFilLst.SelectedItem.Equals(TPLanguage.DISPLAYTEXT("None"))) Then
 
-            If bModified And (Not curFile = "") Then
-                If MessageBox.Show(TPLanguage.DISPLAYTEXT("Standards-mnuStandard") & " " & curFile & " " & TPLanguage.DISPLAYTEXT("Standards-MsgModified"), "DraleZa AnyWhere - " & TPLanguage.DISPLAYTEXT("Standards-Standards"), MessageBoxButtons.YesNo) = DialogResult.Yes Then
-                    Me.WriteToXml(tvwStans, sFilePath & "\" & curFile)
-                End If
-                bModified = False
-            End If
             If Not cbxFilLst.SelectedItem Is Nothing Then
                 tvwStans.BeginUpdate()
                 m_bBadStandardFilename = False
@@ -598,12 +594,6 @@ Public Class frmStandards
             End Try
 
         Else
-            If bModified And (Not curFile = "") Then
-                If MessageBox.Show(TPLanguage.DISPLAYTEXT("Standards-mnuStandard") & " " & curFile & " " & TPLanguage.DISPLAYTEXT("Standards-MsgModified"), "DraleZa AnyWhere - " & TPLanguage.DISPLAYTEXT("Standards-Standards"), MessageBoxButtons.YesNo) = DialogResult.Yes Then
-                    Me.WriteToXml(tvwStans, sFilePath & "\" & curFile)
-                End If
-                bModified = False
-            End If
             tvwStans.Nodes.Clear()
             EnableFormButtonsAndMenuItems(False)
             lblDisplay.Text = ""
@@ -1832,7 +1822,6 @@ Public Class frmStandards
         ' text to show.
         If Not oldNode Is currentNode Then
 
-            oldNodeIndex = currentNode.Index
             oldNode = currentNode
 
             If Not ttStandard Is Nothing And ttStandard.Active Then
