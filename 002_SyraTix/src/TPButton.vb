@@ -411,18 +411,12 @@ Public Class TPButton
             If Me.Toggleable Then
                 If Me.Selected OrElse (Me.ButtonState = CustomButtonState.Hot AndAlso ShowFocus) Then
                     pevent.Graphics.DrawPath(borderPen, outerRound)
-                    borderPen.Dispose()
-                    borderBrush.Dispose()
                 ElseIf ShowFocus AndAlso Me.ButtonState = CustomButtonState.Pressed Then
                     pevent.Graphics.DrawPath(borderPen, outerRound)
-                    borderPen.Dispose()
-                    borderBrush.Dispose()
                 End If
             Else
                 If ShowFocus AndAlso (Me.ButtonState = CustomButtonState.Hot Or Me.ButtonState = CustomButtonState.Pressed) Then
                     pevent.Graphics.DrawPath(borderPen, outerRound)
-                    borderPen.Dispose()
-                    borderBrush.Dispose()
                 End If
 
             End If
