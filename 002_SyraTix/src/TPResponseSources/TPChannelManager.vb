@@ -76,21 +76,10 @@ Public Class TPChannelManager
                     RFReceivers.Item(Index).Receiver.Channel = Format(Value, "000")
                 End If
 
-                idx = Index + 1
-                Do While idx <= 9
-                    ' The higher slot that held Value takes this slot's old value. Example:
-                    ' setting slot 0 (21) to 31 moves 21 into slot 2, which held 31.
-                    If Value = iaPreferredChannels(idx) Then
-                        iaPreferredChannels(idx) = iaPreferredChannels(Index)
-                        TPSettings.TPAllSettings.TPAppSettings.ResponseDeviceSettings(idx) = CStr(iaPreferredChannels(Index))
-                        If idx < RFReceivers.Count Then
-                            RFReceivers.Item(idx).Receiver.Channel = Format(iaPreferredChannels(idx), "000")
-                        End If
-                        Exit Do
-                    End If
-                    idx = idx + 1
-                Loop
-                ' This must follow the loop above, because the loop reads this slot's old value.
+                ' The higher slot that held Value takes this slot's old value. Example:
+                ' setting slot 0 (21) to 31 moves 21 into slot 2, which held 31.
+                GiveOldChannelToHigherSlot(Index, Value)
+                ' This must follow the call above, because it reads this slot's old value.
                 iaPreferredChannels(Index) = Value
                 TPSettings.TPAllSettings.TPAppSettings.ResponseDeviceSettings(Index) = CStr(Value)
                 RaiseEventDevicesChanged()
@@ -142,23 +131,28 @@ Public Class TPChannelManager
         Return Nothing
     End Function
 
+    ''' <summary>
+    ''' The first slot above iSlot that prefers iChannel takes iSlot's current channel, in the table,
+    ''' the settings and its receiver, so no two slots prefer the same channel.
+    ''' </summary>
+    Private Sub GiveOldChannelToHigherSlot(ByVal iSlot As Integer, ByVal iChannel As Integer)
+        For idx As Integer = iSlot + 1 To 9
+            If iChannel = iaPreferredChannels(idx) Then
+                iaPreferredChannels(idx) = iaPreferredChannels(iSlot)
+                TPSettings.TPAllSettings.TPAppSettings.ResponseDeviceSettings(idx) = CStr(iaPreferredChannels(iSlot))
+                If idx < RFReceivers.Count Then
+                    RFReceivers.Item(idx).Receiver.Channel = Format(iaPreferredChannels(idx), "000")
+                End If
+                Exit For
+            End If
+        Next
+    End Sub
+
     Friend Function WriteRIChannel(ByVal oInfo As TPReceiverInfo, ByVal Channel As Integer) As String
         ' The hardware is written first. oInfo.Channel below reads the receiver again, so it sees
         ' this write.
         oInfo.Receiver.Channel = Format(Channel, "000")
-        Dim idx As Integer
-        idx = oInfo.iSlot + 1
-        Do While idx <= 9
-            If oInfo.Channel = iaPreferredChannels(idx) Then
-                iaPreferredChannels(idx) = iaPreferredChannels(oInfo.iSlot)
-                TPSettings.TPAllSettings.TPAppSettings.ResponseDeviceSettings(idx) = CStr(iaPreferredChannels(oInfo.iSlot))
-                If idx < RFReceivers.Count Then
-                    RFReceivers.Item(idx).Receiver.Channel = Format(iaPreferredChannels(idx), "000")
-                End If
-                Exit Do
-            End If
-            idx = idx + 1
-        Loop
+        GiveOldChannelToHigherSlot(oInfo.iSlot, oInfo.Channel)
         iaPreferredChannels(oInfo.iSlot) = Channel
         TPSettings.TPAllSettings.TPAppSettings.ResponseDeviceSettings(oInfo.iSlot) = CStr(Channel)
         RaiseEventDevicesChanged()
