@@ -284,7 +284,8 @@ Public Class frmRegistration
     ''' saved since its last change.
     ''' </summary>
     Private Function CheckDirty() As Boolean
-        If Not bIsDirty AndAlso (m_oSession Is Nothing OrElse m_oSession.ParticipantList Is Nothing) Then
+        Dim bNoSessionList As Boolean = m_oSession Is Nothing OrElse m_oSession.ParticipantList Is Nothing
+        If Not bIsDirty AndAlso bNoSessionList Then
             Return True
         End If
         If m_oSession Is Nothing OrElse (m_oSession.Anonymous = False AndAlso (m_oSession.ParticipantList Is Nothing OrElse m_oSession.ParticipantList.IsAutoList = False)) Then
@@ -294,7 +295,7 @@ Public Class frmRegistration
             If ResponseCode = DialogResult.Cancel Then
                 Return False
             ElseIf ResponseCode = DialogResult.Yes Then
-                If m_oSession Is Nothing OrElse m_oSession.ParticipantList Is Nothing Then
+                If bNoSessionList Then
                     SaveParticipantList()
                 Else
                     Dim oPListFile As New TPFileHandler.TPPListFile
