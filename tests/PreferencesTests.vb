@@ -111,6 +111,19 @@ Public Class PreferencesTests
     End Sub
 
     <Fact>
+    Public Sub ATextTypedInAChannelFieldGoesBackToTheSavedChannel()
+        Using oForm As New frmPreferences
+            oForm.Show()
+            oForm.LoadResponseDeviceSettings()
+            Dim oRow As SettingsItem = CType(oForm.Controls.Find("settingsViewDetail", True)(0), SettingsView).Items(oForm.iChannelSlots(0))
+            Dim oBox As ComboBox = oRow.Controls.OfType(Of ComboBox).Single()
+            oBox.Text = "abc"
+            GetType(Control).GetMethod("OnLostFocus", Flags).Invoke(oBox, {EventArgs.Empty})
+            Assert.Equal(TPAllSettings.TPAppSettings.ResponseDeviceSettings.Item(0), oRow.Value)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ASavedSessionIsAlsoSavedInTheCSVFormatSet()
         ControlModule.m_sWorkingDirectory = Folder
         ControlModule.m_oSession = New TPSession

@@ -534,9 +534,9 @@ Public Class frmPreferences
         End Try
     End Sub
 
-    ' Check to ensure that the selected channel is valid (1<=Value<=99); channels 75 to 82 need confirmation.
+    ' Check to ensure that the selected channel is a number from 1 to 99; channels 75 to 82 need confirmation.
     Private Function CheckChannel(ByVal value As String) As Boolean
-        If CDbl(value) >= 1 And CDbl(value) <= 99 Then
+        If IsNumeric(value) AndAlso CDbl(value) >= 1 AndAlso CDbl(value) <= 99 Then
             ' This is the recommended range of IR Channels 
             If CDbl(value) >= 75 And CDbl(value) <= 82 Then
                 If MsgBox(DISPLAYTEXT("ChanWarn"), MsgBoxStyle.YesNo, "DraleZa AnyWhere") = MsgBoxResult.Yes Then
