@@ -95,6 +95,7 @@ Public Class ReportsTests
         End Using
         Dim sCSV As String = TPReports.GetReport(oSession, TPReports.eReport.ResultsByQuestion, False, oSession.ParticipantList.Participants.Skip(1).ToList)
         Assert.Contains("""c"",""A"",""1"",""50%""", sCSV)
+        Assert.Contains(""""",""Rome"",""1"",""100%""", sCSV)
     End Sub
 
     <Fact>

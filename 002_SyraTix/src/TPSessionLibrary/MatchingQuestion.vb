@@ -453,9 +453,9 @@ Namespace TPSessionLibrary
             Dim GetMultipleResults As New TPResults()
             GetMultipleResults.Title = Text
             For Each oParticipant As TPParticipant In oList
-                ' Only the listed participants are counted. The denominator below follows the same
-                ' rule as GetMultipleResults and does not depend on oList.
-                Dim oResponse As TPResponse = oResponses(oParticipant.DeviceID)
+                ' Only the listed participants are counted, and the denominator below counts over them.
+                Dim oResponse As TPResponse = Nothing
+                oResponses.TryGetValue(oParticipant.DeviceID, oResponse)
                 If Not oResponse Is Nothing Then
                     iCorrectMatches(oResponse.GoodMatches) += 1
                 End If
@@ -469,9 +469,9 @@ Namespace TPSessionLibrary
                 End If
             Next Index
             If IncludeNonResponders = False Then
-                GetMultipleResults.Denominator = oResponses.Count
+                GetMultipleResults.Denominator = iCorrectMatches.Sum()
             Else
-                GetMultipleResults.Denominator = Parent.ParticipantList.Count
+                GetMultipleResults.Denominator = oList.Count
             End If
             Return GetMultipleResults
         End Function

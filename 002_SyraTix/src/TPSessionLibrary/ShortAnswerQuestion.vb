@@ -258,12 +258,11 @@ Namespace TPSessionLibrary
         Public Overrides Function GetReportResults() As TPResults
             Dim iCount As Integer = 1
             Dim oNewResults As New TPResults
-            'A sorted list of the keywords, keyed by their upper case text
+            'A sorted list of the keywords, keyed by their upper case text unless case counts
             Dim oSorted As New SortedList(Of String, String)
-            ' Keywords that differ only in case share one upper-case key, so Add throws on the
-            ' second of them.
+            ' Keywords that share a key, such as two empty ones, are kept once.
             For Each oAns As TPAnswer In Me.oAnswers
-                oSorted.Add(UCase(oAns.Text), oAns.Text)
+                oSorted(If(Me.CaseSensitive, oAns.Text, UCase(oAns.Text))) = oAns.Text
             Next
             Dim oResponse As TPResponse
             Dim sOther As String = SyraTix.Globalization.TPLanguage.DISPLAYTEXT("Other")
@@ -436,7 +435,7 @@ Namespace TPSessionLibrary
             If IncludeNonResponders Then
                 oNewResults.Denominator = oList.Count
             Else
-                oNewResults.Denominator = oResponses.Count
+                oNewResults.Denominator = iNumberOfResponses
             End If
 
 
