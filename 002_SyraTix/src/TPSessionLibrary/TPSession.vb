@@ -903,12 +903,12 @@ Public Class TPSession
     End Function
 
     ''' <summary>
-    ''' Reads the pre-2008 layout starting from the document's first child node. oCounts must not be
+    ''' Reads the pre-2008 layout starting from the document's session element. oCounts must not be
     ''' Nothing; Load supplies one before calling. User feedback and ranking nodes are ignored, and
     ''' Anonymous changes only when a participantlist node is present.
     ''' </summary>
     Private Function Load2006(ByVal oDoc As XmlDocument, Optional ByVal oCounts As QuestionTypeCounts = Nothing) As Boolean
-        Dim oBase As XmlNode = oDoc.ChildNodes(0)
+        Dim oBase As XmlNode = oDoc.GetElementsByTagName("session").Item(0)
         SkippedQuestionCount = 0
 
         SessionID = GetAttrValue(oBase.Attributes("id"))
