@@ -42,6 +42,7 @@ Public Class SessionTests
         oSession.ParticipantList.Load(ListDoc("7", "8"))
         Dim q As TPQuestion = MultiChoice(oSession, eValueType.Correct, eValueType.Incorrect)
         q.Text = "Capital?"
+        q.TextAlias = "Q1"
         q.ScoringInfo.Correct = 2
         q.AddResponse("0007", "1", T)
         q.AddResponse("8", "2", T)
@@ -55,7 +56,7 @@ Public Class SessionTests
 
         Dim r As TPQuestion = oOpened(0)
         Assert.Equal(1, oOpened.QuestionCount)
-        Assert.Equal("Capital?", r.Text)
+        Assert.Equal(("Capital?", "Q1"), (r.Text, r.TextAlias))
         Assert.Equal({"correct", "incorrect"}, r.Answers.Select(Function(a) a.Value))
         Assert.Equal(2.0, r.Responses("7").Points)
         Assert.Equal(eValueType.Incorrect, r.Responses("8").State)
@@ -65,6 +66,14 @@ Public Class SessionTests
         Assert.Equal("Too fast", oOpened.UserFeedBack(0).Message)
         Assert.False(oOpened.Anonymous)
         Assert.True(New TPSession().LoadFile(Folder & "\Current Session\TPSession.xml"))
+    End Sub
+
+    <Fact>
+    Public Sub ASessionFileOfTheOldLayoutWithAnXmlDeclarationOpens()
+        File.WriteAllText(Folder & "\old.xml", "<?xml version=""1.0""?><session id=""S6"" name=""Old""><questions><question type=""F""><text>City</text></question></questions></session>")
+        Dim oOld As New TPSession
+        Assert.True(oOld.LoadFile(Folder & "\old.xml"))
+        Assert.Equal(("Old", "City"), (oOld.Name, oOld(0).Text))
     End Sub
 
     <Fact>

@@ -350,8 +350,9 @@ Namespace TPSessionLibrary
             oResponses = New SortedList(Of String, TPResponse)
             For Each oResponse As TPResponse In oTemp.Values
                 ' The participant link is read here before the next line clears it. Participant
-                ' response lists are keyed by this question's Key as text.
-                oResponse.Participant.oResponses.Remove(CStr(Key))
+                ' response lists are keyed by this question's Key as text. A response already made
+                ' anonymous has no participant.
+                If oResponse.Participant IsNot Nothing Then oResponse.Participant.oResponses.Remove(CStr(Key))
                 oResponse.Participant = Nothing
                 anCount += 1
                 ' Entries are re-keyed by a running number, so looking up a response on this
@@ -492,10 +493,11 @@ Namespace TPSessionLibrary
                         ScoringInfo.KeywordValueType = eValueType.Correct
                     Case "no value"
                         ScoringInfo.KeywordValueType = eValueType.NoValue
+                    Case "incorrect"
+                        ScoringInfo.KeywordValueType = eValueType.Incorrect
                     Case Else
                         ' IsNumeric and CDbl follow the current culture. A non-numeric value,
-                        ' including "incorrect" and Nothing, sets NoValue and leaves KeywordValue
-                        ' unchanged.
+                        ' including Nothing, sets NoValue and leaves KeywordValue unchanged.
                         If IsNumeric(value) Then
                             ScoringInfo.KeywordValue = CDbl(value)
                             ScoringInfo.KeywordValueType = eValueType.Value
@@ -582,7 +584,7 @@ Namespace TPSessionLibrary
                 Dim dblPoints As Double
                 Dim oResponse As TPResponse
                 For Each oParticipant As TPParticipant In Parent.ParticipantList.Participants
-                    oResponse = oResponses(oParticipant.DeviceID)
+                    oResponses.TryGetValue(oParticipant.DeviceID, oResponse)
                     If oResponse Is Nothing Then
                         Continue For
                     End If
@@ -721,7 +723,7 @@ Namespace TPSessionLibrary
             oNode.AppendChild(oElement)
 
             oElement = oNode.OwnerDocument.CreateElement("alias")
-            oElement.InnerText = Text
+            oElement.InnerText = TextAlias
             oNode.AppendChild(oElement)
 
             oElement = oNode.OwnerDocument.CreateElement("date")
@@ -748,17 +750,17 @@ Namespace TPSessionLibrary
                 sbData.Append("<standard")
                 AttributeString(sbData, "id", ShowGUID(oStandard.GUID))
                 sbData.Append(">")
-                sbData.Append(oStandard.Text)
+                sbData.Append(System.Security.SecurityElement.Escape(oStandard.Text))
                 sbData.AppendLine("</standard>")
             Next
             sbData.AppendLine("</standards>")
 
             sbData.Append("<text>")
-            sbData.Append(Text)
+            sbData.Append(System.Security.SecurityElement.Escape(Text))
             sbData.AppendLine("</text>")
 
             sbData.Append("<alias>")
-            sbData.Append(Text)
+            sbData.Append(System.Security.SecurityElement.Escape(TextAlias))
             sbData.AppendLine("</alias>")
 
             sbData.Append("<date>")
@@ -842,7 +844,7 @@ Namespace TPSessionLibrary
                 AttributeString(sbData, "time", CStr(oResponse.Time.Ticks))
                 AttributeString(sbData, "points", CStr(oResponse.Points))
                 sbData.Append(">")
-                sbData.Append(oResponse.Response)
+                sbData.Append(System.Security.SecurityElement.Escape(oResponse.Response))
                 sbData.AppendLine("</response>")
             Next
             sbData.AppendLine("</responses>")

@@ -144,7 +144,7 @@ Public Class WagerQuestion
 		Me.Parent.ActiveWager = True
 		Dim oParticipant As TPParticipant, oResponse As TPResponse, ResponseValue As Integer
 		For Each oParticipant In Me.Parent.ParticipantList.Participants
-			oResponse = oResponses(oParticipant.DeviceID)
+			oResponses.TryGetValue(oParticipant.DeviceID, oResponse)
 			If oResponse Is Nothing Then
 				' Participants who did not answer stake nothing.
 				oParticipant.Wager = 0
