@@ -218,10 +218,11 @@ Public Class SessionTests
         Dim q As TPQuestion = oSession.AddFillBlankQuestion()
         q.ScoringInfo.KeywordValueType = eValueType.Correct
         q.SetAnswers({"blue", "azure"})
+        q.CaseSensitive = True
         q.AddResponse("K2", "azure", T)
         Dim oRead As New TPSession
         Assert.True(oRead.Load(oSession.Save()))
-        Assert.Equal(eValueType.Correct, oRead(0).Responses("K2").State)
+        Assert.Equal((eValueType.Correct, True), (oRead(0).Responses("K2").State, oRead(0).CaseSensitive))
     End Sub
 
     Private Function ScoreOf(q As TPQuestion, sText As String) As eValueType

@@ -63,6 +63,7 @@ Namespace TPSessionLibrary
             SaveAttributes(oNode)
 
             oNode.SetAttribute("numericresponse", "False")
+            oNode.SetAttribute("casesensitive", CStr(CaseSensitive))
 
             SaveChildren(oNode)
 
